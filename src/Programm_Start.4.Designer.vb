@@ -1,0 +1,4 @@
+Partial Class Programm_Start
+    Inherits System.Windows.Forms.Form
+
+End Class
