@@ -68,43 +68,8 @@ Partial Module Module1
     Friend GloTraceFunction As Boolean
     Friend GloTraceContent As String
 
-    ''' <summary>
-    ''' Each line holds one planned monthly amount. MonatsMonat and MonatsJahr place it in time.
-    ''' </summary>
     Friend GloPlanSpeicher() As GloPlanSpeicherZeile
-    Structure GloPlanSpeicherZeile
-        Dim MFNr As String
-        Dim ABKz As Short
-        Dim BTGNr As Integer        'Buchungsgruppen-Nr. Projekt 
-        Dim MonatsBetrag As Decimal      'Array Monatsbeträge Soll
-        Dim MonatsMonat As Short     'Array Monat zugehörig zu Sollbetrag
-        Dim MonatsJahr As UShort
-        Dim KontoID As String
-        Dim Dummy As String
-    End Structure
     Friend GloKontoSpeicher() As GloKontoSpeicherZeile
-    ''' <summary>
-    ''' One row per monthly share of a cash book entry, so one entry spread over several months
-    ''' yields several rows with the same ID.
-    ''' </summary>
-    Structure GloKontoSpeicherZeile
-        Dim KBDat As DateTime 'Datum
-        Dim KTO As String 'Konto
-        Dim EAK As String 'Einnahme oder Ausgabe
-        Dim BuchDatum As DateTime
-        Dim KBPP As String 'Plan oder Projekt
-        Dim KBMonat As Short 'Buchungsmonat (ältester berücksichtigter Monat bei Buchungen mit mehrern Monaten Laufzeit)
-        Dim BZBetrag As Decimal 'Anteilsbetrag dieser Zeile
-        Dim BZMonat As Short 'Monat zu diesem Betrag
-        Dim BZ As String 'Buchungszweck 100 Stellen
-        Dim MNr As String 'Mitgliedsnummer
-        Dim ID As Integer 'eindeutige ID aus Kassenbuch
-        Dim MFNr As String
-        Dim ABKz As Short
-        Dim BTGNr As Integer 'Buchungsgruppen-Nr. Projekt 
-        Dim Dummy As String
-        Dim BZ2 As String 'Weitere 100 Stellen zu BZ
-    End Structure
 
     Friend GloScrBMP As String = ""
 
