@@ -288,6 +288,27 @@ L1:
         Return FieldNum
     End Function
 
+    Friend Function GetFieldType(FName As String) As String
+        Dim MglFields(,) As String = GetTableFields("Mitglieder")
+        Dim I As Short
+
+        ' The type letter of a member field, from its DBFTypeFormat text: "N" Ganzzahl or
+        ' Dezimalzahl, "C" Währung, "D" Datum, "T" Text, "B" Bool; "" for a name that is no column.
+        GetFieldType = ""
+        For I = 0 To UBound(MglFields, 1)
+            If MglFields(I, 0) = FName Then
+                Select Case MglFields(I, 1)
+                    Case "Ganzzahl", "Dezimalzahl" : GetFieldType = "N"
+                    Case "Währung" : GetFieldType = "C"
+                    Case "Datum" : GetFieldType = "D"
+                    Case "Text" : GetFieldType = "T"
+                    Case "Bool" : GetFieldType = "B"
+                End Select
+                Exit For
+            End If
+        Next
+    End Function
+
     Friend Function DBGetMySQLColumnDefinition(TableName As String, FieldName As String) As String
         Dim rsTI As New ADODB.Recordset
         Dim ColDef As String

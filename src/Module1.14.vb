@@ -192,6 +192,29 @@ Partial Module Module1
 
     End Sub
 
+    '### ViewsSampleText ####################################################
+    Friend Function ViewsSampleText() As String(,)
+        ' Row 1 holds the view names and row 2 their SQL; slot 0 stays empty, since
+        ' MySQLViewsCreateSample and DBViewsAddSample start at 1. The member samples use the
+        ' reference filter as DBRefDate builds it, so GetQueryPart finds it again. The SQL is
+        ' written for Access and converted when a server is selected.
+        Dim Sortierung As String = " ORDER BY [" & KEYFIELDNAMES(1) & "], [" & KEYFIELDNAMES(2) & "]"
+        Dim Muster(,) As String = {{"", "", "", "", ""},
+            {"", "BeispielMitgliederAktuell", "BeispielMitgliederEhemalig", "BeispielGruppen", "BeispielKassenbuchEinnahmen"},
+            {"", "SELECT * FROM Mitglieder WHERE " & DBRefDate(1) & Sortierung,
+                 "SELECT * FROM Mitglieder WHERE " & DBRefDate(2) & Sortierung,
+                 "SELECT * FROM Gruppen ORDER BY [Gruppe]",
+                 "SELECT * FROM Kassenbuch WHERE [Betrag] > 0 ORDER BY [Abschnitt], [Folge]"}}
+        Dim ZZ As Short
+
+        If GloServerSelected Then
+            For ZZ = 1 To UBound(Muster, 2)
+                Muster(2, ZZ) = QueryConvert(Muster(2, ZZ), True)
+            Next
+        End If
+        Return Muster
+    End Function
+
     '### CreateMySQLView ####################################################
     Friend Sub MySQLViewCreate(ByVal ViewName As String, ByVal ViewQuery As String, Optional ByVal RaiseErr As Boolean = False)
         Try

@@ -232,10 +232,11 @@ Partial Module Module1
         End With
 
         '################## Format der verschiedenen Spaltentypen
-        For CountCols = 1 To DGridView.Columns.Count - 1
-            If DGridView.Columns(CountCols).DefaultCellStyle.Format = "n1" Then WS.Range(WS.Cells(RowOffset + 1, CountCols), WS.Cells(RowOffset + DGridView.Rows.Count, CountCols)).NumberFormat = "###,###,##0.0"
-            If DGridView.Columns(CountCols).DefaultCellStyle.Format = "c" Then WS.Range(WS.Cells(RowOffset + 1, CountCols), WS.Cells(RowOffset + DGridView.Rows.Count, CountCols)).NumberFormat = "###,###,##0.00 $"
-            If DGridView.Columns(CountCols).ValueType Is System.Type.GetType("System.Boolean") Then           'Bool Format
+        ' Sheet column CountCols shows grid column CountCols - 1 (mended: the loop gave each format to the column left of its own).
+        For CountCols = 1 To DGridView.Columns.Count
+            If DGridView.Columns(CountCols - 1).DefaultCellStyle.Format = "n1" Then WS.Range(WS.Cells(RowOffset + 1, CountCols), WS.Cells(RowOffset + DGridView.Rows.Count, CountCols)).NumberFormat = "###,###,##0.0"
+            If DGridView.Columns(CountCols - 1).DefaultCellStyle.Format = "c" Then WS.Range(WS.Cells(RowOffset + 1, CountCols), WS.Cells(RowOffset + DGridView.Rows.Count, CountCols)).NumberFormat = "###,###,##0.00 $"
+            If DGridView.Columns(CountCols - 1).ValueType Is System.Type.GetType("System.Boolean") Then           'Bool Format
                 WS.Range(WS.Cells(RowOffset + 1, CountCols), WS.Cells(RowOffset + DGridView.Rows.Count, CountCols)).HorizontalAlignment = -4108 'xlCenter
             End If
         Next

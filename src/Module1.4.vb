@@ -507,6 +507,32 @@ Partial Module Module1
         rs.Close()
     End Sub
 
+    Friend Sub ComboFillPosiKonten(ByRef CoBox As ComboBox, ByVal Art As String, ByVal Wahl As String, ByVal Alle As Boolean)
+        ' Art "HP": Haushaltspositionen, "KO": Konten. Without Alle the plan of the current section
+        ' is listed in its order, with Alle every row of the table by name. Sum, comment and page
+        ' rows ("#", ".", "/") take no bookings and are left out. Wahl is the name to select;
+        ' without a match the first item is chosen.
+        Dim rs As New ADODB.Recordset
+        Dim Sele As String
+
+        If Art = "HP" Then
+            Sele = If(Alle, "SELECT NameI FROM [Position] ORDER BY NameI", GetQueryHP(1))
+        Else
+            Sele = If(Alle, "SELECT NameI FROM Konto ORDER BY NameI", GetQueryKO(1))
+        End If
+        DBOpenADODBRecordSet(True, GloADOConn, rs, Sele, False)
+        CoBox.Items.Clear()
+        Do While Not rs.EOF
+            If rs.Fields(0).Value IsNot DBNull.Value AndAlso Not HPlanSonderzeile(rs.Fields(0).Value, True) Then
+                CoBox.Items.Add(rs.Fields(0).Value)
+            End If
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        CoBox.SelectedIndex = CoBox.FindStringExact(Wahl)
+        If CoBox.SelectedIndex < 0 And CoBox.Items.Count > 0 Then CoBox.SelectedIndex = 0
+    End Sub
+
 
     Friend Sub ComboFillListenSQLFields(ByRef CoBox As ComboBox, ByVal FName As String)
         If GloListenSQL = "" Then

@@ -44,11 +44,19 @@ Partial Module Module1
     Friend GloDatenbankart As String
     Friend GloWingolf As Boolean
     Friend GloELSA As Boolean
+    Friend GloDravidor As Boolean
     Friend GloListenSQL, GloBZQuery As String
     Friend GloFontRegular, GloFontBold As Font
 
     Friend GloDBFileRO, GloServerSelected As Boolean
     Friend GloFunctionReduc As Short
+    ''' <summary>
+    ''' Bits of GloFunctionReduc (Allgemein > Einstellungen). FieldOrder (4) locks the member mask's
+    ''' layout: fields are neither moved, resized nor recoloured.
+    ''' </summary>
+    Friend Enum enumFunctionReduc As Short
+        FieldOrder = 4
+    End Enum
     Friend GloAbrechnungsdatum As String
     Friend GloKBAbschnitt As Integer
 

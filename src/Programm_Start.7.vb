@@ -38,7 +38,7 @@ Partial Public Class Programm_Start
 
         ' Only the first character of the item text decides the branch; text starting with
         ' anything other than "#" or "E" does nothing.
-        Select Case Left(e.ClickedItem.Text, 1)
+        Select Case Strings.Left(e.ClickedItem.Text, 1)
             Case "#" 'Aktive Access SQL Datenbank
                 Dim frm_Records As New frm_RecordsGrid
                 Dim tablename As String
@@ -49,7 +49,7 @@ Partial Public Class Programm_Start
                 ' leading "#"; text without "(" is passed whole.
                 pos = InStr(tablename, "(")
                 If pos > 0 Then
-                    tablename = Left(tablename, pos - 1)
+                    tablename = Strings.Left(tablename, pos - 1)
                 End If
                 frm_Records.MyGridRecord.MyTableName = tablename
                 frm_Records.Show()
@@ -234,6 +234,12 @@ Partial Public Class Programm_Start
     End Sub
 
     ''' <summary>
+    ''' What the next ToolsVisible gives the buttons right of ToolArrange. It starts False, so the
+    ''' call in Start_Load hides them and a later call shows them again.
+    ''' </summary>
+    Private FreeClick As Boolean
+
+    ''' <summary>
     ''' Toggles every tool button to the right of ToolArrange. If ToolArrange is missing, ToolI
     ''' stays 0 and all items from index 1 on are toggled.
     ''' </summary>
@@ -372,9 +378,9 @@ Partial Public Class Programm_Start
 
         tblNEU = New ADOX.Table
         tblNEU.Name = "MitgliederNEU"
-        DBAddFieldToTable(MNRNeu, tblNEU, "MNr", "Integer")
-        DBAddFieldToTable(MNRNeu, tblNEU, "gültig von", "Date")
-        DBAddFieldToTable(MNRNeu, tblNEU, "gültig bis", "Date", , True)
+        DBAddFieldToTable(MNRNeu, tblNEU, "MNr", ADOX.DataTypeEnum.adInteger, 0, False, False)
+        DBAddFieldToTable(MNRNeu, tblNEU, "gültig von", ADOX.DataTypeEnum.adDate, 0, False, False)
+        DBAddFieldToTable(MNRNeu, tblNEU, "gültig bis", ADOX.DataTypeEnum.adDate, 0, True, False)
 
         ' Source columns from index 3 on are copied, at the same positions as in the new table,
         ' after the three fixed columns; the copy loop below relies on that matching order.
@@ -458,10 +464,10 @@ Partial Public Class Programm_Start
 
         MNRNeu.Tables.Delete("Mitglieder")
         MNRNeu.Tables("MitgliederNEU").Name = "Mitglieder"
-        AddRelationToTable(MNRNeu, "Mitglieder", "Kassenbuch", "MNr", "MNr")
-        AddRelationToTable(MNRNeu, "Mitglieder", "Einzugsdaten", "MNr", "MNr")
+        AddRelationToTable(MNRNeu, "Mitglieder", "Kassenbuch", "MNr", "MNr", False)
+        AddRelationToTable(MNRNeu, "Mitglieder", "Einzugsdaten", "MNr", "MNr", False)
         ' The LogbuchIST relation is created only if that table existed.
-        If LogbuchIST Then AddRelationToTable(MNRNeu, "Mitglieder", "LogbuchIST", "MNr", "MNr")
+        If LogbuchIST Then AddRelationToTable(MNRNeu, "Mitglieder", "LogbuchIST", "MNr", "MNr", False)
 
         MNRNeu = Nothing
     End Sub

@@ -656,7 +656,7 @@ L0:
                 SText = RecSetOrg.Fields("Datum").Value
                 ' Str puts a leading space before the year, so Right(...,2) keeps its last two
                 ' digits. The result is YYMMDD.
-                StrTxt = StrTxt & vbCrLf & ":61:" & Strings.Right(Str(Year(SText)), 2) & Format(Month(SText), "0#") & Format(Day(SText), "0#")
+                StrTxt = StrTxt & vbCrLf & ":61:" & Strings.Right(Str(Year(SText)), 2) & Format(Month(SText), "0#") & Format(Microsoft.VisualBasic.Day(SText), "0#")
 
                 val = CDec(RecSetOrg.Fields("Betrag").Value)
 

@@ -205,6 +205,60 @@ Public Class frmDatei_DatenImport
 		ShowFields()
 	End Sub
 
+    ''' <summary>
+    ''' Lists the fields of the chosen source table against the target table, as FieldsCheck of the
+    ''' export does the other way round. FPoint(i) gets the target field of source field i when the
+    ''' name matches (ignoring case) and the type is of the same kind, else -1; ImportMi copies only
+    ''' those. Longer text is cut on import, so a longer source field is only marked.
+    ''' </summary>
+    Private Sub ShowFields()
+        Dim i, k As Short
+        Dim FName(3) As String
+        Dim cnImportDB As New Connection
+        Dim rstData As New Recordset
+        Dim rstTarget As New Recordset
+
+        DBOpenMyADODBConn(cnImportDB, ImportFile)
+        DBOpenADODBRecordSet(True, cnImportDB, rstData, "SELECT * FROM [" & listAuswahl.Text & "]", False)
+        DBOpenADODBRecordSet(True, GloADOConn, rstTarget, "SELECT * FROM " & If(radKB.Checked, "Kassenbuch", "Mitglieder"), False)
+
+        ReDim FPoint(rstData.Fields.Count - 1)
+        dgridFields.Rows.Clear()
+        For i = 0 To rstData.Fields.Count - 1
+            FName(0) = rstData.Fields(i).Name
+            FName(1) = "fehlt!"
+            FName(2) = ""
+            FName(3) = ""
+            FPoint(i) = -1
+            For k = 0 To rstTarget.Fields.Count - 1
+                If UCase(rstTarget.Fields(k).Name) = UCase(rstData.Fields(i).Name) Then
+                    FName(1) = "i.O."
+                    If DBFTypeFormat(rstData.Fields(i).Type) = DBFTypeFormat(rstTarget.Fields(k).Type) Then
+                        FName(2) = "i.O."
+                        FPoint(i) = k
+                    Else
+                        FName(2) = "falsch"
+                    End If
+                    FName(3) = "i.O."
+                    If rstTarget.Fields(k).Type = DataTypeEnum.adVarWChar AndAlso rstData.Fields(i).DefinedSize > rstTarget.Fields(k).DefinedSize Then
+                        FName(3) = "wird gekürzt"
+                    End If
+                    Exit For
+                End If
+            Next k
+            dgridFields.Rows.Add(FName)
+            ' Every status other than "i.O." is shown in red.
+            For k = 1 To 3
+                If FName(k) <> "i.O." Then dgridFields.Item(k, dgridFields.Rows.Count - 1).Style.ForeColor = Color.Red
+            Next k
+        Next i
+
+        rstData.Close()
+        rstTarget.Close()
+        cnImportDB.Close()
+        SetColWidth()
+    End Sub
+
 	Private Sub listAuswahl_Click(ByVal eventSender As System.Object, ByVal eventArgs As EventArgs) Handles listAuswahl.Click
 		listAuswahlClick()
 	End Sub

@@ -699,7 +699,7 @@ Public Class frmDatei_Gaudeam
 
             'Wenn Feld von Funktionen in DB genutzt wird, keine Hinweise ausgeben, ...
             'wenn Funktionsfeld dann neben Wert in 'Mitglieder' immer auch das Änderdatum eintragen
-            FktnsField = fnc.get_FunctionOfField(rstDBGaude.Fields(i).Name)    'Feldnamen suchen
+            FktnsField = fnc.FunctionOfField(rstDBGaude.Fields(i).Name)    'Feldnamen suchen
             If FktnsField = "" Then
 
                 'Name des Feldes anzeigen, wenn das Feld nicht gefunden wurde - MNr darf nicht verändert werden.

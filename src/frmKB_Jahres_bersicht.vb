@@ -141,12 +141,12 @@ Public Class frmKB_Jahresübersicht
             For mGraf = 0 To mPointsCount - 1
                 mZeile = dgridInfo.SelectedRows(mGraf).Index
                 myfrmGrafik.MyLegendSet(mGraf + 1) = "" & dgridInfo(0, mZeile).Value
-                If dgridInfo(mPos, mGraf).Value Is DBNull.Value Then
-                    myfrmGrafik.MyData(mGraf + 1, mPos) = 0
+                If dgridInfo(mPos, mZeile).Value Is DBNull.Value Then
+                    myfrmGrafik.MyPointSet(mGraf + 1, mPos) = 0
                 Else
                     ' Chart values come from the displayed, sign-flipped cells. CInt rounds halves
                     ' to even, e.g. 12.5 becomes 12 and 13.5 becomes 14.
-                    myfrmGrafik.MyData(mGraf + 1, mPos) = CInt(dgridInfo(mPos, mZeile).Value)
+                    myfrmGrafik.MyPointSet(mGraf + 1, mPos) = CInt(dgridInfo(mPos, mZeile).Value)
                 End If
             Next
         Next

@@ -393,13 +393,13 @@ ErrHand:
             If Summen Then
                 If SumChr(i) Then
                     CountValues += 1
-                    myfrmGrafik.Daten(1, CountValues) = CDec(datgridKoPo.Item(Column, i).Value)
+                    myfrmGrafik.MyPointSet(1, CountValues) = CDec(datgridKoPo.Item(Column, i).Value)
                     myfrmGrafik.MyLabelSet(CountValues) = datgridKoPo.Item(1, i).Value
                 End If
             Else
                 If Not SumChr(i) Then
                     CountValues += 1
-                    myfrmGrafik.Daten(1, CountValues) = CDec(datgridKoPo.Item(Column, i).Value)
+                    myfrmGrafik.MyPointSet(1, CountValues) = CDec(datgridKoPo.Item(Column, i).Value)
                     myfrmGrafik.MyLabelSet(CountValues) = datgridKoPo.Item(1, i).Value
                 End If
             End If

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Windows
 Imports MySql.Data.MySqlClient
 
 Public Class frmKB_Spenden

@@ -310,10 +310,10 @@ Public Class frmKB_Statistik
             ' A null count gives a zero point with no label. Otherwise the point plots the amount
             ' column (index 2), not the count.
             If dgridStati.Item(1, i - 1).Value Is DBNull.Value Then
-                myfrmGrafik.MyAxisData(1, i) = 0
+                myfrmGrafik.MyPointSet(1, i) = 0
                 myfrmGrafik.MyLabelSet(i) = ""
             Else
-                myfrmGrafik.MyAxisData(1, i) = dgridStati.Item(2, i - 1).Value
+                myfrmGrafik.MyPointSet(1, i) = dgridStati.Item(2, i - 1).Value
                 myfrmGrafik.MyLabelSet(i) = "" & dgridStati.Item(0, i - 1).Value
             End If
 

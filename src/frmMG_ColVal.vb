@@ -30,6 +30,21 @@ Partial Public Class frmMG_ColVal
 
     End Sub
 
+    ''' <summary>
+    ''' FieldType is the ADO type of the chosen column, which NumUpDownChanged and SetOneRow switch
+    ''' on. The server's decimal columns count as currency, as in DBFTypeConv.
+    ''' </summary>
+    Private Sub coxFields_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim RS As New ADODB.Recordset
+
+        DBOpenADODBRecordSet(True, GloADOConn, RS, "SELECT * FROM " & TableName, False)
+        FieldType = RS.Fields(coxFields.Text).Type
+        RS.Close()
+        If FieldType = ADODB.DataTypeEnum.adNumeric Or FieldType = ADODB.DataTypeEnum.adDecimal Then FieldType = ADODB.DataTypeEnum.adCurrency
+        If FieldType = ADODB.DataTypeEnum.adBoolean Then TextBox1.Text = "False"
+        NumUpDownChanged()
+    End Sub
+
     Private Sub frmDB_ColVal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SetHelpTopic(Me, "Mitglieder Spalteninhalte neu")
         SetControlFont(Me)

@@ -146,7 +146,7 @@ Public Class frmSEPA_Print
 
     Private Sub Kopfzeile(ByVal Seite As Short)
         Call MyPrint.PrintÜberschrift("", Seite)
-        Call MyPrint.DrawL(MyPrint.MarginL, MyPrint.PosY + MyPrint.LineH, MyPrint.DocW)
+        Call MyPrint.DrawL(MyPrint.MarginL, MyPrint.PosY + MyPrint.LineH, MyPrint.DocW, 0)
 
         If Seite = 1 Then
             Call MyPrint.NewLine(2)
@@ -210,7 +210,7 @@ Public Class frmSEPA_Print
             HeaderLastY = MyPrint.PosY
             MyPrint.NewLine(1)
 
-            Call MyPrint.DrawL(MyPrint.MarginL, MyPrint.PosY + MyPrint.LineH, MyPrint.DocW)
+            Call MyPrint.DrawL(MyPrint.MarginL, MyPrint.PosY + MyPrint.LineH, MyPrint.DocW, 0)
         End If
 
         MyPrint.FStyle = FontStyle.Bold

@@ -405,6 +405,37 @@ fehler1:	  'Sprungziel, wenn bereits angelegt'
         Me.myOK.Enabled = False
     End Sub
 
+    ''' <summary>
+    ''' One row per column of FieldsTableName in table order: 0 its ordinal (myOK copies the old
+    ''' values by it), 1 the name, 2 the type as plain text of the type table, 3 the length of text
+    ''' and decimal fields. The fixed rows stay read-only; the others get their marks.
+    ''' </summary>
+    Private Sub FieldsToGrid()
+        Dim rs As New ADODB.Recordset
+        Dim FRow As Short
+        Dim FTyp, FLen As String
+
+        dgridFields.Rows.Clear()
+        lisAuswahl.Items.Clear()
+        lisAuswahl.Tag = "-1"
+        groupAuswahl.Enabled = False
+        Call DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM " & FieldsTableName, False)
+        For FRow = 0 To rs.Fields.Count - 1
+            FTyp = DBFTypeConv("ADOType", "Klartext", CStr(rs.Fields(FRow).Type))
+            FLen = ""
+            If FTyp = "Text" Then FLen = CStr(rs.Fields(FRow).DefinedSize)
+            If FTyp = "Dezimalzahl" Then FLen = CStr(rs.Fields(FRow).Precision)
+            dgridFields.Rows.Add(CStr(FRow), rs.Fields(FRow).Name, FTyp, FLen)
+            If FRow < MyFixedRows Then
+                dgridFields.Rows(FRow).ReadOnly = True
+                dgridFields.Rows(FRow).DefaultCellStyle.BackColor = Color.Silver
+            End If
+        Next
+        rs.Close()
+        SetAllFieldProps()
+        Me.myOK.Enabled = False
+    End Sub
+
     Private Sub EnableAll(ByVal B As Boolean)
         dgridFields.Enabled = B : btnUp.Enabled = B : btnDown.Enabled = B : btnDelete.Enabled = B : btnInsert.Enabled = B
         myOK.Enabled = B : myCancel.Enabled = B

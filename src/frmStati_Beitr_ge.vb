@@ -117,7 +117,7 @@ Public Class frmStati_Beiträge
 
             ' The balance field name minus its last four characters becomes the header. A name
             ' shorter than four characters makes Left throw.
-            DataGrid.Columns.Add(Str(J), Left(GloSollIstFields(2, J), Len(GloSollIstFields(2, J)) - 4))
+            DataGrid.Columns.Add(Str(J), Strings.Left(GloSollIstFields(2, J), Len(GloSollIstFields(2, J)) - 4))
             DataGrid.Columns(DataGrid.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             DataGrid.Columns(DataGrid.Columns.Count - 1).DefaultCellStyle.Format = "c"
             DataGrid(DataGrid.Columns.Count - 1, 0).Value = KontenStand(0, J)

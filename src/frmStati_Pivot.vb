@@ -266,6 +266,30 @@ Public Class frmStati_Pivot
 
     End Sub
 
+    Private Sub btnGrafic_Click(sender As Object, e As EventArgs)
+        Dim Col, Row, ColCount, RowCount As Int16
+        ' One series per value of the column field (grid columns 2 on; column 1 is the total) and
+        ' one point per value of the row field. Empty cells count 0.
+        ColCount = dgridPivot.Columns.Count - 2
+        RowCount = dgridPivot.Rows.Count
+        If ColCount < 1 Or RowCount < 1 Then Exit Sub
+
+        myfrmGrafik = New frm_Grafik
+        myfrmGrafik.Show()
+        myfrmGrafik.MyTitleSet = "Kreuztabelle " & coxFieldRow.Text & "  " & coxFieldCol.Text
+        myfrmGrafik.MyPointsCountSet(ColCount, RowCount)
+        For Col = 1 To ColCount
+            myfrmGrafik.MyLegendSet(Col) = dgridPivot.Columns(Col + 1).HeaderText
+            For Row = 1 To RowCount
+                myfrmGrafik(Col, Row) = Val("" & dgridPivot.Item(Col + 1, Row - 1).Value)
+            Next
+        Next
+        For Row = 1 To RowCount
+            myfrmGrafik.MyLabelSet(Row) = "" & dgridPivot.Item(0, Row - 1).Value
+        Next
+        myfrmGrafik.MyChartShow()
+    End Sub
+
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click
         Dim myPivot As String = "Kreuztabelle " & coxFieldRow.Text & "  " & coxFieldCol.Text
         If checkCSV.Checked Then
