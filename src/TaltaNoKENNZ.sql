@@ -1,8 +1,10 @@
 -- Reference database TaltaNoKENNZ.accdb (bank codes with BIC, postal codes, dialling codes,
 -- country codes), kept as text. The build (target KennzDatabase in CyviVan.vbproj) turns it with
 -- sqlite3 into the SQLite file that stands in for the Jet database beside the exe.
--- Tables: Bank/Post/Tele + DE/AT/CH (no TeleCH: Switzerland has no local dialling codes) and
--- ISO3166. Column order as frmAllg_Leitzahl reads it: ID, code, (Bank,) Ort/Land, (BIC).
+-- Tables: Bank/Post/Tele + DE/AT/CH and ISO3166. TeleCH stays empty: the form offers no Swiss
+-- dialling codes (it disables Schweiz for Tele and blocks editing TeleCH) but still reads TeleCH
+-- when Schweiz was checked before Tele. Column order as frmAllg_Leitzahl reads it: ID, code,
+-- (Bank,) Ort or Land, (BIC).
 -- Bank codes as KontoFormat pads them: 8 digits DE, 5 digits AT and CH.
 
 CREATE TABLE BankDE (ID INTEGER PRIMARY KEY, BLZ VARCHAR(8) NOT NULL, Bank VARCHAR(100), Ort VARCHAR(50), BIC VARCHAR(11));
@@ -13,6 +15,7 @@ CREATE TABLE PostAT (ID INTEGER PRIMARY KEY, PLZ VARCHAR(4) NOT NULL, Ort VARCHA
 CREATE TABLE PostCH (ID INTEGER PRIMARY KEY, PLZ VARCHAR(4) NOT NULL, Ort VARCHAR(50));
 CREATE TABLE TeleDE (ID INTEGER PRIMARY KEY, TLZ VARCHAR(6) NOT NULL, Ort VARCHAR(50));
 CREATE TABLE TeleAT (ID INTEGER PRIMARY KEY, TLZ VARCHAR(6) NOT NULL, Ort VARCHAR(50));
+CREATE TABLE TeleCH (ID INTEGER PRIMARY KEY, TLZ VARCHAR(6) NOT NULL, Ort VARCHAR(50));
 CREATE TABLE ISO3166 (ID INTEGER PRIMARY KEY, LCode VARCHAR(2) NOT NULL, Land VARCHAR(50));
 
 INSERT INTO BankDE (BLZ, Bank, Ort, BIC) VALUES

@@ -160,8 +160,9 @@ Public Class frmST_Ordner
     End Sub
     Private Sub texBildordner_TextChanged(sender As Object, e As EventArgs) Handles texOrdner.TextChanged
         ' Writing the text back raises TextChanged again. The checked radio button decides which
-        ' folder field gets the value.
-        texOrdner.Text = PathNameShort(texOrdner.Text)
+        ' folder field gets the value. Mono raises TextChanged even for Nothing on an empty box
+        ' (Replace gives Nothing for ""), so the text is written back only when it changes.
+        If PathNameShort(texOrdner.Text) <> texOrdner.Text Then texOrdner.Text = PathNameShort(texOrdner.Text)
         If radBelege.Checked Then OrdnerBelege = texOrdner.Text
         If radBilder.Checked Then OrdnerBilder = texOrdner.Text
         If radDokumente.Checked Then OrdnerDokumente = texOrdner.Text

@@ -93,7 +93,8 @@ Namespace Global.System.Data.OleDb
             If Connection Is Nothing OrElse Connection.State <> ConnectionState.Open Then
                 Throw New InvalidOperationException("ExecuteReader erfordert eine geöffnete Verbindung.")
             End If
-            Return New OleDbDataReader(ToNative().ExecuteReader())
+            Dim cmd = ToNative()
+            Return New OleDbDataReader(cmd.ExecuteReader(), cmd)
         End Function
 
         ''' <summary>
@@ -134,9 +135,11 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbDataReader
         Private ReadOnly Inner As DbDataReader
+        Private ReadOnly Command As DbCommand
 
-        Friend Sub New(inner As DbDataReader)
+        Friend Sub New(inner As DbDataReader, command As DbCommand)
             Me.Inner = inner
+            Me.Command = command
         End Sub
 
         Default Public ReadOnly Property Item(ordinal As Integer) As Object
@@ -171,6 +174,7 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Close()
             Inner.Close()
+            Command.Dispose()
         End Sub
     End Class
 
@@ -194,10 +198,10 @@ Namespace Global.System.Data.OleDb
         End Function
 
         ''' <summary>
-        ''' Runs work on the provider's adapter made from these commands (for a fill the SELECT alone), with the provider's
-        ''' command builder if one is attached. As OLE DB's adapter does, closed connections are
-        ''' opened for the call and closed again; afterwards the parameters hold the values last
-        ''' bound, as the program reads them after a failed delete.
+        ''' Runs work on the provider's adapter made from these commands (for a fill the SELECT
+        ''' alone), with the provider's command builder if one is attached. As OLE DB's adapter
+        ''' does, closed connections are opened for the call and closed again; afterwards the
+        ''' parameters hold the values last bound, as the program reads them after a failed delete.
         ''' </summary>
         Private Function Run(work As Func(Of DbDataAdapter, Integer), update As Boolean) As Integer
             Dim opened As New List(Of OleDbConnection)
@@ -209,13 +213,14 @@ Namespace Global.System.Data.OleDb
                                natives.Add(New KeyValuePair(Of OleDbCommand, DbCommand)(c, nc))
                                Return nc
                            End Function
+            Dim a As DbDataAdapter = Nothing, cb As DbCommandBuilder = Nothing
             Try
                 Dim sel = toNative(SelectCommand), ins, upd, del As DbCommand
                 If update Then ins = toNative(InsertCommand) : upd = toNative(UpdateCommand) : del = toNative(DeleteCommand)
-                Dim a = StubProvider.NewDataAdapter(If(sel, If(ins, If(upd, del))))
+                a = StubProvider.NewDataAdapter(If(sel, If(ins, If(upd, del))))
                 Dim ia = DirectCast(a, IDbDataAdapter)
                 ia.SelectCommand = sel : ia.InsertCommand = ins : ia.UpdateCommand = upd : ia.DeleteCommand = del
-                If Builder IsNot Nothing Then StubProvider.NewCommandBuilder(a)
+                If Builder IsNot Nothing Then cb = StubProvider.NewCommandBuilder(a)
                 If TypeOf a Is Mono.Data.Sqlite.SqliteDataAdapter Then
                     AddHandler DirectCast(a, Mono.Data.Sqlite.SqliteDataAdapter).RowUpdating, AddressOf SqliteRowUpdating
                 End If
@@ -225,7 +230,10 @@ Namespace Global.System.Data.OleDb
                     For k = 0 To kv.Key.Parameters.List.Count - 1
                         kv.Key.Parameters(k).Value = kv.Value.Parameters(k).Value
                     Next
+                    kv.Value.Dispose()
                 Next
+                If cb IsNot Nothing Then cb.Dispose()
+                If a IsNot Nothing Then a.Dispose()
                 For Each c In opened
                     c.Close()
                 Next

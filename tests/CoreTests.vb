@@ -15,13 +15,16 @@ Public Class CoreTests
             Sub()
                 For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToList()
                     If TypeOf f Is T AndAlso f.Tag IsNot "seen" Then
+                        ' Posted, so that message boxes it opens are answered by later ticks.
                         f.Tag = "seen"
-                        Try
-                            onShown(CType(f, T))
-                        Catch ex As Exception
-                            shown.Add("FEHLER|" & ex.ToString())
-                        End Try
-                        f.Close()
+                        f.BeginInvoke(Sub()
+                                          Try
+                                              onShown(CType(f, T))
+                                          Catch ex As Exception
+                                              shown.Add("FEHLER|" & ex.ToString())
+                                          End Try
+                                          f.Close()
+                                      End Sub)
                     ElseIf f.Modal AndAlso f.DialogResult = DialogResult.None Then
                         Dim textField = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                         If textField IsNot Nothing Then
@@ -46,23 +49,6 @@ Public Class CoreTests
         Return CStr(If(IsDBNull(g.Item(col, row).Value), "", g.Item(col, row).Value))
     End Function
 
-    Public Sub TestZZDebug()
-        InMain(Sub()
-                   Console.WriteLine("body start")
-                   Try
-                       Dim db = NewFileDatabase()
-                       Console.WriteLine("db " & db)
-                   Catch ex As Exception
-                       Console.WriteLine("EX " & ex.Message & " G=" & GloDBLocalOrServer & " C=" & GloADOConn.ConnectionString)
-                   End Try
-                   Try
-                       GloDBLocalOrServer = ""
-                   Catch ex As Exception
-                   End Try
-               End Sub)
-        Console.WriteLine("after InMain")
-    End Sub
-
     Public Sub TestDatenfelderListsTheFieldsOfMitglieder()
         InMain(Sub()
                    NewFileDatabase()
@@ -86,5 +72,137 @@ Public Class CoreTests
                    Check.AreEqual(names.IndexOf("Nachname") & "|Nachname|Text|16", rows(names.IndexOf("Nachname")), "text row with its length")
                    Check.AreEqual(names.IndexOf("BeitragBTG") & "|BeitragBTG|Währung|", rows(names.IndexOf("BeitragBTG")), "currency row")
                End Sub)
+    End Sub
+    Public Sub TestNewServerDatabaseGetsTheSampleViews()
+        InMain(Sub()
+                   NewServerDatabase()
+                   Dim q = ViewsAndQueries("")
+                   Dim names = Enumerable.Range(0, q.GetLength(1)).Select(Function(i) q(0, i)).ToArray()
+                   Check.AreEqual("BeispielGruppen,BeispielKassenbuchEinnahmen,BeispielMitgliederAktuell,BeispielMitgliederEhemalig",
+                                  String.Join(",", names.Where(Function(n) n <> "").OrderBy(Function(n) n)), "views")
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM BeispielMitgliederAktuell")
+                   Check.AreEqual("Mustermann", CStr(rs.Fields(KEYFIELDNAMES(1)).Value), "the sample member is current")
+                   rs.Close()
+                   DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM BeispielMitgliederEhemalig")
+                   Check.AreEqual(0, rs.RecordCount, "and not former")
+                   rs.Close()
+               End Sub)
+    End Sub
+
+    Public Sub TestMusterButtonAddsSampleQueriesToAFileDatabase()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dim listed As New List(Of String)
+                   Dim shown = WhileShown(Of frmMG_Query)(
+                       Sub() MGQueryStart("Mitglieder"),
+                       Sub(f)
+                           f.btnMuster.PerformClick()
+                           listed.AddRange(f.lisStoredQueries.Items.Cast(Of String)())
+                       End Sub)
+                   Check.IsTrue(shown.Any(Function(m) m.StartsWith("Beispiele eintragen|") AndAlso Not m.Contains("fehlgeschlagen")), String.Join(vbLf, shown))
+                   ' The list shows only the queries on Mitglieder.
+                   Check.AreEqual("BeispielMitgliederAktuell,BeispielMitgliederEhemalig", String.Join(",", listed.OrderBy(Function(n) n)), "listed")
+                   Dim kb = ViewsAndQueries("Kassenbuch")
+                   Check.AreEqual("SELECT * FROM Kassenbuch WHERE [Betrag] > 0 ORDER BY [Abschnitt], [Folge]", kb(1, UBound(kb, 2)), "cash-book sample")
+               End Sub)
+    End Sub
+
+    Public Sub TestKassenbuchMaskeOffersThePlanPositionsAndAccounts()
+        InMain(Sub()
+                   NewFileDatabase()
+                   myfrmMain_Start.KBMaske()
+                   With myfrmKB_Maske
+                       ' Sum, comment and page-break rows of the plan take no bookings; Sparkasse is
+                       ' no account of this section's plan.
+                       Check.AreEqual("Anfangskassenstand,Beitrag KTO,Spenden,Miete,Energiekosten,Versicherungen,Porto,Rundschreiben,Telefon",
+                                      String.Join(",", .coxPosition.Items.Cast(Of String)()), "positions")
+                       Check.AreEqual("Anfangskassenstand", .coxPosition.Text, "position of the last booking")
+                       Check.AreEqual("Girokonto", String.Join(",", .coxKonto.Items.Cast(Of String)()), "accounts")
+                       Check.AreEqual("Girokonto", .coxKonto.Text, "account of the last booking")
+                   End With
+               End Sub)
+    End Sub
+
+    Public Sub TestImportShowsFieldCheckAndImportsMatchingFields()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   ' The source: a copy of the file with a table of other layout.
+                   Dim source = Path.Combine(TempDir(), "Alt.accdb")
+                   File.Copy(db, source)
+                   Dim conn As New ADODB.Connection
+                   conn.Open(DBGetConnectionString(source))
+                   conn.Execute("CREATE TABLE Altdaten (Nachname VARCHAR(40), Ort INTEGER, Hobby VARCHAR(10))")
+                   conn.Execute("INSERT INTO Altdaten VALUES ('Langnamigeborene-Meier', 5, 'Schach')")
+                   conn.Close()
+
+                   CallMain("ImportDBase")
+                   Dim f = Application.OpenForms.OfType(Of frmDatei_DatenImport)().Single()
+                   Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                   GetType(frmDatei_DatenImport).GetField("ImportFile", flags).SetValue(f, source)
+                   GetType(frmDatei_DatenImport).GetMethod("listAuswahlFill", flags).Invoke(f, Nothing)
+                   Check.AreEqual(4, f.dgridFields.Rows.Count, "Mitglieder is chosen first")
+                   f.listAuswahl.SelectedItem = "Altdaten"
+                   GetType(frmDatei_DatenImport).GetMethod("listAuswahlClick", flags).Invoke(f, Nothing)
+                   Dim rows = Enumerable.Range(0, f.dgridFields.Rows.Count).Select(Function(r) String.Join("|", Enumerable.Range(0, 4).Select(Function(c) Cell(f.dgridFields, c, r)))).ToList()
+                   Check.AreEqual("Nachname|i.O.|i.O.|wird gekürzt;Ort|i.O.|falsch|i.O.;Hobby|fehlt!||", String.Join(";", rows), "field check")
+
+                   Dim shown = Answering(Sub() f.btnOK.Button1.PerformClick())
+                   Check.IsTrue(shown.Contains("Datenimport|FERTIG!"), String.Join(vbLf, shown))
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Mitglieder ORDER BY MNr")
+                   Check.AreEqual(2, rs.RecordCount, "one member imported")
+                   rs.MoveLast()
+                   Check.AreEqual("Langnamigeboren", CStr(rs.Fields("Nachname").Value), "name cut to the field")
+                   Check.IsTrue(IsDBNull(rs.Fields("Ort").Value), "a field of other type is left out")
+                   Check.AreEqual(Today, CDate(rs.Fields("Eintritt").Value), "entry date defaults to today")
+                   rs.Close()
+               End Sub)
+    End Sub
+
+    Public Sub TestNeuerSpalteninhaltFollowsTheFieldType()
+        InMain(Sub()
+                   NewFileDatabase()
+                   myfrmMain_Start.DBTabelle("Mitglieder")
+                   myfrmDB_DataGrid.btnColVal.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmMG_ColVal)().Single()
+                   f.radPlus.Checked = True
+                   f.coxFields.SelectedItem = "Ermäßigung"
+                   f.TextBox1.Text = "5"
+                   Check.AreEqual("5,00", f.laNew.Text, "currency is added and shown with cents")
+                   f.coxFields.SelectedItem = KEYFIELDNAMES(5)
+                   f.TextBox1.Text = "Muster"
+                   Check.AreEqual("stadt", f.laNew.Text, "text is replaced, here by the empty text")
+               End Sub)
+    End Sub
+
+    Public Sub TestToolArrangeTogglesTheButtonsBehindIt()
+        InMain(Sub()
+                   Dim items = myfrmMain_Start.Tools.Items.Cast(Of ToolStripItem)().ToList()
+                   Dim behind = items.Skip(items.FindIndex(Function(i) i.Name = "ToolArrange") + 1).ToList()
+                   Dim arrange = items.Single(Function(i) i.Name = "ToolArrange")
+                   ' Mono's PerformClick does not reach the strip's ItemClicked, so the handler is
+                   ' called as a click on the item calls it.
+                   Dim click = Sub() CallMain("Tools_ItemClicked", myfrmMain_Start.Tools, New ToolStripItemClickedEventArgs(arrange))
+                   click()
+                   Check.IsTrue(behind.All(Function(i) Not i.Available), "first click hides them")
+                   click()
+                   Check.IsTrue(behind.All(Function(i) i.Available), "second click shows them")
+               End Sub)
+    End Sub
+
+    Public Sub TestStatisticsGroupByFieldType()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Check.AreEqual("(YEAR(Geburtstag)\10)*10", AddDiffToField("Geburtstag", 10), "date: by years")
+                   Check.AreEqual("([BeitragKTO]\5)*5", AddDiffToField("BeitragKTO", 5), "currency: by steps")
+                   Check.AreEqual("[Ort]", AddDiffToField("Ort", 5), "text: as it is")
+               End Sub)
+    End Sub
+
+    Public Sub TestHiddenStringsStayHidden()
+        ' cls3Des decodes nothing: Decrypt catches its CryptographicException and gives "".
+        Check.AreEqual("", Decrypt("Ip1WvUu3xFylYchk1fnhz0UFMYdIn7MQ"), "Decrypt")
+        Check.AreEqual("", GloAppName, "GloAppName")
     End Sub
 End Class

@@ -9,14 +9,18 @@ Public Class ExcelTests
 
     Public Sub TestStatistikExcelButtonWritesGridToXlsx()
         InMain(Sub()
+                  Try
                    NewFileDatabase()
+                   Console.WriteLine("DBG db")
                    AddMembers({"Müller", "Hans", "53111"}, {"Schmidt", "Karl", "07743"}, {"Meier", "Eva", "53111"})
                    Dim Folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "CyviVan")
                    Dim Before = If(Directory.Exists(Folder), Directory.GetFiles(Folder, "*.xlsx"), {})
                    Dim Frm As New frmStati_Mitgl
                    Frm.Show()
                    Frm.checkCSV.Checked = False
+                   Console.WriteLine("DBG click")
                    Frm.btnExcel1.PerformClick()
+                   Console.WriteLine("DBG clicked")
 
                    Dim Sheet = WaitForSheet(Folder, Before, "Mitgliederstatistik")
                    Dim Grid = Frm.dgridStatistic
@@ -30,6 +34,10 @@ Public Class ExcelTests
                        Next
                    Next
                    Frm.Close()
+                  Catch ex As Exception
+                   Console.WriteLine("DBG " & ex.ToString())
+                   Throw
+                  End Try
                End Sub)
     End Sub
 

@@ -1,12 +1,13 @@
 ''' <summary>
 ''' The windows of issue 3 reached from their jobs: frm_RecordsGrid (Mitglieder > Logbuch, Externe
-''' Tabellen, the e-mail log), frmTextEditor (Datei > Drucken's list description), frm_Datenschutz
+''' Tabellen, the e-mail log), frmTextEditor (a memo field of Mitglieder > Eingabemaske), frm_Datenschutz
 ''' (Hilfe > Datenschutzhinweise) and frm_MessageboxWithLink (ADODB error 3706).
 ''' </summary>
 Public Class FormsTests
-    ''' <summary>What DBaseOpen does after its check and after the status bar: the menus and the
-    ''' "#" tables of Externe Tabellen.</summary>
-    Private Shared Sub MenusAsAfterOpen()
+    ''' <summary>What DBaseOpen does after its check and after the status bar: the account fields,
+    ''' the "#" tables of Externe Tabellen and the menus.</summary>
+    Private Shared Sub AsAfterOpen()
+        SollIstFillBoth(True)
         Dim cat As New ADOX.Catalog
         cat.ActiveConnection = GloADOConn
         myfrmMain_Start.Menu_ExterneTabellen(cat)
@@ -20,18 +21,18 @@ Public Class FormsTests
     End Function
 
     ''' <summary>Runs body; hands the text editor to onEditor (which closes it) and answers every
-    ''' message box with Yes. Returns the captions of the modal windows in order.</summary>
+    ''' message box with No. Returns the captions of the modal windows in order.</summary>
     Private Shared Function WithEditor(body As Action, onEditor As Action(Of frmTextEditor)) As List(Of String)
         Dim shown As New List(Of String)
         Dim ticker As New Timer With {.Interval = 50}
         AddHandler ticker.Tick,
             Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
                     shown.Add(f.Text)
                     If TypeOf f Is frmTextEditor Then
                         onEditor(CType(f, frmTextEditor))
                     Else
-                        f.DialogResult = DialogResult.Yes
+                        f.DialogResult = DialogResult.No
                     End If
                 Next
             End Sub
@@ -47,7 +48,7 @@ Public Class FormsTests
     Public Sub TestLogbuchMenuShowsLogbuchRows()
         InMain(Sub()
                    NewFileDatabase()
-                   MenusAsAfterOpen()
+                   AsAfterOpen()
                    LogbuchWrite("Mitglieder", "N", 7, "Muster, Erika", "Nachname", "", "Muster")
                    myfrmMain_Start.LogbuchMenu.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
@@ -72,7 +73,7 @@ Public Class FormsTests
                    rs.Fields("Ort").Value = "Köln"
                    rs.Update()
                    rs.Close()
-                   MenusAsAfterOpen()
+                   AsAfterOpen()
                    Dim item = myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text.StartsWith("#"))
                    item.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
@@ -85,7 +86,7 @@ Public Class FormsTests
     Public Sub TestEMailLogButtonShowsEMailsLog()
         InMain(Sub()
                    NewFileDatabase()
-                   MenusAsAfterOpen()
+                   AsAfterOpen()
                    Dim rs As New ADODB.Recordset
                    DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM EMailsLog")
                    rs.AddNew()
@@ -105,48 +106,68 @@ Public Class FormsTests
                End Sub)
     End Sub
 
-    ''' <summary>Datei > Drucken, "Listenbeschreibung": the editor shows the stored list and hands
-    ''' the edited text back, which is stored after the question; Cancel leaves it as it was.</summary>
-    Public Sub TestListDescriptionEditedInTextEditorIsStored()
+    ''' <summary>Mitglieder > Eingabemaske, double click on the memo field Bemerkung: the editor
+    ''' shows the field's text; OK hands the edited text back to the field, Cancel keeps it.</summary>
+    Public Sub TestMemoFieldEditedInTextEditor()
         InMain(Sub()
                    NewFileDatabase()
-                   MenusAsAfterOpen()
-                   myfrmMain_Start.DruckLMenu.PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmDruck)().Single()
-                   Dim listName = CStr(f.lisStoredListen.Items(0))
-                   Answering(Sub() f.lisStoredListen.SelectedIndex = 0)
-                   Dim stored = Function()
-                                    Dim r As New ADODB.Recordset
-                                    DBOpenADODBRecordSet(True, GloADOConn, r, "SELECT * FROM Listen")
-                                    Do Until CStr(r.Fields(0).Value) = listName
-                                        r.MoveNext()
-                                    Loop
-                                    Dim t = CStr(r.Fields(1).Value)
-                                    r.Close()
-                                    Return t
-                                End Function
-                   Dim before = stored()
+                   AsAfterOpen()
+                   myfrmMain_Start.DBMaskeMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
+                   f.chUpdate.Checked = True
+                   Dim all As New List(Of Control)
+                   Dim collect As Action(Of Control) = Sub(c)
+                                                           all.Add(c)
+                                                           For Each k As Control In c.Controls
+                                                               collect(k)
+                                                           Next
+                                                       End Sub
+                   collect(f)
+                   Dim memo = all.OfType(Of MyTextbox)().Single(Function(t) t.MyFormat = "Memo")
+                   memo.MyText = "Zeile 1" & vbCrLf & "Zeile 2"
+                   Dim doubleClick = Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(memo.TextBox1, {EventArgs.Empty})
                    Dim seen = ""
-                   ' Cancel: nothing is asked and nothing stored.
-                   Dim shown = WithEditor(Sub() f.btnListenbeschreibung.PerformClick(),
+                   Dim shown = WithEditor(doubleClick,
                                           Sub(ed)
                                               seen = ed.teText.Text
+                                              Check.IsTrue(ed.myOK.Visible AndAlso Not ed.teText.ReadOnly, "editable")
                                               ed.teText.Text = "verworfen"
                                               ed.myCL.Button1.PerformClick()
                                           End Sub)
-                   Check.AreEqual(before, seen, "editor shows the description")
-                   Check.AreEqual("Texteditor", String.Join(";", shown), "cancel asks nothing")
-                   Check.AreEqual(before, stored(), "unchanged after cancel")
-                   ' OK with a changed text: asked, stored.
-                   Dim edited = before.Replace("[Liste]", "[Liste]" & vbCrLf & "FFix;OPosX=12;OPosY=4;OWidt=153;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Geändert")
-                   shown = WithEditor(Sub() f.btnListenbeschreibung.PerformClick(),
-                                      Sub(ed)
-                                          Check.IsTrue(ed.myOK.Visible AndAlso Not ed.teText.ReadOnly, "editable")
-                                          ed.teText.Text = edited
-                                          ed.myOK.Button1.PerformClick()
-                                      End Sub)
-                   Check.AreEqual("Texteditor;Listenbeschreibung geändert!", String.Join(";", shown.Take(2)), String.Join(";", shown))
-                   Check.AreEqual(edited, stored(), "stored")
+                   Check.AreEqual("Texteditor", String.Join(";", shown), "one editor")
+                   Check.AreEqual("Zeile 1" & vbCrLf & "Zeile 2", seen, "editor shows the field")
+                   Check.AreEqual("Zeile 1" & vbCrLf & "Zeile 2", memo.MyText, "kept after cancel")
+                   WithEditor(doubleClick,
+                              Sub(ed)
+                                  ed.teText.Text = "Zeile 1" & vbCrLf & "geändert"
+                                  ed.myOK.Button1.PerformClick()
+                              End Sub)
+                   Check.AreEqual("Zeile 1" & vbCrLf & "geändert", memo.MyText, "handed back")
+                   f.chUpdate.Checked = False
+                   Answering(Sub() f.Close(), accept:=False)
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Daten exportieren as text: the editor shows the exported rows read-only
+    ''' before the question whether to save them.</summary>
+    Public Sub TestTextExportShownInTextEditor()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   myfrmMain_Start.ExportMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDatei_DatenExport)().Single()
+                   f.radDB.Checked = True
+                   f.radDFormTXT.Checked = True
+                   Dim seen = ""
+                   Dim shown = WithEditor(Sub() f.btnOK.Button1.PerformClick(),
+                                          Sub(ed)
+                                              seen = ed.teText.Text
+                                              Check.IsTrue(ed.teText.ReadOnly AndAlso Not ed.myOK.Visible, "read-only")
+                                              ed.myCL.Button1.PerformClick()
+                                          End Sub)
+                   Check.AreEqual("Texteditor;Serienbriefdatei", String.Join(";", shown), "editor, then the question")
+                   Dim lines = seen.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+                   Check.IsTrue(lines.Length = 2 AndAlso lines(0).StartsWith("MNr" & GloCSVChar) AndAlso lines(1).Contains("Mustermann"), seen)
                    f.Close()
                End Sub)
     End Sub

@@ -43,8 +43,9 @@ Public Class MailTests
         Return mails
     End Function
 
-    ''' <summary>Stammdaten > E-Mail-Vorlagen > Parameter: the filled form with its test button.</summary>
+    ''' <summary>Stammdaten > E-Mail-Vorlagen > Parameter on an open database: the filled form.</summary>
     Private Function ParaForm(port As Integer) As frmST_EMailPara
+        NewFileDatabase()
         Dim f As New frmST_EMailPara
         f.Show()
         f.texAdressFrom.Text = "verein@example.org"

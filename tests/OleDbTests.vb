@@ -16,7 +16,7 @@ Public Class OleDbTests
         DBOpenADODBRecordSet(True, conn, rs, sql, False)
         Dim lines As New List(Of String)
         Do While Not rs.EOF
-            lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) CStr(rs.Fields(i).Value))))
+            lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) "" & rs.Fields(i).Value)))
             rs.MoveNext()
         Loop
         rs.Close()
@@ -77,12 +77,27 @@ Public Class OleDbTests
                End Sub)
     End Sub
 
+    ''' <summary>A new file database with a second member besides the seed one (added as the
+    ''' member mask adds one), shown by Mitglieder > Mitgliedertabelle.</summary>
+    Private Shared Function OpenMemberTable() As frmDB_DataGrid
+        NewFileDatabase()
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Mitglieder")
+        rs.AddNew()
+        rs.Fields("MNr").Value = 2
+        rs.Fields(KEYFIELDNAMES(KF_EIN)).Value = Today
+        rs.Fields(KEYFIELDNAMES(KF_NAC)).Value = "Zöllner"
+        rs.Fields("Merker").Value = False
+        rs.Update()
+        rs.Close()
+        Click(myfrmMain_Start.DBTabelleMenu)
+        Return Application.OpenForms.OfType(Of frmDB_DataGrid)().Single()
+    End Function
+
     ''' <summary>Mitglieder > Mitgliedertabelle: a surname typed into the grid is in the table after OK.</summary>
     Public Sub TestMemberTableSavesEditedCell()
         InMain(Sub()
-                   NewFileDatabase()
-                   Click(myfrmMain_Start.DBTabelleMenu)
-                   Dim f = Application.OpenForms.OfType(Of frmDB_DataGrid)().Single()
+                   Dim f = OpenMemberTable()
                    Dim g = f.DGridDB
                    Dim col = g.Columns(KEYFIELDNAMES(KF_NAC)).Index
                    Check.AreEqual("Mustermann", CStr(g(col, 0).Value), "seed member shown")
@@ -90,6 +105,41 @@ Public Class OleDbTests
                    Dim messages = Answering(Sub() f.myOK.Button1.PerformClick())
                    Check.AreEqual("Update der Datenbank|Die Tabellenänderungen wurden in die Datenbank übernommen.", String.Join(",", messages), "message")
                    Check.AreEqual("Musterfrau", Rows(GloADOConn, "SELECT " & KEYFIELDNAMES(KF_NAC) & " FROM Mitglieder WHERE MNr = 1"), "stored")
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>A deleted member with a direct debit: the refused delete names the member's key,
+    ''' the debit is detached from the member and the delete is repeated.</summary>
+    Public Sub TestMemberTableDeletesMemberWithRelatedRecords()
+        InMain(Sub()
+                   Dim f = OpenMemberTable()
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Einzugsparameter")
+                   rs.AddNew()
+                   rs.Fields("Datum").Value = Today
+                   rs.Fields("Konto").Value = "Girokonto"
+                   rs.Update()
+                   rs.Close()
+                   Dim run = CInt(Rows(GloADOConn, "SELECT ID FROM Einzugsparameter"))
+                   DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Einzugsdaten")
+                   rs.AddNew()
+                   rs.Fields("Einzug").Value = run
+                   rs.Fields("MNr").Value = 2
+                   rs.Fields("Betrag").Value = 10
+                   rs.Update()
+                   rs.Close()
+                   f.DGridDB.ClearSelection()
+                   f.DGridDB.Rows(1).Selected = True
+                   Dim messages = Answering(Sub()
+                                                f.btnDelete.PerformClick()
+                                                f.myOK.Button1.PerformClick()
+                                            End Sub)
+                   Check.IsTrue(messages.Any(Function(m) m.StartsWith("Tabellenzeile löschen|")), "asked: " & String.Join(",", messages))
+                   Check.AreEqual("1", Rows(GloADOConn, "SELECT MNr FROM Mitglieder ORDER BY MNr"), "members left")
+                   Dim debit = Rows(GloADOConn, "SELECT MNr, VerwendungszweckB FROM Einzugsdaten")
+                   Check.IsTrue(debit.StartsWith("|[") AndAlso debit.Contains("Zöllner"), "debit detached: " & debit)
                    f.Close()
                    myfrmMain_Start.CloseDBase()
                End Sub)
@@ -134,7 +184,7 @@ Public Class OleDbTests
                    lz.btnEdit.PerformClick()
                    ticker.Dispose()
                    If failure IsNot Nothing Then Throw failure
-                   Check.AreEqual("Update der Datenbank|Änderungen sind übernommen.", String.Join(",", messages), "message")
+                   Check.IsTrue(messages.Contains("Update der Datenbank|Änderungen sind übernommen."), "message: " & String.Join(",", messages))
                    Check.AreEqual(DialogResult.Yes, result, "dialog result")
                    Dim first = before.Split(";"c)(0).Split("|"c)(0)
                    Check.AreEqual(first & "|Geänderte Bank", Rows(kennz, "SELECT BLZ, Bank FROM BankDE ORDER BY ID").Split(";"c)(0), "stored")

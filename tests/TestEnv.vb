@@ -56,7 +56,7 @@ Public Module TestEnv
         Dim ticker As New Timer With {.Interval = 50}
         AddHandler ticker.Tick,
             Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
                     Dim textField = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                     If textField IsNot Nothing Then
                         shown.Add(f.Text & "|" & CStr(textField.GetValue(f)))

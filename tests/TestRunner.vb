@@ -9,12 +9,22 @@ Imports System.Threading
 Public Module TestRunner
     Private Passed As Integer
     Private Failed As Integer
+    Private Current As String
+    Private Started As Date
+    Private Const LimitSeconds As Integer = 180
 
     Public Function Main(args As String()) As Integer
         Dim worker As New Thread(Sub() RunAll(args))
         worker.SetApartmentState(ApartmentState.STA)
         worker.Start()
-        worker.Join()
+        ' A test that hangs (a dialog left open) ends the run as failed instead of blocking it.
+        While Not worker.Join(1000)
+            If Current IsNot Nothing AndAlso (Date.Now - Started).TotalSeconds > LimitSeconds Then
+                Console.WriteLine($"FAIL  {Current}: no end after {LimitSeconds} s")
+                Console.WriteLine($"{Passed} passed, {Failed + 1} failed")
+                Environment.Exit(1)
+            End If
+        End While
         Console.WriteLine($"{Passed} passed, {Failed} failed")
         Return If(Failed = 0 AndAlso Passed > 0, 0, 1)
     End Function
@@ -25,6 +35,8 @@ Public Module TestRunner
                     Where(Function(x) x.Name.StartsWith("Test") AndAlso x.GetParameters().Length = 0).OrderBy(Function(x) x.MetadataToken)
                 Dim name = t.Name & "." & m.Name
                 If args.Length > 0 AndAlso Not args.Any(Function(a) name.Contains(a)) Then Continue For
+                Current = name
+                Started = Date.Now
                 Try
                     m.Invoke(If(m.IsStatic, Nothing, Activator.CreateInstance(t)), Nothing)
                     Passed += 1
