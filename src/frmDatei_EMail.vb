@@ -233,6 +233,8 @@ Public Class frmDatei_EMail
 
     Private Sub scrollRecordSet_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles scrollRecordSet.ValueChanged
 
+        ' Mono raises ValueChanged already when the designer sets Minimum, before any recordset is open.
+        If adoRSetMitgl Is Nothing Then Exit Sub
         ShowOneMail()
 
     End Sub

@@ -93,6 +93,7 @@ Public Class CoreTests
     Public Sub TestMusterButtonAddsSampleQueriesToAFileDatabase()
         InMain(Sub()
                    NewFileDatabase()
+                   SollIstFillBoth(True)
                    Dim listed As New List(Of String)
                    Dim shown = WhileShown(Of frmMG_Query)(
                        Sub() MGQueryStart("Mitglieder"),
@@ -111,7 +112,8 @@ Public Class CoreTests
     Public Sub TestKassenbuchMaskeOffersThePlanPositionsAndAccounts()
         InMain(Sub()
                    NewFileDatabase()
-                   myfrmMain_Start.KBMaske()
+                   Dim shown = Answering(Sub() myfrmMain_Start.KBMaske())
+                   Check.AreEqual(0, shown.Count, String.Join(vbLf, shown))
                    With myfrmKB_Maske
                        ' Sum, comment and page-break rows of the plan take no bookings; Sparkasse is
                        ' no account of this section's plan.
@@ -121,6 +123,18 @@ Public Class CoreTests
                        Check.AreEqual("Girokonto", String.Join(",", .coxKonto.Items.Cast(Of String)()), "accounts")
                        Check.AreEqual("Girokonto", .coxKonto.Text, "account of the last booking")
                    End With
+               End Sub)
+    End Sub
+
+    Public Sub TestKassenbuchStatistikOffersAllPositionsByName()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Answering(Sub() myfrmMain_Start.Statistik4())
+                   Dim f = Application.OpenForms.OfType(Of frmKB_Statistik)().Single()
+                   ' Every position of the table, not only this section's plan, sorted by name.
+                   Check.AreEqual("Anfangskassenstand,Beitrag KTO,Energiekosten,Miete,Porto,Rundschreiben,Spenden,Telefon,Versicherungen",
+                                  String.Join(",", f.coxKBuch.Items.Cast(Of String)()), "positions")
+                   Check.AreEqual("Anfangskassenstand", f.coxKBuch.Text, "without a saved choice the first")
                End Sub)
     End Sub
 
@@ -141,7 +155,7 @@ Public Class CoreTests
                    Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
                    GetType(frmDatei_DatenImport).GetField("ImportFile", flags).SetValue(f, source)
                    GetType(frmDatei_DatenImport).GetMethod("listAuswahlFill", flags).Invoke(f, Nothing)
-                   Check.AreEqual(4, f.dgridFields.Rows.Count, "Mitglieder is chosen first")
+                   Check.AreEqual("MNr|i.O.|i.O.|i.O.", String.Join("|", Enumerable.Range(0, 4).Select(Function(c) Cell(f.dgridFields, c, 0))), "Mitglieder is chosen first")
                    f.listAuswahl.SelectedItem = "Altdaten"
                    GetType(frmDatei_DatenImport).GetMethod("listAuswahlClick", flags).Invoke(f, Nothing)
                    Dim rows = Enumerable.Range(0, f.dgridFields.Rows.Count).Select(Function(r) String.Join("|", Enumerable.Range(0, 4).Select(Function(c) Cell(f.dgridFields, c, r)))).ToList()

@@ -107,6 +107,7 @@ Public Class MailTests
                                  rs.Fields("Inhalt").Value = "Die Versammlung ist am Freitag."
                                  rs.Update()
                                  rs.Close()
+                                 GloADOConn.Execute("DELETE FROM Mitglieder")      ' the new file's sample member
                                  DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Mitglieder", False)
                                  For Each m In {"1|Albers|Anna|anna@example.org", "2|Brandt|Bernd|", "3|Claus|Carla|carla@example.org"}
                                      Dim v = Split(m, "|")
