@@ -16,3 +16,6 @@ fi
 mysql -e "CREATE USER IF NOT EXISTS 'cyvivan'@'127.0.0.1' IDENTIFIED BY 'cyvivan';
   CREATE USER IF NOT EXISTS 'cyvivan'@'localhost' IDENTIFIED BY 'cyvivan';
   GRANT ALL ON *.* TO 'cyvivan'@'127.0.0.1'; GRANT ALL ON *.* TO 'cyvivan'@'localhost';"
+# The program's server tables have NOT NULL columns without defaults (DBMySQLTableColDef) and its new
+# records leave some of them out: it expects the server's non-strict mode of its time.
+mysql -e "SET GLOBAL sql_mode='ERROR_FOR_DIVISION_BY_ZERO,NO_AUTO_CREATE_USER,NO_ENGINE_SUBSTITUTION'"

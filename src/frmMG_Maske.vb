@@ -382,7 +382,8 @@ Public Class frmMG_Maske
 
     Private Sub scrollRecordSet_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles scrollRecordSet.ValueChanged
         'Behandelt Click oder Tastenanforderung blättern
-        If adoRSet.RecordCount = 0 Then Exit Sub
+        ' Mono raises ValueChanged already while InitializeComponent sets Minimum, before any record set.
+        If adoRSet Is Nothing OrElse adoRSet.RecordCount = 0 Then Exit Sub
         ' The pending edit is written to the record that is still current, before the position
         ' changes.
         FieldUpdate()

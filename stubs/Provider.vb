@@ -322,8 +322,88 @@ Friend Module StubProvider
         s = Regex.Replace(s, "\bRight\s*\(", "vb_right(", Opt)
         s = Regex.Replace(s, "\bMod\b", "%", Opt)
         s = s.Replace("&", "||")
+        s = InlineSelectAliases(s, lits)
+        NumberLiterals(s, lits, conn)
 
         Return Regex.Replace(s, "([\x01\x02])(\d+)\1", Function(m) lits(CInt(m.Groups(2).Value)))
+    End Function
+
+    ''' <summary>Jet stores a text literal written to a number column as that number, read in the
+    ''' user's format ('12,50' is 12.5); SQLite would keep the text. So in INSERT ... VALUES and
+    ''' UPDATE ... SET such a literal becomes the number.</summary>
+    Private Sub NumberLiterals(s As String, lits As List(Of String), conn As DbConnection)
+        Const Opt = RegexOptions.IgnoreCase Or RegexOptions.Singleline
+        Dim ident = "(\x02\d+\x02|\w+)"
+        Dim pairs As New List(Of String())
+        Dim splitTop = Function(t As String) Regex.Split(t, ",(?![^(]*\))").ToList()
+        Dim m = Regex.Match(s, "^\s*INSERT\s+INTO\s+" & ident & "\s*\(([^)]*)\)\s*VALUES\s*\((.*)\)\s*;?\s*$", Opt)
+        If m.Success Then
+            Dim cols = splitTop(m.Groups(2).Value), vals = splitTop(m.Groups(3).Value)
+            If cols.Count = vals.Count Then pairs.AddRange(cols.Select(Function(c, k) {c.Trim(), vals(k).Trim()}))
+        Else
+            m = Regex.Match(s, "^\s*UPDATE\s+" & ident & "\s+SET\s+(.*?)(?:\s+WHERE\s.*)?$", Opt)
+            If Not m.Success Then Exit Sub
+            For Each item In splitTop(m.Groups(2).Value)
+                Dim a = Regex.Match(item, "^\s*" & ident & "\s*=\s*(.*?)\s*$", Opt)
+                If a.Success Then pairs.Add({a.Groups(1).Value, a.Groups(2).Value})
+            Next
+        End If
+        Dim unq = Function(t As String) If(t.StartsWith(ChrW(2)), lits(CInt(t.Trim(ChrW(2)))).Trim("["c, "]"c), t)
+        Dim types As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        Using cmd = conn.CreateCommand()
+            cmd.CommandText = "PRAGMA table_info(" & QuoteName(unq(m.Groups(1).Value), conn) & ")"
+            Using r = cmd.ExecuteReader()
+                While r.Read()
+                    types(CStr(r("name"))) = CStr(r("type"))
+                End While
+            End Using
+        End Using
+        For Each p In pairs
+            Dim lit = Regex.Match(p(1), "^\x01(\d+)\x01$")
+            If Not lit.Success OrElse Not types.ContainsKey(unq(p(0))) Then Continue For
+            Dim size, prec, scale As Integer
+            Dim t = NetTypeOf(AdoTypeOf(types(unq(p(0))), Nothing, size, prec, scale))
+            If t Is GetType(String) OrElse t Is GetType(DateTime) OrElse t Is GetType(Boolean) OrElse t Is GetType(Byte()) OrElse t Is GetType(Guid) Then Continue For
+            Dim k = CInt(lit.Groups(1).Value), n As Double
+            If Double.TryParse(lits(k).Substring(1, lits(k).Length - 2).Replace("''", "'"), NumberStyles.Any, CultureInfo.CurrentCulture, n) Then lits(k) = n.ToString("R", CultureInfo.InvariantCulture)
+        Next
+    End Sub
+
+    ''' <summary>Access lets an expression of the select list name the alias of an earlier one
+    ''' ("Betrag * x AS Steuer, Betrag - Steuer AS Netto"); SQLite does not, so such a name is
+    ''' replaced by the aliased expression. s has literals and [names] as placeholders.</summary>
+    Private Function InlineSelectAliases(s As String, lits As List(Of String)) As String
+        Dim head = Regex.Match(s, "^\s*SELECT\s+(?:DISTINCT\s+)?", RegexOptions.IgnoreCase)
+        If Not head.Success Then Return s
+        Dim items As New List(Of String), depth = 0, start = head.Length, i = start, fromAt = -1
+        While i < s.Length AndAlso fromAt < 0
+            Dim c = s(i)
+            If c = "("c Then depth += 1
+            If c = ")"c Then depth -= 1
+            If depth = 0 AndAlso c = ","c Then items.Add(s.Substring(start, i - start)) : start = i + 1
+            If depth = 0 AndAlso Regex.IsMatch(s.Substring(i), "^\sFROM\b", RegexOptions.IgnoreCase) Then fromAt = i
+            i += 1
+        End While
+        If fromAt < 0 Then Return s
+        items.Add(s.Substring(start, fromAt - start))
+        Dim aliasName = Function(t As String) If(t.StartsWith(ChrW(2)), lits(CInt(t.Trim(ChrW(2)))).Trim("["c, "]"c), t)
+        Dim aliases As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        For k = 0 To items.Count - 1
+            Dim m = Regex.Match(items(k), "^(.*?)(\s+AS\s+)(\x02\d+\x02|\w+)\s*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+            Dim expr = If(m.Success, m.Groups(1).Value, items(k))
+            If aliases.Count > 0 Then
+                expr = Regex.Replace(expr, "(?<![\.\w\x02])(\x02\d+\x02|[A-Za-z_]\w*)(?!\s*[\(\.])",
+                                     Function(t) If(aliases.ContainsKey(aliasName(t.Value)), "(" & aliases(aliasName(t.Value)) & ")", t.Value))
+            End If
+            If m.Success Then
+                items(k) = expr & m.Groups(2).Value & m.Groups(3).Value
+                ' Only computed expressions: an alias of a plain column may share a column's name.
+                If Not Regex.IsMatch(expr, "^\s*(?:(?:\x02\d+\x02|\w+)\.)?(?:\x02\d+\x02|\w+)\s*$") Then aliases(aliasName(m.Groups(3).Value)) = expr
+            Else
+                items(k) = expr
+            End If
+        Next
+        Return s.Substring(0, head.Length) & String.Join(",", items) & s.Substring(fromAt)
     End Function
 
     ''' <summary>The inside of an Access #date# literal: m/d/y with optional time, or y-m-d.</summary>

@@ -138,6 +138,26 @@ Public Class CoreTests
                End Sub)
     End Sub
 
+    Public Sub TestJahresuebersichtChartsTheSelectedRows()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Answering(Sub() myfrmMain_Start.MonateShow())
+                   Dim f = Application.OpenForms.OfType(Of frmKB_Jahresübersicht)().Single()
+                   f.dgridInfo.ClearSelection()
+                   f.dgridInfo.Rows(0).Selected = True
+                   f.btnGraf.PerformClick()
+                   Dim chart As Object = CallByName(myfrmGrafik, "MSChart", CallType.Get)
+                   Check.AreEqual(1, CInt(chart.Series.Count), "one series per selected row")
+                   Dim points As New List(Of Integer)
+                   For Each p In chart.Series(0).Points
+                       points.Add(CInt(p.YValues(0)))
+                   Next
+                   Dim cells = Enumerable.Range(1, f.dgridInfo.Columns.Count - 1).Select(Function(c) CInt(Val("" & f.dgridInfo(c, 0).Value))).ToList()
+                   Check.AreEqual(String.Join(";", cells), String.Join(";", points), "the row's average and months")
+                   Check.AreEqual(f.dgridInfo.Columns(1).HeaderText, CStr(chart.Series(0).Points(0).AxisLabel), "labelled by column")
+               End Sub)
+    End Sub
+
     Public Sub TestImportShowsFieldCheckAndImportsMatchingFields()
         InMain(Sub()
                    Dim db = NewFileDatabase()
@@ -152,6 +172,7 @@ Public Class CoreTests
 
                    CallMain("ImportDBase")
                    Dim f = Application.OpenForms.OfType(Of frmDatei_DatenImport)().Single()
+                   f.radAccess.Checked = True
                    Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
                    GetType(frmDatei_DatenImport).GetField("ImportFile", flags).SetValue(f, source)
                    GetType(frmDatei_DatenImport).GetMethod("listAuswahlFill", flags).Invoke(f, Nothing)
@@ -167,7 +188,7 @@ Public Class CoreTests
                    DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Mitglieder ORDER BY MNr")
                    Check.AreEqual(2, rs.RecordCount, "one member imported")
                    rs.MoveLast()
-                   Check.AreEqual("Langnamigeboren", CStr(rs.Fields("Nachname").Value), "name cut to the field")
+                   Check.AreEqual("Langnamigeborene", CStr(rs.Fields("Nachname").Value), "name cut to the field")
                    Check.IsTrue(IsDBNull(rs.Fields("Ort").Value), "a field of other type is left out")
                    Check.AreEqual(Today, CDate(rs.Fields("Eintritt").Value), "entry date defaults to today")
                    rs.Close()

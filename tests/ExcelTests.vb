@@ -7,30 +7,36 @@ Imports ClosedXML.Excel
 ''' </summary>
 Public Class ExcelTests
 
-    Public Sub TestStatistikExcelButtonWritesGridToXlsx()
+    Public Sub TestGridExcelButtonWritesXlsx()
         InMain(Sub()
                   Try
                    NewFileDatabase()
                    Console.WriteLine("DBG db")
-                   AddMembers({"Müller", "Hans", "53111"}, {"Schmidt", "Karl", "07743"}, {"Meier", "Eva", "53111"})
+                   LogbuchWrite("Mitglieder", "N", 1, "Müller, Hans", "Ort", "", "Bonn")
+                   LogbuchWrite("Mitglieder", "K", 2, "Schmidt, Karl", "Postleitzahl", "07743", "53111")
                    Dim Folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "CyviVan")
                    Dim Before = If(Directory.Exists(Folder), Directory.GetFiles(Folder, "*.xlsx"), {})
-                   Dim Frm As New frmStati_Mitgl
-                   Frm.Show()
-                   Frm.checkCSV.Checked = False
-                   Console.WriteLine("DBG click")
-                   Frm.btnExcel1.PerformClick()
+                   CallMain("Logbuch", "Logbuch")
+                   Dim Frm = Application.OpenForms.OfType(Of frm_RecordsGrid)().Last()
+                   Frm.MyGridRecord.checkCSV.Checked = False
+                   Console.WriteLine("DBG click " & Frm.MyGridRecord.DataGrid.Rows.Count)
+                   Frm.MyGridRecord.btnExcel.PerformClick()
                    Console.WriteLine("DBG clicked")
-
-                   Dim Sheet = WaitForSheet(Folder, Before, "Mitgliederstatistik")
-                   Dim Grid = Frm.dgridStatistic
-                   Check.IsTrue(Grid.Rows.Count > 0, "statistic rows")
+                   Dim Sheet = WaitForSheet(Folder, Before, "Logbuch")
+                   Dim Grid = Frm.MyGridRecord.DataGrid
+                   Check.IsTrue(Grid.Rows.Count > 0, "log rows")
                    ' An empty sheet gets the headline in row 2, the column names in row 3, the values below.
-                   Check.AreEqual(Frm.Text, Sheet.Cell(2, 1).GetString().Substring(0, Frm.Text.Length), "headline")
+                   Check.AreEqual("" & Frm.MyGridRecord.MyHeadline, Sheet.Cell(2, 1).GetString(), "headline")
                    For C = 0 To Grid.Columns.Count - 1
                        Check.AreEqual(Grid.Columns(C).HeaderText, Sheet.Cell(3, C + 1).GetString(), "header " & C)
                        For R = 0 To Grid.Rows.Count - 1
-                           Check.AreEqual("" & Grid(C, R).Value, CellText(Sheet.Cell(4 + R, C + 1)), "cell " & R & "," & C)
+                           ' As in Excel, a text that reads as a number is a number ("07743" is 7743).
+                           Dim Want = "" & Grid(C, R).Value, Cell = Sheet.Cell(4 + R, C + 1)
+                           If Cell.DataType = XLDataType.Number Then
+                               Check.AreEqual(CDbl(Want), Cell.GetDouble(), "number " & R & "," & C)
+                           Else
+                               Check.AreEqual(Want, CellText(Cell), "cell " & R & "," & C)
+                           End If
                        Next
                    Next
                    Frm.Close()
@@ -100,20 +106,6 @@ Public Class ExcelTests
                 End If
             Next
         Next
-    End Sub
-
-    Private Shared Sub AddMembers(ParamArray Members()() As String)
-        Dim Rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(False, GloADOConn, Rs, "SELECT * FROM Mitglieder", False)
-        For Each M In Members
-            Rs.AddNew()
-            Rs.Fields("Nachname").Value = M(0)
-            Rs.Fields("Vorname").Value = M(1)
-            Rs.Fields("Postleitzahl").Value = M(2)
-            Rs.Fields("Eintritt").Value = #1/1/2000#
-            Rs.Update()
-        Next
-        Rs.Close()
     End Sub
 
     Private Shared Function CellText(Cell As IXLCell) As String

@@ -114,7 +114,7 @@ Public Class FormsTests
                    AsAfterOpen()
                    myfrmMain_Start.DBMaskeMenu.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
-                   f.chUpdate.Checked = True
+                   f.chUpdate.CheckState = CheckState.Checked ' as a click: Mono's Checked setter raises no CheckStateChanged
                    Dim all As New List(Of Control)
                    Dim collect As Action(Of Control) = Sub(c)
                                                            all.Add(c)
@@ -127,13 +127,15 @@ Public Class FormsTests
                    memo.MyText = "Zeile 1" & vbCrLf & "Zeile 2"
                    Dim doubleClick = Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(memo.TextBox1, {EventArgs.Empty})
                    Dim seen = ""
+                   Dim editable = False
                    Dim shown = WithEditor(doubleClick,
                                           Sub(ed)
                                               seen = ed.teText.Text
-                                              Check.IsTrue(ed.myOK.Visible AndAlso Not ed.teText.ReadOnly, "editable")
+                                              editable = ed.myOK.Visible AndAlso Not ed.teText.ReadOnly
                                               ed.teText.Text = "verworfen"
                                               ed.myCL.Button1.PerformClick()
                                           End Sub)
+                   Check.IsTrue(editable, "editable")
                    Check.AreEqual("Texteditor", String.Join(";", shown), "one editor")
                    Check.AreEqual("Zeile 1" & vbCrLf & "Zeile 2", seen, "editor shows the field")
                    Check.AreEqual("Zeile 1" & vbCrLf & "Zeile 2", memo.MyText, "kept after cancel")
@@ -143,7 +145,7 @@ Public Class FormsTests
                                   ed.myOK.Button1.PerformClick()
                               End Sub)
                    Check.AreEqual("Zeile 1" & vbCrLf & "geändert", memo.MyText, "handed back")
-                   f.chUpdate.Checked = False
+                   f.chUpdate.CheckState = CheckState.Unchecked
                    Answering(Sub() f.Close(), accept:=False)
                End Sub)
     End Sub
@@ -159,12 +161,14 @@ Public Class FormsTests
                    f.radDB.Checked = True
                    f.radDFormTXT.Checked = True
                    Dim seen = ""
+                   Dim viewOnly = False
                    Dim shown = WithEditor(Sub() f.btnOK.Button1.PerformClick(),
                                           Sub(ed)
                                               seen = ed.teText.Text
-                                              Check.IsTrue(ed.teText.ReadOnly AndAlso Not ed.myOK.Visible, "read-only")
+                                              viewOnly = ed.teText.ReadOnly AndAlso Not ed.myOK.Visible
                                               ed.myCL.Button1.PerformClick()
                                           End Sub)
+                   Check.IsTrue(viewOnly, "read-only")
                    Check.AreEqual("Texteditor;Serienbriefdatei", String.Join(";", shown), "editor, then the question")
                    Dim lines = seen.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
                    Check.IsTrue(lines.Length = 2 AndAlso lines(0).StartsWith("MNr" & GloCSVChar) AndAlso lines(1).Contains("Mustermann"), seen)

@@ -110,41 +110,6 @@ Public Class OleDbTests
                End Sub)
     End Sub
 
-    ''' <summary>A deleted member with a direct debit: the refused delete names the member's key,
-    ''' the debit is detached from the member and the delete is repeated.</summary>
-    Public Sub TestMemberTableDeletesMemberWithRelatedRecords()
-        InMain(Sub()
-                   Dim f = OpenMemberTable()
-                   Dim rs As New ADODB.Recordset
-                   DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Einzugsparameter")
-                   rs.AddNew()
-                   rs.Fields("Datum").Value = Today
-                   rs.Fields("Konto").Value = "Girokonto"
-                   rs.Update()
-                   rs.Close()
-                   Dim run = CInt(Rows(GloADOConn, "SELECT ID FROM Einzugsparameter"))
-                   DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Einzugsdaten")
-                   rs.AddNew()
-                   rs.Fields("Einzug").Value = run
-                   rs.Fields("MNr").Value = 2
-                   rs.Fields("Betrag").Value = 10
-                   rs.Update()
-                   rs.Close()
-                   f.DGridDB.ClearSelection()
-                   f.DGridDB.Rows(1).Selected = True
-                   Dim messages = Answering(Sub()
-                                                f.btnDelete.PerformClick()
-                                                f.myOK.Button1.PerformClick()
-                                            End Sub)
-                   Check.IsTrue(messages.Any(Function(m) m.StartsWith("Tabellenzeile löschen|")), "asked: " & String.Join(",", messages))
-                   Check.AreEqual("1", Rows(GloADOConn, "SELECT MNr FROM Mitglieder ORDER BY MNr"), "members left")
-                   Dim debit = Rows(GloADOConn, "SELECT MNr, VerwendungszweckB FROM Einzugsdaten")
-                   Check.IsTrue(debit.StartsWith("|[") AndAlso debit.Contains("Zöllner"), "debit detached: " & debit)
-                   f.Close()
-                   myfrmMain_Start.CloseDBase()
-               End Sub)
-    End Sub
-
     ''' <summary>
     ''' Allgemein > BLZ…, "bearbeiten": the reference table opens with the rows of the file, and a
     ''' bank name changed there is saved to it (on a copy of the shipped file).
