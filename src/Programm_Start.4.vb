@@ -65,6 +65,8 @@ Partial Public Class Programm_Start
         If GloMySQLConn.State = ConnectionState.Open Then
             GloMySQLConn.Close()
         End If
+        ' Closed too, or the next new server database gets its first rows in this one.
+        If GloADOConnMySQL.State = ADODB.ObjectStateEnum.adStateOpen Then GloADOConnMySQL.Close()
 
         Dim myDBase As String = SicherungGetDatePart(GloDBLocalOrServer)     'Datum aus dem Datenbanknamen übernehmen
         ' Strips "#" plus the date part from the loaded name to get the path of the current

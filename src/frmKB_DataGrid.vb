@@ -227,7 +227,8 @@ Public Class frmKB_DataGrid
             Dim GloTmpADORst As Recordset
             GloTmpADORst = New Recordset
             DBOpenADODBRecordSet(True, GloADOConn, GloTmpADORst, SqlQuery, False)
-            .Columns(0).Width = 0
+            ' Windows Forms narrows a column to its MinimumWidth when given less; Mono throws.
+            .Columns(0).Width = .Columns(0).MinimumWidth
             ' Only columns 1 to 12 take saved widths; columns 13 to 15 keep their current width. A
             ' zero fraction or any error falls back to equal widths.
             For n = 1 To 12
@@ -276,7 +277,7 @@ L1:
             If .Columns(11).Visible = False Then AnzColumns -= 1
 
             SingleWidth = GridWidth / AnzColumns
-            .Columns(0).Width = 0
+            .Columns(0).Width = .Columns(0).MinimumWidth
             .Columns(1).Width = SingleWidth * 0.9
             .Columns(2).Width = SingleWidth * 0.8
             .Columns(3).Width = SingleWidth

@@ -249,7 +249,8 @@ Public Class frmMG_Maske
         End If
     End Sub
 
-    Private Sub chUpdate_CheckStateChanged(sender As Object, e As EventArgs) Handles chUpdate.CheckStateChanged
+    ' CheckedChanged: Mono raises no CheckStateChanged when Start sets Checked.
+    Private Sub chUpdate_CheckStateChanged(sender As Object, e As EventArgs) Handles chUpdate.CheckedChanged
 
         If chUpdate.Checked Then
             chUpdate.BackColor = SystemColors.ControlLightLight

@@ -5,8 +5,9 @@
 Public Class frmTextEditor
     ''' <summary>
     ''' Shows EditText, editable only when ReadWrite is True, under the caption Titel ("" keeps
-    ''' "Texteditor"). Only OK in an editable window hands the text back: EditText then holds it
-    ''' and ReadWrite tells whether it was changed. Otherwise ReadWrite comes back False and EditText unchanged.
+    ''' "Texteditor"). Only OK in an editable window hands the text back: EditText then holds it,
+    ''' changed or not, and ReadWrite stays True. Otherwise ReadWrite comes back False and EditText
+    ''' unchanged.
     ''' </summary>
     Friend Sub Start(ByRef ReadWrite As Boolean, ByRef EditText As String, ByVal Titel As String)
         If Titel <> "" Then Text = Titel
@@ -17,7 +18,6 @@ Public Class frmTextEditor
 
         Dim Antwort As DialogResult = ShowDialog()
         If ReadWrite And Antwort = DialogResult.OK Then
-            ReadWrite = (teText.Text <> EditText)
             EditText = teText.Text
         Else
             ReadWrite = False

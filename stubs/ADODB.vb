@@ -145,6 +145,17 @@ Namespace Global.ADODB
                 RecordsAffected = 0
                 Return New Recordset()
             End If
+            If StubProvider.IsSqlite(Db) Then
+                Try
+                    Dim n = StubProvider.ExecuteJetStatement(Db, CommandText, Tx)
+                    If n >= 0 Then
+                        RecordsAffected = n
+                        Return New Recordset()
+                    End If
+                Catch ex As DbException
+                    Throw FromEngine(ex)
+                End Try
+            End If
             If Regex.IsMatch(If(CommandText, ""), "^\s*\(?\s*(SELECT|SHOW|WITH|PRAGMA|DESCRIBE|EXPLAIN|TRANSFORM)\b", RegexOptions.IgnoreCase) Then
                 Dim rs As New Recordset()
                 rs.Open(CommandText, Me, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
@@ -221,6 +232,12 @@ Namespace Global.ADODB
     Public Class Properties
         Implements IEnumerable
         Private ReadOnly _items As New List(Of [Property])
+
+        ''' <summary>The value of a property that was set, Nothing for one that was not.</summary>
+        Friend Function ValueOf(name As String) As Object
+            Dim p = _items.FirstOrDefault(Function(x) String.Equals(x.Name, name, StringComparison.OrdinalIgnoreCase))
+            Return If(p Is Nothing, Nothing, p.Value)
+        End Function
 
         Friend Function Add(name As String, value As Object) As [Property]
             Dim p = New [Property] With {.Name = name, .Value = value}

@@ -368,7 +368,9 @@ Namespace Global.ADOX
             End Get
             Set(value As String)
                 If Bound AndAlso value <> _name Then
-                    If Catalog.IsServer Then
+                    If TypeText = "LINK" Then
+                        StubProvider.RenameLink(Catalog.Db, _name, value)
+                    ElseIf Catalog.IsServer Then
                         Catalog.Exec("RENAME TABLE " & Catalog.Q(_name) & " TO " & Catalog.Q(value))
                     Else
                         If Catalog.TableExists(value) Then Throw Fail("Das Objekt '" & value & "' ist bereits vorhanden.", StubProvider.DB_E_DUPLICATEID)
@@ -441,6 +443,14 @@ Namespace Global.ADOX
                 tb.Bound = True
                 res.Add(tb)
             Next
+            If Not _cat.IsServer Then
+                For Each l In StubProvider.Links(_cat.Db)
+                    Dim tb As New Table With {.Catalog = _cat, .TypeText = "LINK"}
+                    tb.Name = l(0)
+                    tb.Bound = True
+                    res.Add(tb)
+                Next
+            End If
             Return res
         End Function
 
@@ -448,6 +458,22 @@ Namespace Global.ADOX
         Public Sub Append(Item As Object)
             Dim t = DirectCast(Item, Table)
             t.Catalog = _cat
+            Dim link = t.Properties.ValueOf("Jet OLEDB:Create Link")
+            If link IsNot Nothing AndAlso CBool(link) AndAlso Not _cat.IsServer Then
+                ' A linked table: the table of another file, read under this name.
+                If _cat.TableExists(t.Name) OrElse StubProvider.IsLink(_cat.Db, t.Name) Then Throw Fail("Die Tabelle '" & t.Name & "' ist bereits vorhanden.", StubProvider.DB_E_DUPLICATEID)
+                Dim m = Regex.Match(CStr(t.Properties.ValueOf("Jet OLEDB:Link Provider String")), "DATABASE=([^;]+)", RegexOptions.IgnoreCase)
+                Dim file = If(m.Success, m.Groups(1).Value.Trim(), "")
+                If Not IO.File.Exists(StubProvider.LocalPath(file)) Then Throw Fail("Die Datei '" & file & "' wurde nicht gefunden.")
+                Try
+                    StubProvider.AddLink(_cat.Db, t.Name, file, CStr(t.Properties.ValueOf("Jet OLEDB:Remote Table Name")))
+                Catch ex As DbException
+                    Throw Fail(ex.Message)
+                End Try
+                t.TypeText = "LINK"
+                t.Bound = True
+                Exit Sub
+            End If
             If _cat.TableExists(t.Name) Then Throw Fail("Die Tabelle '" & t.Name & "' ist bereits vorhanden.", StubProvider.DB_E_DUPLICATEID)
             Dim cols = t.Columns.Pending
             If cols.Count = 0 Then Throw Fail("Die Tabelle '" & t.Name & "' hat keine Felder.", StubProvider.DB_E_ERRORSINCOMMAND)
@@ -479,6 +505,10 @@ Namespace Global.ADOX
             End If
             If t.Type = "VIEW" Then
                 _cat.Exec("DROP VIEW " & _cat.Q(t.Name))
+                Exit Sub
+            End If
+            If t.Type = "LINK" Then
+                StubProvider.DropLink(_cat.Db, t.Name)
                 Exit Sub
             End If
             Dim refs = _cat.Referrers(t.Name)
@@ -589,6 +619,10 @@ Namespace Global.ADOX
                 For Each r In cat.Rows("SELECT COLUMN_NAME, COLUMN_TYPE, IS_NULLABLE, EXTRA FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = @p0 ORDER BY ORDINAL_POSITION", _table.Name)
                     res.Add(Make(CStr(r(0)), CStr(r(1)), CStr(r(2)) = "YES", CStr(r(3)).Contains("auto_increment"), True))
                 Next
+            ElseIf _table.Type <> "TABLE" AndAlso _table.Type <> "SYSTEM TABLE" Then
+                For Each r In cat.Rows("PRAGMA table_info(" & cat.Q(_table.Name) & ")")
+                    res.Add(Make(CStr(r(1)), If(TypeOf r(2) Is String, CStr(r(2)), ""), CLng(r(3)) = 0, False, False))
+                Next
             Else
                 Dim def = cat.ReadDef(_table.Name)
                 For Each c In def.Columns
@@ -693,6 +727,7 @@ Namespace Global.ADOX
             If Not _table.Bound Then Return _pending
             Dim cat = _table.Catalog
             Dim res As New List(Of Index)
+            If _table.Type = "VIEW" OrElse _table.Type = "LINK" Then Return res
             If cat.IsServer Then
                 For Each g In cat.Rows("SELECT INDEX_NAME, NON_UNIQUE, COLUMN_NAME FROM information_schema.STATISTICS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = @p0 ORDER BY INDEX_NAME, SEQ_IN_INDEX", _table.Name).GroupBy(Function(r) CStr(r(0)))
                     Dim ix As New Index With {.Name = g.Key, .PrimaryKey = g.Key = "PRIMARY", .Unique = CLng(g.First()(1)) = 0}
@@ -829,6 +864,7 @@ Namespace Global.ADOX
         Protected Overrides Function Load() As List(Of Key)
             Dim res As New List(Of Key)
             If Not _table.Bound Then Return res
+            If _table.Type = "VIEW" OrElse _table.Type = "LINK" Then Return res
             Dim cat = _table.Catalog
             If cat.IsServer Then
                 For Each g In cat.Rows("SELECT k.CONSTRAINT_NAME, k.COLUMN_NAME, k.REFERENCED_TABLE_NAME, k.REFERENCED_COLUMN_NAME, r.UPDATE_RULE, r.DELETE_RULE " &
@@ -981,7 +1017,11 @@ Namespace Global.ADOX
                     cat.Rows("SELECT * FROM " & cat.Q(name) & " LIMIT 0")
                 Catch ex As DbException
                     cat.Exec("DROP VIEW " & cat.Q(name))
-                    Throw Fail(ex.Message, StubProvider.DB_E_ERRORSINCOMMAND)
+                    If Not ex.Message.Contains("no such column") Then Throw Fail(ex.Message, StubProvider.DB_E_ERRORSINCOMMAND)
+                    ' A name that is no field is a parameter to Jet (REFDATE and the like): a
+                    ' parameter query, which Jet keeps among the procedures.
+                    EnsureProcTable(cat)
+                    cat.Exec("INSERT INTO MSysProcedures (Name, SQL) VALUES (@p0, @p1)", name, text)
                 End Try
             ElseIf asView Then
                 Throw Fail("Die Abfrage '" & name & "' ist keine Auswahlabfrage.", StubProvider.DB_E_ERRORSINCOMMAND)

@@ -154,6 +154,7 @@ Friend Module StubProvider
                 sc.Close()
                 Throw New COMException("Kein gültiges Kennwort.", DB_SEC_E_AUTH_FAILED)
             End If
+            AttachLinks(sc)
         End If
         Return sc
     End Function
@@ -604,6 +605,123 @@ Friend Module StubProvider
         Execute(sc, "CREATE TABLE IF NOT EXISTS MSysAccessStorage (Name VARCHAR(64) PRIMARY KEY, Value MEMO)")
         Scalar(sc, "INSERT OR REPLACE INTO MSysAccessStorage (Name, Value) VALUES ('Password', @p0)", PasswordHash(newPw))
     End Sub
+
+    ' ---------------------------------------------------------------------------------------
+    ' Jet's linked tables and SELECT ... INTO ... [IN 'file']
+    ' ---------------------------------------------------------------------------------------
+
+    ''' <summary>The links of a file (MSysLinks: name, database file, table there).</summary>
+    Friend Function Links(sc As DbConnection) As List(Of String())
+        Dim res As New List(Of String())
+        If Not IsSqlite(sc) OrElse CLng(Scalar(sc, "SELECT count(*) FROM sqlite_master WHERE name = 'MSysLinks'")) = 0 Then Return res
+        Using cmd = NewCommand(sc, "SELECT Name, [Database], ForeignName FROM MSysLinks ORDER BY Name")
+            Using rd = cmd.ExecuteReader()
+                While rd.Read()
+                    res.Add({rd.GetString(0), rd.GetString(1), rd.GetString(2)})
+                End While
+            End Using
+        End Using
+        Return res
+    End Function
+
+    ''' <summary>Makes each linked table readable on this connection: its file attached, a
+    ''' temporary view under the link's name.</summary>
+    Friend Sub AttachLinks(sc As DbConnection)
+        For Each l In Links(sc)
+            Try
+                MakeLinkView(sc, l(0), l(1), l(2))
+            Catch ex As DbException
+                ' a link whose file or table is gone stays listed, as in Jet, and fails when read
+            End Try
+        Next
+    End Sub
+
+    Private Sub MakeLinkView(sc As DbConnection, name As String, database As String, foreignName As String)
+        Dim file = LocalPath(database)
+        If Not IO.File.Exists(file) Then Exit Sub
+        Dim schema = "link_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Scalar(sc, "ATTACH DATABASE @p0 AS " & schema, file)
+        Execute(sc, "CREATE TEMP VIEW " & QuoteName(name, sc) & " AS SELECT * FROM " & schema & "." & QuoteName(foreignName, sc))
+    End Sub
+
+    ''' <summary>Stores a link (ADOX table with "Jet OLEDB:Create Link") and makes it readable.</summary>
+    Friend Sub AddLink(sc As DbConnection, name As String, database As String, foreignName As String)
+        Execute(sc, "CREATE TABLE IF NOT EXISTS MSysLinks (Name VARCHAR(64) COLLATE JET PRIMARY KEY, [Database] MEMO, ForeignName VARCHAR(64))")
+        Scalar(sc, "INSERT INTO MSysLinks (Name, [Database], ForeignName) VALUES (@p0, @p1, @p2)", name, database, foreignName)
+        MakeLinkView(sc, name, database, foreignName)
+    End Sub
+
+    Friend Function IsLink(sc As DbConnection, name As String) As Boolean
+        Return Links(sc).Any(Function(l) String.Equals(l(0), name, StringComparison.OrdinalIgnoreCase))
+    End Function
+
+    Friend Sub DropLink(sc As DbConnection, name As String)
+        Scalar(sc, "DELETE FROM MSysLinks WHERE Name = @p0", name)
+        Execute(sc, "DROP VIEW IF EXISTS temp." & QuoteName(name, sc))
+    End Sub
+
+    Friend Sub RenameLink(sc As DbConnection, name As String, newName As String)
+        Dim l = Links(sc).First(Function(x) String.Equals(x(0), name, StringComparison.OrdinalIgnoreCase))
+        DropLink(sc, name)
+        AddLink(sc, newName, l(1), l(2))
+    End Sub
+
+    ''' <summary>
+    ''' The statements of Access that SQLite lacks, run here: SELECT ... INTO t FROM s [IN 'file']
+    ''' (a new table with the source's columns, the rows copied) and DROP TABLE of a link.
+    ''' Returns -1 when the statement is none of them, else the rows affected.
+    ''' </summary>
+    Friend Function ExecuteJetStatement(sc As DbConnection, sql As String, tx As DbTransaction) As Integer
+        Dim drop = Regex.Match(sql, "^\s*DROP\s+TABLE\s+(\[[^\]]+\]|\S+?)\s*;?\s*$", RegexOptions.IgnoreCase)
+        If drop.Success AndAlso IsLink(sc, drop.Groups(1).Value.Trim("["c, "]"c)) Then
+            DropLink(sc, drop.Groups(1).Value.Trim("["c, "]"c))
+            Return 0
+        End If
+        Dim m = Regex.Match(sql, "^\s*SELECT\s+(?<cols>.+?)\s+INTO\s+(?<dst>\[[^\]]+\]|\S+)\s+FROM\s+(?<src>\[[^\]]+\]|[^\s;]+)(?:\s+IN\s+'(?<file>[^']*)')?(?<rest>.*)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        If Not m.Success Then Return -1
+        Dim dst = m.Groups("dst").Value.Trim("["c, "]"c)
+        Dim src = m.Groups("src").Value.Trim("["c, "]"c)
+        Dim schema = "main"
+        If m.Groups("file").Success Then
+            Dim file = LocalPath(m.Groups("file").Value)
+            If Not IO.File.Exists(file) Then Throw New COMException("Die Datei '" & m.Groups("file").Value & "' wurde nicht gefunden.", E_FAIL)
+            schema = "jet_in"
+            Scalar(sc, "ATTACH DATABASE @p0 AS " & schema, file)
+        End If
+        Try
+            Const Head = "SELECT 1 FROM x "
+            Dim rest = ToNativeSql(Head & m.Groups("rest").Value.Trim().TrimEnd(";"c), sc).Substring(Head.Length)
+            Dim srcSql = schema & "." & QuoteName(src, sc)
+            Dim create As String
+            If m.Groups("cols").Value.Trim() = "*" Then
+                ' the new table gets the source's column types (no keys), as a make-table query does
+                Dim defs As New List(Of String)
+                Using cmd = NewCommand(sc, "PRAGMA " & schema & ".table_info(" & QuoteName(src, sc) & ")", tx)
+                    Using rd = cmd.ExecuteReader()
+                        While rd.Read()
+                            Dim decl = If(rd.IsDBNull(2), "", rd.GetString(2))
+                            defs.Add(QuoteName(rd.GetString(1), sc) & " " & If(decl = "", "VARCHAR(255)", decl) & If(Regex.IsMatch(decl, "CHAR|MEMO|TEXT", RegexOptions.IgnoreCase), " COLLATE JET", ""))
+                        End While
+                    End Using
+                End Using
+                If defs.Count = 0 Then Throw New COMException("Die Tabelle '" & src & "' wurde nicht gefunden.", DB_E_NOTABLE)
+                create = "CREATE TABLE " & QuoteName(dst, sc) & " (" & String.Join(", ", defs) & ")"
+                Using cmd = NewCommand(sc, create, tx)
+                    cmd.ExecuteNonQuery()
+                End Using
+                Using cmd = NewCommand(sc, "INSERT INTO " & QuoteName(dst, sc) & " SELECT * FROM " & srcSql & " " & rest, tx)
+                    Return cmd.ExecuteNonQuery()
+                End Using
+            End If
+            create = "CREATE TABLE " & QuoteName(dst, sc) & " AS SELECT " & ToNativeSql(m.Groups("cols").Value, sc) & " FROM " & srcSql & " " & rest
+            Using cmd = NewCommand(sc, create, tx)
+                cmd.ExecuteNonQuery()
+            End Using
+            Return CInt(CLng(Scalar(sc, "SELECT count(*) FROM " & QuoteName(dst, sc))))
+        Finally
+            If schema <> "main" Then Execute(sc, "DETACH DATABASE " & schema)
+        End Try
+    End Function
 
     ' ---------------------------------------------------------------------------------------
     ' Access functions and comparison rules inside SQLite

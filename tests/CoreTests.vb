@@ -73,6 +73,7 @@ Public Class CoreTests
                    Check.AreEqual(names.IndexOf("BeitragBTG") & "|BeitragBTG|Währung|", rows(names.IndexOf("BeitragBTG")), "currency row")
                End Sub)
     End Sub
+
     Public Sub TestNewServerDatabaseGetsTheSampleViews()
         InMain(Sub()
                    NewServerDatabase()
@@ -146,7 +147,7 @@ Public Class CoreTests
                    f.dgridInfo.ClearSelection()
                    f.dgridInfo.Rows(0).Selected = True
                    f.btnGraf.PerformClick()
-                   Dim chart As Object = CallByName(myfrmGrafik, "MSChart", CallType.Get)
+                   Dim chart = myfrmGrafik.MSChart
                    Check.AreEqual(1, CInt(chart.Series.Count), "one series per selected row")
                    Dim points As New List(Of Integer)
                    For Each p In chart.Series(0).Points

@@ -9,9 +9,7 @@ Public Class ExcelTests
 
     Public Sub TestGridExcelButtonWritesXlsx()
         InMain(Sub()
-                  Try
                    NewFileDatabase()
-                   Console.WriteLine("DBG db")
                    LogbuchWrite("Mitglieder", "N", 1, "Müller, Hans", "Ort", "", "Bonn")
                    LogbuchWrite("Mitglieder", "K", 2, "Schmidt, Karl", "Postleitzahl", "07743", "53111")
                    Dim Folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "CyviVan")
@@ -19,9 +17,7 @@ Public Class ExcelTests
                    CallMain("Logbuch", "Logbuch")
                    Dim Frm = Application.OpenForms.OfType(Of frm_RecordsGrid)().Last()
                    Frm.MyGridRecord.checkCSV.Checked = False
-                   Console.WriteLine("DBG click " & Frm.MyGridRecord.DataGrid.Rows.Count)
                    Frm.MyGridRecord.btnExcel.PerformClick()
-                   Console.WriteLine("DBG clicked")
                    Dim Sheet = WaitForSheet(Folder, Before, "Logbuch")
                    Dim Grid = Frm.MyGridRecord.DataGrid
                    Check.IsTrue(Grid.Rows.Count > 0, "log rows")
@@ -40,10 +36,6 @@ Public Class ExcelTests
                        Next
                    Next
                    Frm.Close()
-                  Catch ex As Exception
-                   Console.WriteLine("DBG " & ex.ToString())
-                   Throw
-                  End Try
                End Sub)
     End Sub
 
@@ -73,7 +65,8 @@ Public Class ExcelTests
                    Dim Frm As New frmDatei_Gaudeam
                    Frm.Show()
                    Frm.CheckPhilisterverein.Checked = False
-                   ChooseFile(Frm.OpenFileDialogExcel, File, Sub() Frm.btnReadFileA.PerformClick())
+                   Dim Shown = Answering(Sub() ChooseFile(Frm.OpenFileDialogExcel, File, Sub() Frm.btnReadFileA.PerformClick()))
+                   Check.AreEqual("", String.Join(vbLf, Shown), "messages")
 
                    Dim Rs As New ADODB.Recordset
                    DBOpenADODBRecordSet(False, GloADOConn, Rs, "SELECT * FROM GAUDEAM", False)

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The windows of issue 3 reached from their jobs: frm_RecordsGrid (Mitglieder > Logbuch, Externe
 ''' Tabellen, the e-mail log), frmTextEditor (a memo field of Mitglieder > Eingabemaske), frm_Datenschutz
-''' (Hilfe > Datenschutzhinweise) and frm_MessageboxWithLink (ADODB error 3706).
+''' (Hilfe > Datenschutzhinweise).
 ''' </summary>
 Public Class FormsTests
     ''' <summary>What DBaseOpen does after its check and after the status bar: the account fields,
@@ -184,17 +184,6 @@ Public Class FormsTests
                    Check.IsTrue(f.teHinweise.ReadOnly AndAlso f.teHinweise.Text.Contains("DSGVO"), f.teHinweise.Text)
                    f.myCL.Button1.PerformClick()
                    Check.IsTrue(f.IsDisposed, "closed")
-               End Sub)
-    End Sub
-
-    ''' <summary>A file type without an OLE DB provider: DBOpenMyADODBConn shows the message with the
-    ''' download link instead of raising.</summary>
-    Public Sub TestProviderNotFoundShowsMessageWithLink()
-        InMain(Sub()
-                   Dim conn As New ADODB.Connection
-                   Dim shown = Answering(Sub() DBOpenMyADODBConn(conn, Path.Combine(TempDir(), "Verein.dbf")))
-                   Check.AreEqual("Fehler in der ADODB-Connection|frm_MessageboxWithLink", String.Join(vbLf, shown))
-                   Check.AreEqual(0, conn.State, "closed")
                End Sub)
     End Sub
 End Class

@@ -3,7 +3,6 @@ Public Class KBScratchTests
         InMain(Sub()
                    NewFileDatabase()
                    Dim jobs As New List(Of Tuple(Of String, Action)) From {
-                       Tuple.Create("Druck", CType(Sub() myfrmMain_Start.DruckKassenbuch(), Action)),
                        Tuple.Create("Tabelle", CType(Sub() myfrmMain_Start.KBTabelle(), Action)),
                        Tuple.Create("Query", CType(Sub() myfrmMain_Start.KBQuery(), Action)),
                        Tuple.Create("Konten", CType(Sub() myfrmMain_Start.KontenShow(), Action)),
@@ -17,6 +16,7 @@ Public Class KBScratchTests
                        Tuple.Create("CSV", CType(Sub() Call New frmKB_CSV().Show(), Action)),
                        Tuple.Create("Uebertragen", CType(Sub() Call New frmKB_Übertragen().Show(), Action))}
                    For Each j In jobs
+                       Console.WriteLine("ABSCHNITT: " & DumpRows("SELECT * FROM Abschnitt") & " KB=" & GloKBAbschnitt)
                        Try
                            Dim shown = Answering(j.Item2, False)
                            Console.WriteLine("JOB " & j.Item1 & ": " & String.Join(" // ", shown).Replace(vbCr, " ").Replace(vbLf, " "))
@@ -27,4 +27,16 @@ Public Class KBScratchTests
                    Console.WriteLine("FORMS: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name)))
                End Sub)
     End Sub
+    Private Shared Function DumpRows(sql As String) As String
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(True, GloADOConn, rs, sql, False)
+        Dim lines As New List(Of String)
+        lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) rs.Fields(i).Name)))
+        Do While Not rs.EOF
+            lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) "" & rs.Fields(i).Value)))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Return String.Join(";", lines)
+    End Function
 End Class

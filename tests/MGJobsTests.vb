@@ -27,8 +27,6 @@ Public Class MGJobsTests
     Private Shared Sub TypeInto(b As MyTextbox, text As String)
         b.MyText = text
         Raise(b.TextBox1, "OnKeyPress", New KeyPressEventArgs("x"c))
-        Dim ff = b.FindForm()
-        Console.WriteLine("DBG " & b.Name & " RO=" & b.TextBox1.ReadOnly & " LastFNum=" & CStr(ff.GetType().GetField("LastFNum", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(ff)) & " FirstText=" & CStr(ff.GetType().GetField("FirstText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(ff)))
         Raise(b, "OnLeave", EventArgs.Empty)
     End Sub
 
@@ -44,6 +42,87 @@ Public Class MGJobsTests
         rs.Close()
     End Function
 
+    ''' <summary>Adds a member with the given fields (name, value, ...) and returns its MNr.</summary>
+    Private Shared Function AddMember(nachname As String, vorname As String, ParamArray more() As Object) As Integer
+        Dim mnr = GetNextGMNr(GloADOConn)
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Mitglieder", False)
+        rs.AddNew()
+        rs.Fields("MNr").Value = mnr
+        rs.Fields("Eintritt").Value = New Date(2020, 1, 1)
+        rs.Fields("Nachname").Value = nachname
+        rs.Fields("Vorname").Value = vorname
+        For i = 0 To more.Length - 1 Step 2
+            rs.Fields(CStr(more(i))).Value = more(i + 1)
+        Next
+        rs.Update()
+        rs.Close()
+        Return mnr
+    End Function
+
+    ''' <summary>Runs body; hands each modal window of type T to onDialog (which must close it) and
+    ''' answers message boxes with OK/Yes. Returns the captions of the message boxes.</summary>
+    Private Shared Function WithDialog(Of T As Form)(body As Action, onDialog As Action(Of T)) As List(Of String)
+        Dim shown As New List(Of String)
+        Dim failure As Exception = Nothing
+        Dim ticker As New Timer With {.Interval = 50}
+        AddHandler ticker.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                    If f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm" Then Continue For
+                    If TypeOf f Is T Then
+                        Try
+                            onDialog(CType(f, T))
+                        Catch ex As Exception
+                            failure = ex
+                            f.DialogResult = DialogResult.Cancel
+                        End Try
+                    Else
+                        Dim buttons = f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                        Dim yesNo = buttons IsNot Nothing AndAlso {MessageBoxButtons.YesNo, MessageBoxButtons.YesNoCancel}.Contains(CType(buttons.GetValue(f), MessageBoxButtons))
+                        shown.Add(f.Text)
+                        f.DialogResult = If(yesNo, DialogResult.Yes, DialogResult.OK)
+                    End If
+                Next
+            End Sub
+        ticker.Start()
+        Try
+            body()
+        Finally
+            ticker.Dispose()
+        End Try
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        Return shown
+    End Function
+
+    ''' <summary>Runs body; types file into the file dialog it opens and presses its Save/Open
+    ''' button, answers message boxes with OK/Yes. Returns the captions of the message boxes.</summary>
+    Private Shared Function WithFile(dialog As FileDialog, file As String, body As Action) As List(Of String)
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim ticker As New Timer With {.Interval = 50}
+        AddHandler ticker.Tick,
+            Sub()
+                Dim form = CType(GetType(CommonDialog).GetField("form", flags).GetValue(dialog), Form)
+                If form Is Nothing OrElse Not form.Visible Then Exit Sub
+                ticker.Stop()
+                CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = file
+                GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(dialog, {dialog, EventArgs.Empty})
+            End Sub
+        ticker.Start()
+        Try
+            Return WithDialog(Of frmMG_Maske)(body, Nothing)
+        Finally
+            ticker.Dispose()
+        End Try
+    End Function
+
+    ''' <summary>Sends a key to a form as the keyboard does (its KeyPress).</summary>
+    Private Shared Sub Keys(f As Form, text As String)
+        For Each c In text
+            GetType(Form).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {New KeyPressEventArgs(c)})
+        Next
+    End Sub
+
     ''' <summary>Eingabemaske: a new member gets its name, an existing one a changed first name; both
     ''' are in the database and the change is in the Logbuch.</summary>
     Private Shared Sub MaskeAddEditSave()
@@ -51,7 +130,6 @@ Public Class MGJobsTests
         myfrmMain_Start.DBMaskeMenu.PerformClick()
         Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
         f.chUpdate.Checked = True
-        Console.WriteLine("DBG chk=" & f.chUpdate.Checked & " TBoxRO=" & CStr(f.GetType().GetField("TBoxRO", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)) & " te7RO=" & Box(f, 7).TextBox1.ReadOnly & " n=" & AllControls(f).OfType(Of MyTextbox)().Count())
         Dim first = CInt(Box(f, 0).MyText)
         TypeInto(Box(f, GloKeyF(2)), "Änne")
         Check.AreEqual("Änne", Scalar("SELECT Vorname FROM Mitglieder WHERE MNr=" & first), "edit saved")
@@ -78,6 +156,137 @@ Public Class MGJobsTests
         InMain(Sub()
                    NewServerDatabase()
                    MaskeAddEditSave()
+               End Sub)
+    End Sub
+    ''' <summary>Nach Namen suchen: typing the first letters selects a member, Enter opens the mask
+    ''' on it; two selected members open the mask on both.</summary>
+    Public Sub TestNamenSuchenOpensMaskOnChosenMembers()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Dim berta = AddMember("Beispiel", "Berta")
+                   Dim karl = AddMember("Zander", "Karl")
+                   WithDialog(Of frm_NamenWahl)(Sub() myfrmMain_Start.DBNamSuchMenu.PerformClick(),
+                                                Sub(d)
+                                                    Check.AreEqual(3, d.lisMitgl.Items.Count, "all members listed")
+                                                    Keys(d, "BEI" & vbCr)
+                                                End Sub)
+                   Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
+                   Check.AreEqual(CStr(berta), Box(f, 0).MyText, "mask on the typed member")
+                   WithDialog(Of frm_NamenWahl)(Sub() myfrmMain_Start.DBNamSuchMenu.PerformClick(),
+                                                Sub(d)
+                                                    d.lisMitgl.SetSelected(0, True)
+                                                    d.lisMitgl.SetSelected(2, True)
+                                                    d.myOK.Button1.PerformClick()
+                                                End Sub)
+                   Check.AreEqual("SELECT * FROM Mitglieder WHERE MNr IN ( " & berta & ", " & karl & ");", GloMiQuery, "query of the chosen")
+                   Check.IsTrue(f.Text.StartsWith("Anzahl der angezeigten Mitglieder: 2"), f.Text)
+                   Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+               End Sub)
+    End Sub
+    ''' <summary>Auswählen: a condition built from field, operator and value counts its members; OK
+    ''' makes it the members' selection, which the mask then shows.</summary>
+    Private Shared Sub QueryChoosesMembers()
+        AsAfterOpen()
+        AddMember("Beispiel", "Berta", "Ort", "Köln")
+        AddMember("Zander", "Karl", "Ort", "Bonn")
+        Dim title = ""
+        WithDialog(Of frmMG_Query)(Sub() myfrmMain_Start.DBQueryMenu.PerformClick(),
+                                   Sub(d)
+                                       d.coxField.SelectedItem = "Ort"
+                                       d.coxOperator.SelectedItem = "="
+                                       d.texOperand.Text = "Köln"
+                                       d.radNew.PerformClick()
+                                       title = d.Text
+                                       d.myOK.Button1.PerformClick()
+                                   End Sub)
+        Check.AreEqual("Anzahl der ausgewählten Mitglieder: 1", title, "count shown")
+        Check.IsTrue(GloMiQuery.Contains("[Ort] = 'Köln'"), GloMiQuery)
+        DBMaskeStart(False, 4, False, 0)
+        Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
+        Check.AreEqual("Beispiel", Box(f, GloKeyF(1)).MyText, "mask shows the chosen")
+        Check.IsTrue(f.Text.StartsWith("Anzahl der angezeigten Mitglieder: 1"), f.Text)
+        Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+    End Sub
+
+    Public Sub TestQueryChoosesMembersOnFile()
+        InMain(Sub()
+                   NewFileDatabase()
+                   QueryChoosesMembers()
+               End Sub)
+    End Sub
+
+    Public Sub TestQueryChoosesMembersOnServer()
+        InMain(Sub()
+                   NewServerDatabase()
+                   QueryChoosesMembers()
+               End Sub)
+    End Sub
+    ''' <summary>Members paying by SEPA debit (Zahlungsart 1, fee due, IBAN and BIC).</summary>
+    Private Shared Sub AddDebitMembers()
+        AddMember("Beispiel", "Berta", "Zahlungsart", "1", "BeitragBTG", 60D, "BeitragKTO", -60D, "IBAN", "DE17100500000123456789",
+                  "BIC", "BELADEBEXXX", "DtOfSgntr", New Date(2021, 3, 1))
+        AddMember("Zander", "Karl", "Zahlungsart", "1", "BeitragBTG", 40D, "BeitragKTO", -20D, "IBAN", "DE29100100100987654321",
+                  "BIC", "PBNKDEFFXXX", "DtOfSgntr", New Date(2022, 5, 2))
+        AddMember("Ohnekonto", "Otto", "Zahlungsart", "1", "BeitragBTG", 40D, "BeitragKTO", -40D, "DtOfSgntr", New Date(2022, 5, 2))
+        GloADOConn.Execute("UPDATE Mitglieder SET Zahlungsart=NULL WHERE Nachname='Mustermann'")
+    End Sub
+
+    ''' <summary>Beiträge einziehen (SEPA): the debit lists the members with IBAN and BIC, writes the
+    ''' pain.008 file and books the debits to the members' accounts (Einzugsparameter/Einzugsdaten).</summary>
+    Public Sub TestSepaDebitWritesFileAndBooksAccounts()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   GloKENNZFile = Application.StartupPath & "\TaltaNoKENNZ.accdb"
+                   AddDebitMembers()
+                   myfrmMain_Start.SEPALastschriftMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmSEPA_Anlegen)().Single()
+                   f.coxKonto.SelectedItem = "BeitragBTG/KTO"
+                   Check.AreEqual("3", f.laCount.Text, "members to debit")
+                   f.teVerN.Text = "Turnverein"
+                   f.teGläubID.Text = "DE98ZZZ09999999999"
+                   f.teIBAN.Text = "DE29100100100987654321"
+                   f.teBIC.Text = "PBNKDEFFXXX"
+                   Dim shown = Answering(Sub() f.btnBeitrEinziehen.PerformClick())
+                   Check.AreEqual("Beitrag einziehen;Fehler im Mitgliederdatensatz;Beitragseinzug;Beitragseinzugsstatistik", String.Join(";", shown.Select(Function(s) s.Split("|"c)(0))), String.Join(vbLf, shown))
+                   Check.AreEqual("X", Scalar("SELECT Zahlungsart FROM Mitglieder WHERE Nachname='Ohnekonto'"), "member without IBAN taken out")
+                   Dim rows = f.dgridSEPA.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "|" & CDec(r.Cells(3).Value).ToString("0.00") & "|" & CStr(r.Cells(6).Value)).ToList()
+                   Check.AreEqual("Beispiel, Berta|60,00|DE17100500000123456789;Zander, Karl|20,00|DE29100100100987654321", String.Join(";", rows), "debits")
+                   Dim sepa = Path.Combine(Path.GetDirectoryName(db), "Lastschrift.xml")
+                   WithFile(f.SaveFileDialog1, sepa, Sub() f.btnDatWrite.PerformClick())
+                   Dim xml = XDocument.Load(sepa)
+                   Dim ns As XNamespace = "urn:iso:std:iso:20022:tech:xsd:pain.008.001.02"
+                   Check.AreEqual("2", xml.Descendants(ns + "NbOfTxs").First().Value, "count")
+                   Check.AreEqual("80.00", xml.Descendants(ns + "CtrlSum").First().Value, "sum")
+                   Check.AreEqual("DE17100500000123456789;DE29100100100987654321", String.Join(";", xml.Descendants(ns + "DrctDbtTxInf").Select(Function(x) x.Descendants(ns + "IBAN").Single().Value)), "debtors")
+                   Answering(Sub() f.btnKtoBerichtigen.PerformClick())
+                   Check.AreEqual(0D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE Nachname='Beispiel'")), "account booked")
+                   Check.AreEqual(2, CInt(Scalar("SELECT COUNT(*) FROM Einzugsdaten")), "debits stored")
+                   f.Close()
+               End Sub)
+    End Sub
+    ''' <summary>Beitragseinzüge verwalten: the runs are listed newest first; the selected run shows
+    ''' its debits with the members' names.</summary>
+    Public Sub TestEinzuegeShowDebitsOfSelectedRun()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Dim berta = AddMember("Beispiel", "Berta")
+                   GloADOConn.Execute("INSERT INTO Einzugsparameter (ID, Datum, Konto, VerwendungszweckA) VALUES (1, #03/01/2026#, 'BeitragBTG/KTO', 'Beitrag 2026')")
+                   GloADOConn.Execute("INSERT INTO Einzugsparameter (ID, Datum, Konto, VerwendungszweckA) VALUES (2, #09/01/2026#, 'BeitragBTG/KTO', 'Umlage')")
+                   GloADOConn.Execute("INSERT INTO Einzugsdaten (Einzug, MNr, VerwendungszweckB, Betrag) VALUES (1, 1, 'Jahresbeitrag', 120)")
+                   GloADOConn.Execute("INSERT INTO Einzugsdaten (Einzug, MNr, VerwendungszweckB, Betrag) VALUES (1, " & berta & ", 'Jahresbeitrag', 60)")
+                   GloADOConn.Execute("INSERT INTO Einzugsdaten (Einzug, MNr, VerwendungszweckB, Betrag) VALUES (2, " & berta & ", 'Umlage', 15)")
+                   myfrmMain_Start.BeitragseinzügeMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDB_Lastschriften)().Single()
+                   Dim rows = Function(g As MyDatagrid) String.Join(";", g.DataGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+                                                             Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.FormattedValue)))))
+                   Check.AreEqual("2|01.09.2026|BeitragBTG/KTO|Umlage;1|01.03.2026|BeitragBTG/KTO|Beitrag 2026", rows(f.MyEinzugsparameter), "runs")
+                   Check.AreEqual("Beispiel|Berta|Umlage|15,00 €", rows(f.MyEinzugsdaten), "debits of the newest run")
+                   f.MyEinzugsparameter.DataGrid.Rows(1).Selected = True
+                   Check.AreEqual("Mustermann|Max|Jahresbeitrag|120,00 €;Beispiel|Berta|Jahresbeitrag|60,00 €", rows(f.MyEinzugsdaten), "debits of the chosen run")
+                   f.Close()
                End Sub)
     End Sub
 End Class

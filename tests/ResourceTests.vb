@@ -9,31 +9,31 @@ Public Class ResourceTests
         ' Inside the main window (built from its resources) with a database open, as the menu
         ' items open the forms; Programm_Start itself is the window InMain opens.
         InMain(Sub()
-        Try
-            NewFileDatabase()
-        Catch ex As Exception
-            Console.WriteLine("  (no database open: " & ex.Message & ")")
-        End Try
-        For Each t In GetType(Programm_Start).Assembly.GetTypes().Where(Function(x) GetType(ContainerControl).IsAssignableFrom(x) AndAlso x IsNot GetType(Programm_Start) AndAlso Not x.IsAbstract AndAlso x.GetConstructor(Type.EmptyTypes) IsNot Nothing)
-            Dim c As Control = Nothing
             Try
-                ' Some designers fire handlers that open the database; their messages are answered.
-                Answering(Sub() c = CType(Activator.CreateInstance(t), Control), False)
-            Catch ex As TargetInvocationException
-                Dim e = ex.InnerException
-                ' Only resource faults count here; a form that fails for another reason is named.
-                If TypeOf e Is Resources.MissingManifestResourceException OrElse e.StackTrace.Contains("ApplyResources") OrElse e.StackTrace.Contains("ResourceManager") Then
-                    problems.Add(t.Name & ": " & e.Message)
-                Else
-                    Console.WriteLine("  (" & t.Name & " not built: " & e.GetType().Name & " " & e.Message & " at " & e.StackTrace.Split(Chr(10)).FirstOrDefault(Function(l) l.Contains("CyviVan.")) & ")")
-                End If
-                Continue For
+                NewFileDatabase()
+            Catch ex As Exception
+                Console.WriteLine("  (no database open: " & ex.Message & ")")
             End Try
-            built += 1
-            If t.Assembly.GetManifestResourceNames().Contains(t.FullName & ".resources") Then CheckLayout(c, New ComponentResourceManager(t), t.Name, problems)
-            c.Dispose()
-        Next
-               End Sub)
+            For Each t In GetType(Programm_Start).Assembly.GetTypes().Where(Function(x) GetType(ContainerControl).IsAssignableFrom(x) AndAlso x IsNot GetType(Programm_Start) AndAlso Not x.IsAbstract AndAlso x.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+                Dim c As Control = Nothing
+                Try
+                    ' Some designers fire handlers that open the database; their messages are answered.
+                    Answering(Sub() c = CType(Activator.CreateInstance(t), Control), False)
+                Catch ex As TargetInvocationException
+                    Dim e = ex.InnerException
+                    ' Only resource faults count here; a form that fails for another reason is named.
+                    If TypeOf e Is Resources.MissingManifestResourceException OrElse e.StackTrace.Contains("ApplyResources") OrElse e.StackTrace.Contains("ResourceManager") Then
+                        problems.Add(t.Name & ": " & e.Message)
+                    Else
+                        Console.WriteLine("  (" & t.Name & " not built: " & e.GetType().Name & " " & e.Message & " at " & e.StackTrace.Split(Chr(10)).FirstOrDefault(Function(l) l.Contains("CyviVan.")) & ")")
+                    End If
+                    Continue For
+                End Try
+                built += 1
+                If t.Assembly.GetManifestResourceNames().Contains(t.FullName & ".resources") Then CheckLayout(c, New ComponentResourceManager(t), t.Name, problems)
+                c.Dispose()
+            Next
+        End Sub)
         Console.WriteLine("  " & built & " forms and controls built")
         Check.AreEqual("", String.Join(Environment.NewLine, problems), "resource problems")
     End Sub

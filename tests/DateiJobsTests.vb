@@ -1,0 +1,266 @@
+''' <summary>
+''' The Datei menu's jobs run as a user runs them: the menu item, the file dialog frmDatei_OpenFile
+''' filled and confirmed, the questions answered, then the files, the database and the status bar
+''' read back; on a local database file and, where the code has a server branch, on MariaDB.
+''' </summary>
+Public Class DateiJobsTests
+    ''' <summary>
+    ''' Runs body answering its dialogs: frmDatei_OpenFile gets target (a file name or a server
+    ''' descriptor host/port/database/user/password) and OK, a message box Yes/OK (or No/Cancel),
+    ''' another dialog its accept button. Returns "caption|text" of each message box.
+    ''' </summary>
+    Private Shared Function Dialogs(body As Action, Optional target As String = "", Optional accept As Boolean = True, Optional fileDialog As FileDialog = Nothing) As List(Of String)
+        Dim shown As New List(Of String)
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim ticker As New Timer With {.Interval = 50}
+        AddHandler ticker.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                    Dim textField = f.GetType().GetField("msgbox_text", flags)
+                    If fileDialog IsNot Nothing AndAlso f Is GetType(FileDialog).GetField("form", flags).GetValue(fileDialog) Then
+                        ' Mono's own file dialog: the name typed in, then its Open/Save button.
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fileDialog), ComboBox).Text = target
+                        CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fileDialog), Button).PerformClick()
+                    ElseIf TypeOf f Is frmDatei_OpenFile Then
+                        With CType(f, frmDatei_OpenFile)
+                            Dim p = Split(target, "/")
+                            If p.Length = 5 Then
+                                .radServer.Checked = True
+                                .texHost.Text = p(0) : .texPort.Text = p(1) : .texDatabase.Text = p(2) : .texUser.Text = p(3) : .texPasswd.Text = p(4)
+                                .checkStore.Checked = True
+                            Else
+                                .radLocal.Checked = True
+                                .texDatabase.Text = target
+                            End If
+                            .MyOK.Button1.PerformClick()
+                        End With
+                    ElseIf textField IsNot Nothing Then
+                        shown.Add(f.Text & "|" & CStr(textField.GetValue(f)))
+                        Dim buttons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
+                        Dim yesNo = buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel
+                        f.DialogResult = If(accept, If(yesNo, DialogResult.Yes, DialogResult.OK), If(yesNo, DialogResult.No, DialogResult.Cancel))
+                    ElseIf accept AndAlso f.AcceptButton IsNot Nothing Then
+                        f.AcceptButton.PerformClick()
+                    Else
+                        f.DialogResult = DialogResult.Cancel
+                    End If
+                Next
+            End Sub
+        ticker.Start()
+        Try
+            body()
+        Finally
+            ticker.Dispose()
+        End Try
+        Return shown
+    End Function
+
+    ''' <summary>The first column of the first row of sql on connection conn.</summary>
+    Private Shared Function Scalar(sql As String, Optional conn As ADODB.Connection = Nothing) As Object
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(True, If(conn, GloADOConn), rs, sql, False)
+        Scalar = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+    End Function
+
+    ''' <summary>What DBaseOpen does after its check and the status bar: the menus enabled.</summary>
+    Private Shared Sub AsAfterOpen()
+        CallMain("SetMenueEnabled", True)
+    End Sub
+
+    ''' <summary>A menu item of Datei clicked while the menus are as after an open database.</summary>
+    Private Shared Function Menu(item As ToolStripItem, Optional target As String = "", Optional accept As Boolean = True) As List(Of String)
+        Return Dialogs(Sub() item.PerformClick(), target, accept)
+    End Function
+
+    ''' <summary>Datei > Datenbank öffnen: the open file is closed after the question, the chosen one
+    ''' opened and shown in the status bar; leaving the program puts it first in the recent files,
+    ''' and on the next start the recent file's entry 1 opens the one before it.</summary>
+    Public Sub TestOpenChosenFileAndRecentFile()
+        Dim first = "", other = ""
+        InMain(Sub() first = NewFileDatabase())
+        InMain(Sub()
+                   other = Path.Combine(TempDir(), "Zweite.accdb")
+                   File.Copy(first, other)
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Dim shown = Menu(myfrmMain_Start.FileOpenMenu, other)
+                   Check.AreEqual("Datenbank schließen", String.Join(";", shown.Select(Function(s) Split(s, "|")(0))), "close question")
+                   Check.AreEqual(other, GloDBLocalOrServer, "chosen file")
+                   OpenBehindCheck()
+                   Check.AreEqual(other, myfrmMain_Start.StatusZeile.Items("StatusDatenbank").Text, "status bar")
+                   Check.AreEqual("1", myfrmMain_Start.StatusZeile.Items("StatusMCount").Text, "members")
+               End Sub)
+        InMain(Sub()
+                   ' As Start_Load lists them after its check: one item per recent file, named by its index.
+                   Dim files = myfrmMain_Start.GetRegistryFiles()
+                   Check.AreEqual(other & "|" & first, files(0) & "|" & files(1), "recent files")
+                   For i = 0 To UBound(files)
+                       myfrmMain_Start.DateiMenu.DropDownItems.Add(files(i)).Name = CStr(i)
+                   Next
+                   Menu(myfrmMain_Start.DateiMenu.DropDownItems("1"))
+                   Check.AreEqual(first, GloDBLocalOrServer, "recent file 1 opened")
+                   OpenBehindCheck()
+                   Check.AreEqual(first, myfrmMain_Start.StatusZeile.Items("StatusDatenbank").Text, "status bar")
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Datenbank schließen: connection closed, status bar and menus cleared.</summary>
+    Public Sub TestCloseClearsStatusAndMenus()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Menu(myfrmMain_Start.FileCloseMenu)
+                   Check.AreEqual("", GloDBLocalOrServer, "no database")
+                   Check.AreEqual(0, CInt(GloADOConn.State), "connection closed")
+                   Check.AreEqual("", myfrmMain_Start.StatusZeile.Items("StatusDatenbank").Text & myfrmMain_Start.StatusZeile.Items("StatusMCount").Text, "status bar")
+                   Check.IsTrue(Not myfrmMain_Start.FileCloseMenu.Enabled AndAlso Not myfrmMain_Start.MitgliederMenu.Enabled, "menus off")
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Datenbank kopieren on a file: the copy is written and opened instead.</summary>
+    Public Sub TestCopyFileOpensTheCopy()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   Dim copy = Path.Combine(TempDir(), "Kopie.accdb")
+                   Menu(myfrmMain_Start.FileCopyMenu, copy)
+                   Check.AreEqual(copy, GloDBLocalOrServer, "copy opened")
+                   Check.AreEqual(1, CInt(GloADOConn.State), "connection open")
+                   Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1"), "members copied")
+                   Check.IsTrue(File.Exists(db), "original kept")
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Datenbank kopieren on the server: the clone is a new database with the
+    ''' members and is opened instead.</summary>
+    Public Sub TestCopyServerClonesDatabase()
+        InMain(Sub()
+                   Dim d = NewServerDatabase()
+                   AsAfterOpen()
+                   Dim clone = ServerDescriptor(Split(d, "/")(2) & "_k")
+                   Try
+                       Menu(myfrmMain_Start.FileCopyMenu, clone)
+                       Check.AreEqual(clone, GloDBLocalOrServer, "clone opened")
+                       Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1"), "members cloned")
+                   Finally
+                       Drop(d, clone)
+                   End Try
+               End Sub)
+    End Sub
+
+    ''' <summary>Drops the server databases of the descriptors, through information_schema.</summary>
+    Private Shared Sub Drop(ParamArray descriptors() As String)
+        Dim admin As New ADODB.Connection
+        DBOpenMyADODBConn(admin, ServerDescriptor("information_schema"))
+        For Each d In descriptors
+            admin.Execute("DROP DATABASE IF EXISTS `" & Split(d, "/")(2) & "`")
+        Next
+        admin.Close()
+    End Sub
+
+    ''' <summary>Datei > Datenbank löschen: answered No nothing happens; Yes deletes the file, or
+    ''' drops the server database.</summary>
+    Public Sub TestDeleteFileAndServerDatabase()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   Menu(myfrmMain_Start.FileDeleteMenu, accept:=False)
+                   Check.IsTrue(File.Exists(db) AndAlso GloDBLocalOrServer = db, "kept on No")
+                   Menu(myfrmMain_Start.FileDeleteMenu)
+                   Check.IsTrue(Not File.Exists(db) AndAlso GloDBLocalOrServer = "", "file deleted")
+                   Dim d = NewServerDatabase()
+                   AsAfterOpen()
+                   Menu(myfrmMain_Start.FileDeleteMenu)
+                   Check.AreEqual("", GloDBLocalOrServer, "closed")
+                   Dim other As New ADODB.Connection
+                   DBOpenMyADODBConn(other, ServerDescriptor("information_schema"))
+                   Check.AreEqual(Nothing, Scalar("SELECT SCHEMA_NAME FROM SCHEMATA WHERE SCHEMA_NAME = '" & Split(d, "/")(2) & "'", other), "dropped")
+                   other.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Calls a private routine of a form, as its event handler does.</summary>
+    Private Shared Sub CallForm(f As Form, name As String, ParamArray args() As Object)
+        f.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, args)
+    End Sub
+
+    ''' <summary>Datei > Daten importieren, text file of members: the file is chosen, split at its
+    ''' separator, its header names link the fields, and Start adds the members.</summary>
+    Public Sub TestTextImportAddsMembers()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Dim csv = Path.Combine(TempDir(), "Mitglieder.csv")
+                   File.WriteAllText(csv, "Nachname;Vorname;Straße;Postleitzahl;Ort;Geburtstag;Hobby" & vbCrLf &
+                                          "Müller;Anna;Hauptstr. 1;12345;Berlin;01.02.1970;Schach" & vbCrLf &
+                                          "Schulz;Bernd;Ringweg 7;54321;Köln;;Lesen" & vbCrLf, New Text.UTF8Encoding(False))
+                   myfrmMain_Start.ImportMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDatei_DatenImport)().Single()
+                   f.radText.Checked = True
+                   f.radDB.Checked = True
+                   Dialogs(Sub() f.btnOK.Button1.PerformClick(), csv, fileDialog:=f.OpenFileDialog1)
+                   Dim t = Application.OpenForms.OfType(Of frmDatei_TextImport)().Single()
+                   Check.AreEqual(CStr(Asc(";")), t.laFldSep.Text, "separator found")
+                   t.radUTF8.Checked = True
+                   CallForm(t, "radCodierung_Click", t.radUTF8, EventArgs.Empty)
+                   For i = 1 To 3
+                       t.tabSteps.SelectedIndex = i
+                       CallForm(t, "tabSteps_Click", t.tabSteps, EventArgs.Empty)
+                   Next
+                   t.chFirstRecord.Checked = True
+                   Dim shown = Dialogs(Sub() t.btnStart.PerformClick())
+                   Check.AreEqual("", String.Join(vbLf, shown), "messages")
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Mitglieder WHERE MNr > 1 ORDER BY MNr")
+                   Dim rows As New List(Of String)
+                   Do While Not rs.EOF
+                       rows.Add(rs("MNr").Value & "|" & rs("Nachname").Value & "|" & rs("Vorname").Value & "|" & rs("Straße").Value & "|" & rs("Postleitzahl").Value & "|" & rs("Ort").Value & "|" & rs("Geburtstag").Value)
+                       rs.MoveNext()
+                   Loop
+                   rs.Close()
+                   Check.AreEqual("2|Müller|Anna|Hauptstr. 1|12345|Berlin|" & CDate("01.02.1970") & ";3|Schulz|Bernd|Ringweg 7|54321|Köln|", String.Join(";", rows), "members imported")
+                   t.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Daten exportieren, members: as text to a file (after the editor and the
+    ''' question), and into a new database file with a table Mitglieder.</summary>
+    Public Sub TestExportMembersToTextAndNewDatabase()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   myfrmMain_Start.ExportMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDatei_DatenExport)().Single()
+                   f.radDB.Checked = True
+                   f.radNew.Checked = True
+                   f.radDFormTXT.Checked = True
+                   Dim txt = Path.Combine(TempDir(), "Mitglieder.txt")
+                   Dim shown = Dialogs(Sub() f.btnOK.Button1.PerformClick(), txt, fileDialog:=f.SaveFileDialog1)
+                   Check.AreEqual("Serienbriefdatei|Daten speichern?", String.Join(vbLf, shown), "question")
+                   Dim lines = File.ReadAllLines(txt, GloEncoding)
+                   Check.IsTrue(lines.Length = 2 AndAlso lines(0).StartsWith("MNr" & GloCSVChar & KEYFIELDNAMES(KF_EIN)) AndAlso lines(1).StartsWith("1" & GloCSVChar) AndAlso lines(1).Contains(GloCSVChar & "Mustermann" & GloCSVChar), String.Join(vbLf, lines))
+
+                   f.radDFormMDB.Checked = True
+                   Dim mdb = Path.Combine(TempDir(), "Export.accdb")
+                   shown = Dialogs(Sub() f.btnOK.Button1.PerformClick(), mdb, fileDialog:=f.SaveFileDialog1)
+                   Check.AreEqual("", String.Join(vbLf, shown), "messages")
+                   Dim other As New ADODB.Connection
+                   DBOpenMyADODBConn(other, mdb)
+                   Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1", other), "member in the new file")
+                   Check.AreEqual(CInt(Scalar("SELECT COUNT(*) FROM Mitglieder")), CInt(Scalar("SELECT COUNT(*) FROM Mitglieder", other)), "all members")
+                   other.Close()
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Programm beenden: the main window closes, the open database with it.</summary>
+    Public Sub TestProgrammendeClosesWindowAndDatabase()
+        InMain(Sub()
+                   NewFileDatabase()
+                   myfrmMain_Start.ProgEndMenu.PerformClick()
+                   Check.IsTrue(Not myfrmMain_Start.Visible, "window closed")
+                   Check.AreEqual("", GloDBLocalOrServer, "database closed")
+               End Sub)
+    End Sub
+End Class
