@@ -227,8 +227,7 @@ Partial Module Module1
     Public Declare Function shellex Lib "Shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal ProgName As String,
                                                         ByVal Parameter As String, ByVal Verzeichnis As String, ByVal Modus As Integer) As Integer
 
-    Public Declare Function SetDefaultPrinter Lib "winspool.drv" Alias "SetDefaultPrinterA" (
-                     ByVal pszPrinter As String) As Boolean
+    ' SetDefaultPrinter (winspool.drv, a Windows call) comes from its stand-in, stubs/Winspool.vb.
 
     <STAThread()>
     Public Sub Main()
@@ -501,7 +500,8 @@ Partial Module Module1
 
         i = Len(FName)
         Do While i > 0
-            If Mid(FName, i, 1) = "\" Or Mid(FName, i, 1) = ":" Then Exit Do
+            ' A rooted "/" path (the file dialogs' under Mono) splits at "/" too; a server descriptor does not.
+            If Mid(FName, i, 1) = "\" Or Mid(FName, i, 1) = ":" Or (Mid(FName, i, 1) = "/" And Left(FName, 1) = "/") Then Exit Do
             i = i - 1
         Loop
         PathName = Left(FName, i)

@@ -72,9 +72,11 @@ Partial Public Class Programm_Start
         If strName = "" Then GoTo L_Exit
 
         DBOpenADODBRecordSet(False, GloADOConn, rsAbschnTmp, "SELECT * FROM Abschnitt", False)
-        ' The name must fit the defined size of the Abschnitt column before it is written.
-        If Len(strName) > rsAbschnTmp.Fields("Abschnitt").DefinedSize Then
-            MessageBox.Show("Der Name darf nur max " & rsAbschnTmp.Fields("Abschnitt").DefinedSize & " Zeichen lang sein.", "Kassenabschluss", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ' The name must fit the defined size of the Abschnitt column before it is written. The
+        ' section name is in column NameI (this code named columns Abschnitt, BuchNr, Buchungstext,
+        ' SummeBar and gedruckt that the tables do not have).
+        If Len(strName) > rsAbschnTmp.Fields("NameI").DefinedSize Then
+            MessageBox.Show("Der Name darf nur max " & rsAbschnTmp.Fields("NameI").DefinedSize & " Zeichen lang sein.", "Kassenabschluss", MessageBoxButtons.OK, MessageBoxIcon.Information)
             GoTo L_Exit
         End If
 
@@ -88,7 +90,7 @@ Partial Public Class Programm_Start
 
         ' *** neuen Abschnitt anlegen ***
         rsAbschnTmp.AddNew()
-        rsAbschnTmp.Fields("Abschnitt").Value = strName
+        rsAbschnTmp.Fields("NameI").Value = strName
         rsAbschnTmp.Update()
         ' The requery makes the newly added row visible to Name_to_ID, which looks up its ID for
         ' all rows created below.
@@ -128,19 +130,18 @@ Partial Public Class Programm_Start
         ' *** Kontenstand neu berechnen ***
         Berechnen_Konten(False, 0)
         ' The upper bound is read once from i before the loop starts, so it runs once per
-        ' Kontenplan row copied above, numbering BuchNr 1..n. GloKontoSpeicher is indexed from
+        ' Kontenplan row copied above, numbering Folge 1..n. GloKontoSpeicher is indexed from
         ' zero, so with 3 accounts the bookings read entries 0, 1 and 2. This relies on
         ' Berechnen_Konten having filled at least that many entries.
         For i = 1 To i
             rsKassenbuchTmp.AddNew()
             rsKassenbuchTmp.Fields("Abschnitt").Value = lID
-            rsKassenbuchTmp.Fields("BuchNr").Value = i
+            rsKassenbuchTmp.Fields("Folge").Value = i
             rsKassenbuchTmp.Fields("Datum").Value = Today
             rsKassenbuchTmp.Fields("Position").Value = Name_to_ID(rsPosTmp, "Anfangskassenstand", True)
-            rsKassenbuchTmp.Fields("Buchungstext").Value = "Abschluß von " & ID_to_Name(rsAbschnTmp, GloKBAbschnitt)
-            rsKassenbuchTmp.Fields("SummeBar").Value = GloKontoSpeicher(i - 1).Sum
+            rsKassenbuchTmp.Fields("Verwendungszweck").Value = "Abschluß von " & ID_to_Name(rsAbschnTmp, GloKBAbschnitt)
+            rsKassenbuchTmp.Fields("Betrag").Value = GloKontoSpeicher(i - 1).Sum
             rsKassenbuchTmp.Fields("Konto").Value = GloKontoSpeicher(i - 1).ID
-            rsKassenbuchTmp.Fields("gedruckt").Value = 0
             rsKassenbuchTmp.UpdateBatch()
         Next
 

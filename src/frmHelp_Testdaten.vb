@@ -242,18 +242,20 @@ Public Class frmHelp_Testdaten
             RSetPosi(4).Value = PositionStichworte(k Mod (UBound(PositionStichworte) + 1))
             RSetPosi(5).Value = "Verwendungszweck"
             ' Verknüpfung des Betrags mit einer Mitglieder- oder Lieferanten-Nummer
+            ' Betrag, Konto and the last field are 9, 10 and 11 since GNr and Steuersatz came in as 7
+            ' and 8 (as DBaseOpen moves old tables); 7, 8 and 9 wrote GNr, Steuersatz and Betrag.
             If e Mod 3 = 0 Then
                 RSetPosi(6).Value = RSetMNr(0).Value
                 RSetMNr.MoveNext()
                 If RSetMNr.EOF Then RSetMNr.MoveFirst()
-                RSetPosi(7).Value = 200
+                RSetPosi(9).Value = 200
             Else
-                RSetPosi(7).Value = 123
+                RSetPosi(9).Value = 123
             End If
             '
             j = j + 1
-            RSetPosi(8).Value = BetragKtoverweis(j Mod (UBound(BetragKtoverweis) + 1))         ' Kontoverweis
-            RSetPosi(9).Value = e    ' OriginalBuchung_ID
+            RSetPosi(10).Value = BetragKtoverweis(j Mod (UBound(BetragKtoverweis) + 1))         ' Kontoverweis
+            RSetPosi(11).Value = e    ' OriginalBuchung_ID
             '
             ' jetzt wird in der Datenbank abgespeichert
             '

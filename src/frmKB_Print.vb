@@ -265,9 +265,10 @@ Public Class frmKB_Print
                     If rS.Fields(0).Value = 1 And chKonten.Checked = False Then BuchungsKontenDruck = True
                     rS.Close()
                     ' If the statement numbers add up to less than 2, no statement number is in
-                    ' use, so the Nr. column is left out.
+                    ' use, so the Nr. column is left out. Without any number the sum is NULL,
+                    ' which Val("" & ...) turns into 0 (comparing NULL with 2 raised an error).
                     DBOpenADODBRecordSet(True, GloADOConn, rS, "SELECT SUM(Auszugsnummer) FROM Kassenbuch WHERE Abschnitt=" & GloKBAbschnitt & ";", False)
-                    If rS.Fields(0).Value < 2 Then BuchungsFolgeNrDruck = True
+                    If Val("" & rS.Fields(0).Value) < 2 Then BuchungsFolgeNrDruck = True
                     rS.Close()
                     DruckKopf("Kassenbuch")
                 End If

@@ -315,7 +315,9 @@ Public Class frmST_DBFields
             Next
             Do Until rsz.EOF
                 NR = rsz.Fields(0).Value
-                If NR > fnr Then
+                ' A new database stores the choices of a missing key field under -1 (GloKeyF), which
+                ' belong to no field either and would index OLDRecs below 0.
+                If NR > fnr Or NR < 0 Then
                     GloADOConn.Execute("DELETE FROM " & CombotableName & " WHERE Datenfeld =" & NR)
                 Else
                     ' Member choices use the field number as stored, and note choices use the

@@ -1,5 +1,5 @@
 Imports MySql.Data.MySqlClient
-Imports System.Windows
+' "Imports System.Windows" made MessageBox the WPF one, which Mono lacks; the Forms one is meant.
 Imports ADODB
 
 

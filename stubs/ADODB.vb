@@ -53,10 +53,6 @@ Namespace Global.ADODB
     Public Enum PositionEnum
         adPosUnknown = -1 : adPosBOF = -2 : adPosEOF = -3
     End Enum
-    Public Enum FieldAttributeEnum
-        adFldUnspecified = -1 : adFldMayDefer = 2 : adFldUpdatable = 4 : adFldUnknownUpdatable = 8 : adFldFixed = 16
-        adFldIsNullable = 32 : adFldMayBeNull = 64 : adFldLong = 128 : adFldRowID = 256 : adFldKeyColumn = 32768
-    End Enum
 #End Region
 
     ''' <summary>ADO's errors as the program sees them: Err.Number / HResult carry ADO's codes.</summary>
@@ -103,9 +99,6 @@ Namespace Global.ADODB
             End Set
         End Property
         Public Property Mode As ConnectModeEnum = ConnectModeEnum.adModeUnknown
-        Public Property CursorLocation As CursorLocationEnum = CursorLocationEnum.adUseServer
-        Public Property CommandTimeout As Integer = 30
-        Public Property ConnectionTimeout As Integer = 15
 
         Public ReadOnly Property State As Integer
             Get
@@ -207,13 +200,6 @@ Namespace Global.ADODB
                 Return _props
             End Get
         End Property
-
-        Public ReadOnly Property Provider As String
-            Get
-                If Db Is Nothing Then Return ""
-                Return If(IsServer, "MSDASQL.1", "Microsoft.ACE.OLEDB.12.0")
-            End Get
-        End Property
     End Class
 
     Public Class ConnectionClass
@@ -225,8 +211,6 @@ Namespace Global.ADODB
     Public Class [Property]
         Public Property Name As String
         Public Property Value As Object
-        Public Property Type As DataTypeEnum = DataTypeEnum.adVariant
-        Public Property Attributes As Integer
     End Class
 
     Public Class Properties
@@ -282,18 +266,12 @@ Namespace Global.ADODB
         Public Property CommandText As String = "" Implements _Command.CommandText
         Public Property CommandType As CommandTypeEnum = CommandTypeEnum.adCmdText Implements _Command.CommandType
         Public Property ActiveConnection As Object Implements _Command.ActiveConnection
-        Public Property CommandTimeout As Integer = 30
-        Public Property Name As String = ""
 
         Public Function Execute(Optional ByRef RecordsAffected As Object = Nothing, Optional ByRef Parameters As Object = Nothing, Optional Options As Integer = -1) As Recordset Implements _Command.Execute
             Dim c = TryCast(ActiveConnection, Connection)
             If c Is Nothing Then Throw Fail("Keine Verbindung für den Befehl.", -2146824577)
             Return c.Execute(CommandText, RecordsAffected, Options)
         End Function
-    End Class
-
-    Public Class CommandClass
-        Inherits Command
     End Class
 #End Region
 
@@ -307,12 +285,10 @@ Namespace Global.ADODB
         Friend BaseColumn As String = ""
         Friend IsKey As Boolean
         Friend IsAutoIncrement As Boolean
-        Friend AllowNull As Boolean = True
         Private ReadOnly _name As String
         Private ReadOnly _type As DataTypeEnum
         Private ReadOnly _size As Integer
         Friend _precision As Integer
-        Friend _scale As Integer
 
         Friend Sub New(owner As Recordset, ordinal As Integer, name As String, type As DataTypeEnum, size As Integer)
             Me.Owner = owner : Me.Ordinal = ordinal : _name = name : _type = type : _size = size
@@ -338,38 +314,6 @@ Namespace Global.ADODB
                 Return CByte(Math.Min(255, _precision))
             End Get
         End Property
-        Public ReadOnly Property NumericScale As Byte
-            Get
-                Return CByte(Math.Max(0, Math.Min(255, _scale)))
-            End Get
-        End Property
-        Public ReadOnly Property Attributes As Integer
-            Get
-                Dim a = FieldAttributeEnum.adFldUnknownUpdatable
-                If Not IsAutoIncrement AndAlso BaseTable <> "" Then a = a Or FieldAttributeEnum.adFldUpdatable
-                If AllowNull Then a = a Or FieldAttributeEnum.adFldIsNullable Or FieldAttributeEnum.adFldMayBeNull
-                If IsKey Then a = a Or FieldAttributeEnum.adFldKeyColumn
-                If _type = DataTypeEnum.adLongVarWChar OrElse _type = DataTypeEnum.adLongVarBinary Then a = a Or FieldAttributeEnum.adFldLong
-                Return a
-            End Get
-        End Property
-        Public ReadOnly Property ActualSize As Integer
-            Get
-                Dim v = Value
-                If v Is DBNull.Value Then Return 0
-                If TypeOf v Is String Then Return CStr(v).Length * 2
-                If TypeOf v Is Byte() Then Return DirectCast(v, Byte()).Length
-                Return _size
-            End Get
-        End Property
-        Public ReadOnly Property OriginalValue As Object
-            Get
-                Dim r = Owner.CurrentRow()
-                If r.HasVersion(DataRowVersion.Original) Then Return r(Ordinal, DataRowVersion.Original)
-                Return r(Ordinal)
-            End Get
-        End Property
-
         Public Property Value As Object
             Get
                 Return Owner.CurrentRow()(Ordinal)
@@ -599,9 +543,8 @@ Namespace Global.ADODB
         Private _sql As String = ""
 
         Public Property CursorLocation As CursorLocationEnum = CursorLocationEnum.adUseServer
-        Public Property CursorType As CursorTypeEnum = CursorTypeEnum.adOpenForwardOnly
-        Public Property LockType As LockTypeEnum = LockTypeEnum.adLockReadOnly
-        Public Property MaxRecords As Integer
+        Friend CursorType As CursorTypeEnum = CursorTypeEnum.adOpenForwardOnly
+        Friend LockType As LockTypeEnum = LockTypeEnum.adLockReadOnly
 
         Public Property ActiveConnection As Object
             Get
@@ -609,15 +552,6 @@ Namespace Global.ADODB
             End Get
             Set(value As Object)
                 _activeConnection = value
-            End Set
-        End Property
-
-        Public Property Source As Object
-            Get
-                Return _sql
-            End Get
-            Set(value As Object)
-                _sql = CStr(value)
             End Set
         End Property
 
@@ -736,6 +670,8 @@ Namespace Global.ADODB
                 ' MySQL: the reader's type name lacks the length, the schema has it
                 decl = Col(srow, "DataTypeName", decl)
                 Dim colSize = CInt(Val(Col(srow, "ColumnSize", "0")))
+                ' A TEXT/LONGTEXT column (a memo) comes as VARCHAR with IsLong and no size.
+                If Col(srow, "IsLong", "False") = "True" AndAlso Regex.IsMatch(decl, "^(VAR)?CHAR$", RegexOptions.IgnoreCase) Then decl = "LONGTEXT"
                 If Regex.IsMatch(decl, "^(VAR)?CHAR$", RegexOptions.IgnoreCase) Then decl &= "(" & colSize & ")"
                 If Regex.IsMatch(decl, "^(DECIMAL|NUMERIC)$", RegexOptions.IgnoreCase) Then decl &= "(" & CInt(Val(Col(srow, "NumericPrecision", "18"))) & "," & CInt(Val(Col(srow, "NumericScale", "0"))) & ")"
                 If decl.ToUpperInvariant().EndsWith("TEXT") AndAlso colSize > 0 AndAlso colSize <= 255 AndAlso decl.ToUpperInvariant() <> "TINYTEXT" Then decl = "VARCHAR(" & colSize & ")"
@@ -743,13 +679,12 @@ Namespace Global.ADODB
             End If
             Dim ado = StubProvider.AdoTypeOf(decl, netType, size, prec, scale, Server)
             Dim f As New Field(Me, i, name, CType(ado, DataTypeEnum), size)
-            f._precision = prec : f._scale = scale
+            f._precision = prec
             If srow IsNot Nothing Then
                 f.BaseTable = Col(srow, "BaseTableName", "")
                 f.BaseColumn = Col(srow, "BaseColumnName", "")
                 f.IsKey = Col(srow, "IsKey", "False") = "True"
                 f.IsAutoIncrement = Col(srow, "IsAutoIncrement", "False") = "True"
-                f.AllowNull = Col(srow, "AllowDBNull", "True") <> "False"
             End If
             Dim colName = name
             While _table.Columns.Contains(colName)
@@ -981,7 +916,8 @@ Namespace Global.ADODB
             _rows.Add(r)
             _pos = _rows.Count - 1
             _pending.Add(r)
-            If FieldList IsNot Nothing Then Update(FieldList, Values)
+            ' Missing.Value (an omitted argument passed on) is no field list.
+            If FieldList IsNot Nothing AndAlso Not TypeOf FieldList Is Reflection.Missing Then Update(FieldList, Values)
         End Sub
 
         Public Sub Update(Optional Fields As Object = Nothing, Optional Values As Object = Nothing)

@@ -32,9 +32,6 @@ Namespace Global.ADOX
     Public Enum ColumnAttributesEnum
         adColFixed = 1 : adColNullable = 2
     End Enum
-    Public Enum SortOrderEnum
-        adSortAscending = 1 : adSortDescending = 2
-    End Enum
 
     Friend Module AdoxErrors
         Friend Function Fail(message As String, Optional hr As Integer = StubProvider.E_FAIL) As COMException
@@ -74,9 +71,6 @@ Namespace Global.ADOX
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Load().GetEnumerator()
         End Function
-
-        Public Sub Refresh()
-        End Sub
     End Class
 
 #Region "Catalog"
@@ -280,10 +274,6 @@ Namespace Global.ADOX
                 Case Else : Return "VARCHAR(" & If(c.DefinedSize > 0, c.DefinedSize, 255) & ")"
             End Select
         End Function
-    End Class
-
-    Public Class CatalogClass
-        Inherits Catalog
     End Class
 
     Friend Class SqliteColumnDef
@@ -533,7 +523,6 @@ Namespace Global.ADOX
         Public Property Precision As Integer
         Public Property NumericScale As Byte
         Public Property Attributes As ColumnAttributesEnum
-        Public Property SortOrder As SortOrderEnum = SortOrderEnum.adSortAscending
         ''' <summary>For a key column: the column it refers to in the related table.</summary>
         Public Property RelatedColumn As String = ""
         Friend AutoIncFromDb As Boolean
@@ -695,8 +684,6 @@ Namespace Global.ADOX
         Public Property Name As String = ""
         Public Property PrimaryKey As Boolean
         Public Property Unique As Boolean
-        Public Property IndexNulls As Integer
-        Public Property Clustered As Boolean
         Friend ReadOnly ColumnList As New List(Of Column)
         Private ReadOnly _columns As Columns
 

@@ -16,11 +16,6 @@ Namespace Global.JRO
                 StubProvider.Execute(src, "VACUUM INTO '" & target.Replace("'", "''") & "'")
             End Using
         End Sub
-
-    End Class
-
-    Public Class JetEngineClass
-        Inherits JetEngine
     End Class
 
 End Namespace

@@ -16,7 +16,6 @@ Friend Module StubProvider
     ''' <summary>HRESULTs the program tests (Err.Number / ex.HResult).</summary>
     Friend Const E_FAIL As Integer = -2147467259                 ' 0x80004005, also "key exists"
     Friend Const DB_SEC_E_AUTH_FAILED As Integer = -2147217843   ' 0x80040E4D, wrong password
-    Friend Const DB_E_INTEGRITYVIOLATION As Integer = -2147217873 ' 0x80040E2F
     Friend Const DB_E_DUPLICATEID As Integer = -2147217816       ' 0x80040E68, object exists
     Friend Const DB_E_NOTABLE As Integer = -2147217865           ' 0x80040E37, no such table
     Friend Const DB_E_ERRORSINCOMMAND As Integer = -2147217900   ' 0x80040E14, syntax error
@@ -263,6 +262,8 @@ Friend Module StubProvider
     ''' </summary>
     Friend Function ToNativeSql(sql As String, conn As DbConnection) As String
         If sql Is Nothing OrElse Not IsSqlite(conn) Then Return sql
+        Dim xtab = Regex.Match(sql, "^\s*TRANSFORM\s+(?<agg>.+?)\s+(?<sel>SELECT\s.+?)\s+PIVOT\s+(?<piv>.+?)\s*;?\s*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        If xtab.Success Then sql = CrosstabToSelect(xtab, conn)
         Dim lits As New List(Of String)
         Dim code As New StringBuilder
         Dim i = 0
@@ -322,6 +323,7 @@ Friend Module StubProvider
         s = Regex.Replace(s, "\bLeft\s*\(", "vb_left(", Opt)
         s = Regex.Replace(s, "\bRight\s*\(", "vb_right(", Opt)
         s = Regex.Replace(s, "\bMod\b", "%", Opt)
+        s = IntegerDivision(s)
         s = s.Replace("&", "||")
         s = InlineSelectAliases(s, lits)
         NumberLiterals(s, lits, conn)
@@ -329,9 +331,9 @@ Friend Module StubProvider
         Return Regex.Replace(s, "([\x01\x02])(\d+)\1", Function(m) lits(CInt(m.Groups(2).Value)))
     End Function
 
-    ''' <summary>Jet stores a text literal written to a number column as that number, read in the
-    ''' user's format ('12,50' is 12.5); SQLite would keep the text. So in INSERT ... VALUES and
-    ''' UPDATE ... SET such a literal becomes the number.</summary>
+    ''' <summary>Jet stores a text literal written to a number or date column as that number or
+    ''' date, read in the user's format ('12,50' is 12.5); SQLite would keep the text. So in
+    ''' INSERT ... VALUES and UPDATE ... SET such a literal becomes the number or date.</summary>
     Private Sub NumberLiterals(s As String, lits As List(Of String), conn As DbConnection)
         Const Opt = RegexOptions.IgnoreCase Or RegexOptions.Singleline
         Dim ident = "(\x02\d+\x02|\w+)"
@@ -364,9 +366,15 @@ Friend Module StubProvider
             If Not lit.Success OrElse Not types.ContainsKey(unq(p(0))) Then Continue For
             Dim size, prec, scale As Integer
             Dim t = NetTypeOf(AdoTypeOf(types(unq(p(0))), Nothing, size, prec, scale))
-            If t Is GetType(String) OrElse t Is GetType(DateTime) OrElse t Is GetType(Boolean) OrElse t Is GetType(Byte()) OrElse t Is GetType(Guid) Then Continue For
-            Dim k = CInt(lit.Groups(1).Value), n As Double
-            If Double.TryParse(lits(k).Substring(1, lits(k).Length - 2).Replace("''", "'"), NumberStyles.Any, CultureInfo.CurrentCulture, n) Then lits(k) = n.ToString("R", CultureInfo.InvariantCulture)
+            Dim k = CInt(lit.Groups(1).Value), n As Double, d As DateTime
+            Dim text = lits(k).Substring(1, lits(k).Length - 2).Replace("''", "'")
+            If t Is GetType(DateTime) Then
+                ' A date column: the text in the user's date format ('14.12.2026 10:00:00').
+                If DateTime.TryParse(text, CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then lits(k) = "'" & d.ToString(JetDateFormat, CultureInfo.InvariantCulture) & "'"
+                Continue For
+            End If
+            If t Is GetType(String) OrElse t Is GetType(Boolean) OrElse t Is GetType(Byte()) OrElse t Is GetType(Guid) Then Continue For
+            If Double.TryParse(text, NumberStyles.Any, CultureInfo.CurrentCulture, n) Then lits(k) = n.ToString("R", CultureInfo.InvariantCulture)
         Next
     End Sub
 
@@ -405,6 +413,88 @@ Friend Module StubProvider
             End If
         Next
         Return s.Substring(0, head.Length) & String.Join(",", items) & s.Substring(fromAt)
+    End Function
+
+    ''' <summary>
+    ''' Jet's crosstab query TRANSFORM agg SELECT ... GROUP BY ... PIVOT expr, as one aggregate
+    ''' column per value of expr (sorted, Null as "&lt;&gt;"), in Access SQL for ToNativeSql.
+    ''' </summary>
+    Private Function CrosstabToSelect(m As Match, conn As DbConnection) As String
+        Dim sel = Regex.Match(m.Groups("sel").Value, "^SELECT\s+(?<list>.+?)\s+FROM\b(?<from>.*?)(?<group>\s+GROUP\s+BY\s+.+)?$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        Dim agg = Regex.Match(m.Groups("agg").Value.Trim(), "^(?<f>\w+)\s*\((?<arg>.*)\)$", RegexOptions.Singleline)
+        If Not sel.Success OrElse Not agg.Success Then Throw New COMException("Syntaxfehler in der TRANSFORM-Anweisung.", DB_E_ERRORSINCOMMAND)
+        Dim piv = m.Groups("piv").Value.Trim()
+        Dim values As New List(Of Object)
+        Using cmd = NewCommand(conn, ToNativeSql("SELECT DISTINCT " & piv & " FROM" & sel.Groups("from").Value & " ORDER BY 1", conn))
+            Using rd = cmd.ExecuteReader()
+                While rd.Read()
+                    values.Add(FromSql(rd.GetValue(0)))
+                End While
+            End Using
+        End Using
+        Dim arg = If(agg.Groups("arg").Value.Trim() = "*", "1", agg.Groups("arg").Value)
+        Dim cols As New List(Of String)
+        For Each v In values
+            Dim cond As String, name As String
+            If v Is DBNull.Value Then
+                cond = piv & " Is Null" : name = "<>"
+            ElseIf TypeOf v Is DateTime Then
+                cond = piv & " = #" & DirectCast(v, DateTime).ToString("MM\/dd\/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "#" : name = CStr(v)
+            ElseIf TypeOf v Is String Then
+                cond = piv & " = '" & CStr(v).Replace("'", "''") & "'" : name = CStr(v)
+            Else
+                cond = piv & " = " & Convert.ToString(v, CultureInfo.InvariantCulture) : name = Convert.ToString(v, CultureInfo.CurrentCulture)
+            End If
+            Dim cell = agg.Groups("f").Value & "(CASE WHEN " & cond & " THEN " & arg & " END)"
+            ' an empty cell of a crosstab is Null, also for Count
+            If agg.Groups("f").Value.Equals("Count", StringComparison.OrdinalIgnoreCase) Then cell = "NULLIF(" & cell & ", 0)"
+            cols.Add(cell & " AS [" & name.Replace("]", ")") & "]")
+        Next
+        Return "SELECT " & sel.Groups("list").Value & If(cols.Count > 0, ", " & String.Join(", ", cols), "") & " FROM" & sel.Groups("from").Value & sel.Groups("group").Value
+    End Function
+
+    ''' <summary>Access's integer division a \ b as vb_intdiv(a, b); the operands are
+    ''' a name, a number, or a call or bracket with its parentheses.</summary>
+    Private Function IntegerDivision(s As String) As String
+        Dim i = s.IndexOf("\"c)
+        While i >= 0
+            Dim a = i - 1
+            While a >= 0 AndAlso s(a) = " "c
+                a -= 1
+            End While
+            Dim aEnd = a
+            If a >= 0 AndAlso s(a) = ")"c Then
+                Dim depth = 0
+                Do
+                    If s(a) = ")"c Then depth += 1
+                    If s(a) = "("c Then depth -= 1
+                    a -= 1
+                Loop While a >= 0 AndAlso depth > 0
+            End If
+            While a >= 0 AndAlso (Char.IsLetterOrDigit(s(a)) OrElse s(a) = "_"c OrElse s(a) = "."c OrElse s(a) = ChrW(2))
+                a -= 1
+            End While
+            Dim b = i + 1
+            While b < s.Length AndAlso s(b) = " "c
+                b += 1
+            End While
+            Dim bStart = b
+            While b < s.Length AndAlso (Char.IsLetterOrDigit(s(b)) OrElse s(b) = "_"c OrElse s(b) = "."c OrElse s(b) = ChrW(2))
+                b += 1
+            End While
+            If b < s.Length AndAlso s(b) = "("c Then
+                Dim depth = 0
+                Do
+                    If s(b) = "("c Then depth += 1
+                    If s(b) = ")"c Then depth -= 1
+                    b += 1
+                Loop While b < s.Length AndAlso depth > 0
+            End If
+            Dim call_ = "vb_intdiv(" & s.Substring(a + 1, aEnd - a) & ", " & s.Substring(bStart, b - bStart) & ")"
+            s = s.Substring(0, a + 1) & call_ & s.Substring(b)
+            i = s.IndexOf("\"c, a + 1 + call_.Length)
+        End While
+        Return s
     End Function
 
     ''' <summary>The inside of an Access #date# literal: m/d/y with optional time, or y-m-d.</summary>
@@ -565,6 +655,10 @@ Friend Module StubProvider
             End If
             If t Is GetType(Guid) Then Return Guid.Parse(s)
             If t Is GetType(Byte()) Then Return Encoding.UTF8.GetBytes(s)
+            If server AndAlso s.Contains(",") AndAlso (Not s.Contains(".") OrElse s.LastIndexOf(","c) > s.LastIndexOf("."c)) Then
+                ' a number typed in the user's format ("12,5") on the server
+                ci = CultureInfo.CurrentCulture
+            End If
             Return Convert.ChangeType(Decimal.Parse(s, NumberStyles.Any, ci), t, ci)
         End If
         If t Is GetType(String) Then
@@ -1017,6 +1111,12 @@ End Class
     Protected Overrides Function Run(a() As Object) As Object
         If N(a(1)) Then Return DBNull.Value
         Return CLng(DatePart(CStr(a(0)), CDate(a(1))))
+    End Function
+End Class
+<SqliteFunction(Name:="vb_intdiv", Arguments:=2)> Friend Class SqlIntDiv : Inherits VbSqlFunction
+    Protected Overrides Function Run(a() As Object) As Object
+        If N(a(0)) OrElse N(a(1)) Then Return DBNull.Value
+        Return CLng(a(0)) \ CLng(a(1))
     End Function
 End Class
 <SqliteFunction(Name:="vb_oadate", Arguments:=1)> Friend Class SqlOADate : Inherits VbSqlFunction

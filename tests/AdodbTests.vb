@@ -79,17 +79,13 @@ Public Class AdodbTests
     Public Sub TestNewServerDatabaseOpensWithTablesRelationsAndMembers()
         InMain(Sub()
                    Dim d = NewServerDatabase()
-                   Try
-                       Check.AreEqual(d, GloDBLocalOrServer, "opened")
-                       CheckNewDatabase(True)
-                       Dim q = ViewsAndQueries("")
-                       Dim n = Enumerable.Range(0, q.GetLength(1)).Count(Function(i) q(0, i) <> "")
-                       Check.IsTrue(n > 0, "sample views made")
-                       Check.AreEqual(n, Catalog().Views.Count, "views in the catalog")
-                   Finally
-                       DBExecuteCommand("DROP DATABASE `" & Split(d, "/")(2) & "`")
-                       myfrmMain_Start.CloseDBase()
-                   End Try
+                   Check.AreEqual(d, GloDBLocalOrServer, "opened")
+                   CheckNewDatabase(True)
+                   Dim q = ViewsAndQueries("")
+                   Dim n = Enumerable.Range(0, q.GetLength(1)).Count(Function(i) q(0, i) <> "")
+                   Check.IsTrue(n > 0, "sample views made")
+                   Check.AreEqual(n, Catalog().Views.Count, "views in the catalog")
+                   myfrmMain_Start.CloseDBase()
                End Sub)
     End Sub
 
@@ -117,6 +113,71 @@ Public Class AdodbTests
                    DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT count(*) FROM Merker")
                    Check.AreEqual(1L, CLng(rs(0).Value), "query as table")
                    rs.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>Externe Tabellen verwalten: a table of another file copied (SELECT INTO ... IN)
+    ''' and linked (ADOX "Jet OLEDB:Create Link"); the link reads the other file as it is now.</summary>
+    Public Sub TestExternalTableCopiedAndLinked()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dim other = Path.Combine(TempDir(), "Andere.accdb")
+                   Dim cat As New ADOX.Catalog
+                   cat.Create(DBGetConnectionString(other))
+                   Dim conn = CType(cat.ActiveConnection, ADODB.Connection)
+                   conn.Execute("CREATE TABLE Adressen (ID INTEGER PRIMARY KEY, Ort VARCHAR(30))")
+                   conn.Execute("INSERT INTO Adressen VALUES (1, 'Köln')")
+                   myfrmMain_Start.Menu_ExterneTabellen(Catalog())
+                   myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Last().PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmEX_Tables)().Single()
+                   Dim shown = Answering(Sub()
+                                             f.laDBtoLink.Text = other
+                                             f.GetType().GetMethod("ListTableNamesFill", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+                                             f.listAuswahl.SelectedItem = "Adressen"
+                                             f.checkLink.Checked = False
+                                             f.btnCopyOrLink.PerformClick()
+                                             f.listAuswahl.SelectedItem = Nothing
+                                             f.listAuswahl.SelectedItem = "Adressen"
+                                             f.texNewName.Text = "Verlinkt"
+                                             f.checkLink.Checked = True
+                                             f.btnCopyOrLink.PerformClick()
+                                         End Sub)
+                   Check.AreEqual(0, shown.Count, String.Join(vbLf, shown))
+                   Check.AreEqual("#Adressen,#Verlinkt (LINK)", String.Join(",", f.listLinked.Items.Cast(Of String)()), "listed")
+                   conn.Execute("UPDATE Adressen SET Ort = 'Bonn'")
+                   conn.Close()
+                   Dim rs = GloADOConn.Execute("SELECT [#Adressen].Ort, [#Verlinkt].Ort FROM [#Adressen], [#Verlinkt]")
+                   Check.AreEqual("Köln|Bonn", rs(0).Value & "|" & rs(1).Value, "copy keeps, link follows")
+                   rs.Close()
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>Statistik 3: Jet's crosstab (TRANSFORM ... PIVOT) of members by decade of entry
+    ''' (YEAR(..)\10)*10 and salutation; empty cells stay empty as in Access.</summary>
+    Public Sub TestPivotCountsMembersByDecadeAndSalutation()
+        InMain(Sub()
+                   NewFileDatabase()
+                   For Each m In {"2|05/01/1995|Herr", "3|01/01/1999|Frau", "4|01/01/2003|Herr"}
+                       Dim p = m.Split("|"c)
+                       GloADOConn.Execute("INSERT INTO Mitglieder (MNr, Eintritt, Nachname, Anrede) VALUES (" & p(0) & ", #" & p(1) & "#, 'N', '" & p(2) & "')")
+                   Next
+                   GloADOConn.Execute("UPDATE Mitglieder SET Eintritt = #01/01/2021# WHERE MNr = 1")
+                   myfrmMain_Start.Statistik3()
+                   Dim f = Application.OpenForms.OfType(Of frmStati_Pivot)().Single()
+                   f.texDistance.Text = "10"
+                   f.coxFieldRow.SelectedItem = "Eintritt"
+                   f.coxFieldCol.SelectedItem = "Anrede"
+                   For i = 1 To 6
+                       f.chRowHeight.Checked = Not f.chRowHeight.Checked
+                   Next
+                   Dim grid = f.dgridPivot
+                   Check.AreEqual("Datenfeldinhalt,Gesamt,Frau,Herr,Herr/Frau", String.Join(",", grid.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText)), "columns")
+                   Dim rows = grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(If(TypeOf c.Value Is DBNull, "", c.Value)))))
+                   Check.AreEqual("1990|2|1|1|;2000|1||1|;2020|1|||1", String.Join(";", rows), "rows")
+                   f.Close()
                    myfrmMain_Start.CloseDBase()
                End Sub)
     End Sub

@@ -6,18 +6,20 @@
 Public Class DateiJobsTests
     ''' <summary>
     ''' Runs body answering its dialogs: frmDatei_OpenFile gets target (a file name or a server
-    ''' descriptor host/port/database/user/password) and OK, a message box Yes/OK (or No/Cancel),
-    ''' another dialog its accept button. Returns "caption|text" of each message box.
+    ''' descriptor host/port/database/user/password) and OK, Mono's fileDialog the name target, a
+    ''' message box Yes/OK (or No/Cancel), another dialog goes to handler or its accept button.
+    ''' Returns "caption|text" of each message box.
     ''' </summary>
-    Private Shared Function Dialogs(body As Action, Optional target As String = "", Optional accept As Boolean = True, Optional fileDialog As FileDialog = Nothing) As List(Of String)
+    Private Shared Function Dialogs(body As Action, Optional target As String = "", Optional accept As Boolean = True, Optional fileDialog As FileDialog = Nothing, Optional handler As Action(Of Form) = Nothing) As List(Of String)
         Dim shown As New List(Of String)
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         Dim ticker As New Timer With {.Interval = 50}
         AddHandler ticker.Tick,
             Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                Dim fileForm = If(fileDialog Is Nothing, Nothing, GetType(FileDialog).GetField("form", flags).GetValue(fileDialog))
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso (x.DialogResult = DialogResult.None OrElse x Is fileForm)).ToList()
                     Dim textField = f.GetType().GetField("msgbox_text", flags)
-                    If fileDialog IsNot Nothing AndAlso f Is GetType(FileDialog).GetField("form", flags).GetValue(fileDialog) Then
+                    If f Is fileForm Then
                         ' Mono's own file dialog: the name typed in, then its Open/Save button.
                         CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fileDialog), ComboBox).Text = target
                         CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fileDialog), Button).PerformClick()
@@ -39,6 +41,8 @@ Public Class DateiJobsTests
                         Dim buttons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
                         Dim yesNo = buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel
                         f.DialogResult = If(accept, If(yesNo, DialogResult.Yes, DialogResult.OK), If(yesNo, DialogResult.No, DialogResult.Cancel))
+                    ElseIf handler IsNot Nothing Then
+                        handler(f)
                     ElseIf accept AndAlso f.AcceptButton IsNot Nothing Then
                         f.AcceptButton.PerformClick()
                     Else
@@ -63,6 +67,11 @@ Public Class DateiJobsTests
         rs.Close()
     End Function
 
+    ''' <summary>The captions of the message boxes shown, "a;b".</summary>
+    Private Shared Function Captions(shown As List(Of String)) As String
+        Return String.Join(";", shown.Select(Function(s) Split(s, "|")(0)))
+    End Function
+
     ''' <summary>What DBaseOpen does after its check and the status bar: the menus enabled.</summary>
     Private Shared Sub AsAfterOpen()
         CallMain("SetMenueEnabled", True)
@@ -85,7 +94,7 @@ Public Class DateiJobsTests
                    NewFileDatabase()
                    AsAfterOpen()
                    Dim shown = Menu(myfrmMain_Start.FileOpenMenu, other)
-                   Check.AreEqual("Datenbank schließen", String.Join(";", shown.Select(Function(s) Split(s, "|")(0))), "close question")
+                   Check.AreEqual("Datenbank schließen", Captions(shown), "close question")
                    Check.AreEqual(other, GloDBLocalOrServer, "chosen file")
                    OpenBehindCheck()
                    Check.AreEqual(other, myfrmMain_Start.StatusZeile.Items("StatusDatenbank").Text, "status bar")
@@ -146,6 +155,83 @@ Public Class DateiJobsTests
                    Finally
                        Drop(d, clone)
                    End Try
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Datenbank kopieren across the kinds: a file copied onto the server, that
+    ''' server database copied back into a new file; each copy is opened with the members.</summary>
+    Public Sub TestCopyFileToServerAndBack()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Dim d = ServerDescriptor("cyvivan_test_" & Guid.NewGuid().ToString("N").Substring(0, 8))
+                   Try
+                       Check.AreEqual("Datenbank kopieren", Captions(Menu(myfrmMain_Start.FileCopyMenu, d)), "only the question")
+                       Check.IsTrue(GloDBLocalOrServer = d AndAlso GloServerSelected, "server copy opened")
+                       Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1"), "members on the server")
+                       OpenBehindCheck()
+                       AsAfterOpen()
+                       Dim back = Path.Combine(TempDir(), "Zurück.accdb")
+                       Check.AreEqual("Datenbank kopieren", Captions(Menu(myfrmMain_Start.FileCopyMenu, back)), "only the question")
+                       Check.IsTrue(GloDBLocalOrServer = back AndAlso Not GloServerSelected, "file copy opened")
+                       Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1"), "members in the file")
+                   Finally
+                       Drop(d)
+                   End Try
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Datenbank neu anlegen with a database open: its copy is opened without the
+    ''' members and bookings, the original keeps them.</summary>
+    Public Sub TestNewFromOpenDatabaseIsEmptyCopy()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   Dim neu = Path.Combine(TempDir(), "Neu.accdb")
+                   Check.AreEqual("Datenbank kopieren", Captions(Menu(myfrmMain_Start.FileNewMenu, neu)), "only the question")
+                   Check.AreEqual(neu, GloDBLocalOrServer, "new one opened")
+                   Check.AreEqual(0, CInt(Scalar("SELECT COUNT(*) FROM Mitglieder")), "no members")
+                   Check.AreEqual(1, CInt(Scalar("SELECT COUNT(*) FROM Abschnitt")), "one section left")
+                   Dim other As New ADODB.Connection
+                   DBOpenMyADODBConn(other, db)
+                   Check.AreEqual(1, CInt(Scalar("SELECT COUNT(*) FROM Mitglieder", other)), "original kept")
+                   other.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>A backup copy (name with "#date") is opened after its own question; on closing it
+    ''' becomes the current database when wished, the current one is kept as a new backup.</summary>
+    Public Sub TestBackupCopyOpenedAndPromotedOnClose()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   Dim backup = Path.Combine(Path.GetDirectoryName(db), "Verein#2026-0101-1200.accdb")
+                   File.Copy(db, backup)
+                   Dim conn As New ADODB.Connection
+                   DBOpenMyADODBConn(conn, backup)
+                   conn.Execute("UPDATE Mitglieder SET Nachname = 'Sicherung' WHERE MNr = 1")
+                   conn.Close()
+                   Dim written = File.GetLastWriteTime(db)
+                   Check.AreEqual("Datenbank öffnen;Datenbank schließen", Captions(Menu(myfrmMain_Start.FileOpenMenu, backup)), "questions")
+                   Check.AreEqual(backup, GloDBLocalOrServer, "backup opened")
+                   Check.AreEqual("Datensicherung;Datensicherung", Captions(Menu(myfrmMain_Start.FileCloseMenu)), "question and report")
+                   Dim kept = Path.Combine(Path.GetDirectoryName(db), "Verein#" & Format(written, "yyyy-MMdd-HHmm") & ".accdb")
+                   Check.IsTrue(Not File.Exists(backup) AndAlso File.Exists(kept), String.Join(", ", Directory.GetFiles(Path.GetDirectoryName(db))))
+                   DBOpenMyADODBConn(conn, db)
+                   Check.AreEqual("Sicherung", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1", conn), "backup is current")
+                   conn.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Copying a file database into the other file format (.accdb to .mdb) is refused: no
+    ''' file, the loaded database stays open.</summary>
+    Public Sub TestCopyToOtherFormatRefused()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   Dim target = Path.Combine(TempDir(), "Kopie.mdb")
+                   Menu(myfrmMain_Start.FileCopyMenu, target)
+                   Check.IsTrue(Not File.Exists(target) AndAlso GloDBLocalOrServer = db AndAlso GloADOConn.State = 1, "refused")
                End Sub)
     End Sub
 
@@ -251,6 +337,63 @@ Public Class DateiJobsTests
                    Check.AreEqual(CInt(Scalar("SELECT COUNT(*) FROM Mitglieder")), CInt(Scalar("SELECT COUNT(*) FROM Mitglieder", other)), "all members")
                    other.Close()
                    f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Standarddrucker festlegen: the CUPS printer PDF is listed and chosen as the
+    ''' default; a printer that does not exist is refused with the message.</summary>
+    Public Sub TestSetPrinterChoosesDefault()
+        InMain(Sub()
+                   Dim f As frmDatei_Printer = Nothing
+                   Dim shown = Dialogs(Sub()
+                                           myfrmMain_Start.DruckerMenu.PerformClick()
+                                           f = Application.OpenForms.OfType(Of frmDatei_Printer)().Single()
+                                           f.comboPrinter.SelectedIndex = -1
+                                           f.comboPrinter.SelectedItem = "PDF"
+                                       End Sub)
+                   Check.AreEqual("", String.Join(vbLf, shown), "messages")
+                   Check.IsTrue(File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("HOME"), ".cups", "lpoptions")).Contains("Default PDF"), "default printer")
+                   shown = Dialogs(Sub() f.WindowsStandardDrucker("Gibtsnicht"))
+                   Check.AreEqual("Standarddrucker|Zuordnung fehlgeschlagen", String.Join(vbLf, shown), "unknown printer")
+                   f.MyOK.Button1.PerformClick()
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Drucken (eigene Liste): a new list of members (frmDruck_Neu), a field's font
+    ''' changed (frmDruck_FieldProps), the list stored, printed to a text file, shown in the preview
+    ''' and printed on the default printer.</summary>
+    Public Sub TestDruckListeDesignStorePrint()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   myfrmMain_Start.DruckLMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDruck)().Single()
+                   Dialogs(Sub() f.btnNeu.PerformClick(), handler:=Sub(d) CType(d, frmDruck_Neu).myOK.Button1.PerformClick())
+                   Check.IsTrue(f.picListe.ObjektExist(), "list designed")
+                   f.texStoredListen.Text = "Testliste"
+                   Dim shown = Dialogs(Sub() f.btnListSpeichern.PerformClick())
+                   Check.AreEqual("Listenbeschreibung speichern|Gespeichert unter: Testliste", String.Join(vbLf, shown), "stored")
+                   Check.IsTrue(CStr(Scalar("SELECT Liste FROM Listen WHERE Name = 'Testliste'")).StartsWith("[Daten]"), "row in Listen")
+                   Check.IsTrue(f.lisStoredListen.Items.Contains("Testliste"), "listed")
+
+                   Dim txt = Path.Combine(TempDir(), "Liste.txt")
+                   shown = Dialogs(Sub() f.btnTextFile.PerformClick(), txt, fileDialog:=f.SaveFileDialog1)
+                   Check.AreEqual(txt & "|Fertig!", String.Join(vbLf, shown), "written")
+                   Check.IsTrue(File.ReadAllText(txt, GloEncoding).Contains("Mustermann"), File.ReadAllText(txt, GloEncoding))
+
+                   Dim pages = 0
+                   AddHandler f.PrintDocument1.PrintPage, Sub(s, e) pages += 1
+                   Dim ticks = 0
+                   ' The preview draws its pages once it is shown; it is closed when they are there.
+                   Dialogs(Sub() f.btnPreview.PerformClick(), handler:=Sub(d)
+                                                                          ticks += 1
+                                                                          If pages > 0 OrElse ticks > 100 Then d.Close()
+                                                                      End Sub)
+                   Check.AreEqual(1, pages, "preview page")
+                   ' The print dialog is confirmed; the status window while printing is left alone.
+                   Dialogs(Sub() f.btnPrint.PerformClick(), handler:=Sub(d) If d.AcceptButton IsNot Nothing Then d.AcceptButton.PerformClick())
+                   Check.AreEqual(2, pages, "printed page")
+                   f.MyCL.Button1.PerformClick()
                End Sub)
     End Sub
 

@@ -1,12 +1,13 @@
 ''' <summary>
 ''' The Kassenbuch menu's jobs run as a user runs them, through the main window's routines, on a
-''' new local database file and, for booking, on a MariaDB database.
+''' new local database file and, for booking and closing, on a MariaDB database. The sample
+''' database holds section 2026 with one booking "Übertrag vom Vorjahr" (1000 on Girokonto).
 ''' </summary>
 Public Class KassenbuchJobsTests
     ''' <summary>The rows of a query through GloADOConn, "a|b;c|d".</summary>
     Private Shared Function Rows(sql As String) As String
         Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(True, GloADOConn, rs, sql, False)
+        DBOpenADODBRecordSet(True, GloADOConn, rs, If(GloServerSelected, QueryConvert(sql, True), sql), False)
         Dim lines As New List(Of String)
         Do While Not rs.EOF
             lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) "" & rs.Fields(i).Value)))
@@ -16,26 +17,100 @@ Public Class KassenbuchJobsTests
         Return String.Join(";", lines)
     End Function
 
+    ''' <summary>
+    ''' Runs body answering its dialogs: message boxes OK/Yes (or Cancel/No), the input box with
+    ''' input, Mono's file dialogs with file, other dialogs with their accept button or closed.
+    ''' Returns "caption|text" of each message box.
+    ''' </summary>
+    Private Shared Function Dialogs(body As Action, Optional input As String = "", Optional file As String = "", Optional accept As Boolean = True) As List(Of String)
+        Dim shown As New List(Of String)
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim ticker As New Timer With {.Interval = 50}
+        AddHandler ticker.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                    Dim textField = f.GetType().GetField("msgbox_text", flags)
+                    Dim owner = If(f.GetType().GetField("owner", flags), f.GetType().BaseType.GetField("owner", flags))
+                    If textField IsNot Nothing Then
+                        shown.Add(f.Text & "|" & CStr(textField.GetValue(f)))
+                        Dim buttons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
+                        Dim yesNo = buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel
+                        f.DialogResult = If(accept, If(yesNo, DialogResult.Yes, DialogResult.OK), If(yesNo, DialogResult.No, DialogResult.Cancel))
+                    ElseIf TypeOf f Is frm_Inputbox Then
+                        CType(f, frm_Inputbox).teInput.Text = input
+                        CType(f, frm_Inputbox).myOK.Button1.PerformClick()
+                    ElseIf owner IsNot Nothing AndAlso TypeOf owner.GetValue(f) Is FileDialog Then
+                        ' Mono's own file dialog: the name typed in, then its Open/Save button.
+                        Dim fd = owner.GetValue(f)
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fd), ComboBox).Text = file
+                        CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fd), Button).PerformClick()
+                    ElseIf accept AndAlso f.AcceptButton IsNot Nothing Then
+                        f.AcceptButton.PerformClick()
+                    Else
+                        f.DialogResult = DialogResult.Cancel
+                    End If
+                Next
+            End Sub
+        ticker.Start()
+        Try
+            body()
+        Finally
+            ticker.Dispose()
+        End Try
+        Return shown
+    End Function
+
+    Private Shared Function Open(Of T As Form)(menu As Action) As T
+        Dim shown = Dialogs(menu)
+        Check.AreEqual("", String.Join(vbLf, shown), "messages on opening " & GetType(T).Name)
+        Return Application.OpenForms.OfType(Of T)().Last()
+    End Function
+
     ''' <summary>Kassenbuch > buchen: fills the mask and presses Buchen; returns the messages shown.</summary>
-    Private Shared Function Book(position As String, zweck As String, betrag As String) As List(Of String)
-        Dim shown = Answering(Sub() myfrmMain_Start.KBMaske())
+    Private Shared Function Book(position As String, zweck As String, betrag As String, Optional mitglied As Integer = 0) As List(Of String)
+        Dim shown = Dialogs(Sub() myfrmMain_Start.KBMaske())
         With myfrmKB_Maske
             .coxPosition.Text = position
-            .MyTexZweck.MyText = zweck
-            .MyTexBetrag.MyText = betrag
-            shown.AddRange(Answering(Sub() .btnBuchen.PerformClick()))
+            If mitglied > 0 Then
+                .chMitglied.Checked = True
+                .coxMitgl.SelectedIndex = .coxMitgl.FindString(MitgliedPlusID(mitglied, False))
+                .chKonto.Checked = False
+            End If
+            Type(.MyTexZweck, zweck)
+            Type(.MyTexBetrag, betrag)
+            shown.AddRange(Dialogs(Sub() .btnBuchen.PerformClick()))
         End With
         Return shown
     End Function
 
+    ''' <summary>Types text into the box key by key, through its key handler.</summary>
+    Private Shared Sub Type(box As MyTextbox, text As String)
+        box.MyText = ""
+        For Each c In text
+            Dim e As New KeyPressEventArgs(c)
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box.TextBox1, {e})
+            If Not e.Handled Then box.TextBox1.AppendText(c)
+        Next
+    End Sub
+
+    Private Shared Function FirstMember() As Integer
+        Return CInt(Rows("SELECT MIN(MNr) FROM Mitglieder"))
+    End Function
+
+    Private Shared Function Shown(g As DataGridView, ParamArray cols() As Integer) As String
+        Return String.Join(";", g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+            Select(Function(r) String.Join("|", cols.Select(Function(c) CStr(r.Cells(c).FormattedValue)))))
+    End Function
+
+    ' ---- 15 Kassenbuch > buchen --------------------------------------------------------------
+
     Private Shared Sub BookAndReadBack()
         Dim before = CInt(Rows("SELECT COUNT(*) FROM Kassenbuch"))
-        Dim shown = Book("Spenden", "Spende Müller", "25,50")
-        Check.AreEqual("", String.Join(vbLf, shown), "messages")
+        Check.AreEqual("", String.Join(vbLf, Book("Spenden", "Spende Müller", "25,50")), "messages")
         Check.AreEqual(before + 1, CInt(Rows("SELECT COUNT(*) FROM Kassenbuch")), "rows")
-        Dim row = Rows("SELECT Kassenbuch.Verwendungszweck, Kassenbuch.Betrag, Position.NameI, Konto.NameI, Kassenbuch.Datum FROM (Kassenbuch INNER JOIN [Position] ON Kassenbuch.[Position] = [Position].ID) INNER JOIN Konto ON Kassenbuch.Konto = Konto.ID WHERE Verwendungszweck = 'Spende Müller'").Split("|"c)
-        Check.AreEqual("Spende Müller|25,50|Spenden|Girokonto|" & Today.ToShortDateString(),
-                       row(0) & "|" & Format(CDec(row(1)), "0.00") & "|" & row(2) & "|" & row(3) & "|" & CDate(row(4)).ToShortDateString(), "booked")
+        Dim row = Rows("SELECT Kassenbuch.Verwendungszweck, Kassenbuch.Betrag, [Position].NameI, Konto.NameI, Kassenbuch.Datum, Kassenbuch.Folge FROM (Kassenbuch INNER JOIN [Position] ON Kassenbuch.[Position] = [Position].ID) INNER JOIN Konto ON Kassenbuch.Konto = Konto.ID WHERE Verwendungszweck = 'Spende Müller'").Split("|"c)
+        Check.AreEqual("Spende Müller|25,50|Spenden|Girokonto|" & Today.ToShortDateString() & "|2",
+                       row(0) & "|" & Format(CDec(row(1)), "0.00") & "|" & row(2) & "|" & row(3) & "|" & CDate(row(4)).ToShortDateString() & "|" & row(5), "booked")
     End Sub
 
     Public Sub TestBuchenBooksEntryOnFile()
@@ -49,6 +124,252 @@ Public Class KassenbuchJobsTests
         InMain(Sub()
                    NewServerDatabase()
                    BookAndReadBack()
+               End Sub)
+    End Sub
+
+    ' ---- 14 Kassenbuch > anzeigen ------------------------------------------------------------
+
+    Public Sub TestTabelleShowsBookingsWithBalanceAndDeletes()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Book("Miete", "Miete Januar", "-300")
+                   Dim f = Open(Of frmKB_DataGrid)(Sub() myfrmMain_Start.KBTabelle())
+                   ' The booking rows with the running balance, then the sum row.
+                   Check.AreEqual("Übertrag vom Vorjahr|1.000,00 €|1.000,00 €;Miete Januar|-300,00 €|700,00 €;2 Buchungen|700,00 €|700,00 €",
+                                  Shown(f.dgridKBuch, 5, 12, 15), "grid")
+                   f.dgridKBuch.ClearSelection()
+                   f.dgridKBuch.Rows(1).Selected = True
+                   Check.AreEqual("Datensatz löschen|Wollen Sie wirklich die ausgewählte Buchung löschen?", String.Join(vbLf, Dialogs(Sub() f.btnDelete.PerformClick())), "question")
+                   Check.AreEqual("Übertrag vom Vorjahr", Rows("SELECT Verwendungszweck FROM Kassenbuch"), "left in the database")
+                   Check.AreEqual("Übertrag vom Vorjahr|1.000,00 €;1 Buchungen|1.000,00 €", Shown(f.dgridKBuch, 5, 12), "grid after delete")
+               End Sub)
+    End Sub
+
+    ' ---- 16 Buchungen auswählen --------------------------------------------------------------
+
+    Public Sub TestQuerySelectsBookingsByPurpose()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Book("Spenden", "Spende Müller", "20")
+                   Book("Spenden", "Spende Meier", "30")
+                   Dim grid = Open(Of frmKB_DataGrid)(Sub() myfrmMain_Start.KBTabelle())
+                   Dim f = Open(Of frmKB_Query)(Sub() myfrmMain_Start.KBQuery())
+                   f.rad2Zweck.Checked = True
+                   f.MyTexZweck.MyText = "Spende M"
+                   f.btnQueryTest.PerformClick()
+                   Check.AreEqual("Anzahl der ausgewählten Buchungen: 2", f.Text, "test count")
+                   f.MyTexZweck.MyText = "Müller"
+                   Check.AreEqual("", String.Join(vbLf, Dialogs(Sub() f.MyOK.Button1.PerformClick())), "messages")
+                   Check.IsTrue(GloKBQuery.Contains("LIKE '%Müller%'"), GloKBQuery)
+                   ' The grid shows the selection (reference 4).
+                   grid.MyQSelection.MyRefValue = 4
+                   Check.AreEqual("Spende Müller;", Shown(grid.dgridKBuch, 5), "selected")
+               End Sub)
+    End Sub
+
+    Public Sub TestQueryWithoutHitKeepsDefault()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dim f = Open(Of frmKB_Query)(Sub() myfrmMain_Start.KBQuery())
+                   f.rad2Zweck.Checked = True
+                   f.MyTexZweck.MyText = "nirgends"
+                   Check.AreEqual("Buchungen auswählen|Keine Buchung gefunden.", String.Join(vbLf, Dialogs(Sub() f.MyOK.Button1.PerformClick())), "message")
+                   Check.AreEqual("", GloKBQuery, "query")
+               End Sub)
+    End Sub
+
+    ' ---- 17 Kontostände / Haushaltspositionen ------------------------------------------------
+
+    Public Sub TestKontenAndPositionenShowSums()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Book("Spenden", "Spende", "50")
+                   Book("Porto", "Briefmarken", "-12,40")
+                   Dim konten = Open(Of frmKB_KontPos)(Sub() myfrmMain_Start.KontenShow())
+                   Check.IsTrue(Shown(konten.datgridKoPo, 1, 2, 3).StartsWith("Girokonto|3|1.037,60"), Shown(konten.datgridKoPo, 1, 2, 3))
+                   Dim pos = Open(Of frmKB_KontPos)(Sub() myfrmMain_Start.PositionenShow())
+                   Dim rowsShown = Shown(pos.datgridKoPo, 1, 2, 3).Split(";"c)
+                   Check.IsTrue(rowsShown.Contains("Spenden|1|50,00 €"), String.Join(";", rowsShown))
+                   Check.IsTrue(rowsShown.Contains("Porto|1|-12,40 €"), String.Join(";", rowsShown))
+               End Sub)
+    End Sub
+
+    ' ---- 18 Jahresübersicht ------------------------------------------------------------------
+
+    Public Sub TestJahresuebersichtSumsByMonthAndDrawsChart()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Book("Spenden", "Spende", "120")
+                   Dim f = Open(Of frmKB_Jahresübersicht)(Sub() myfrmMain_Start.MonateShow())
+                   Dim row = f.dgridInfo.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "Spenden")
+                   Check.AreEqual(120D, CDec(row.Cells(Today.Month + 1).Value), "month of the booking")
+                   f.dgridInfo.ClearSelection()
+                   row.Selected = True
+                   f.btnGraf.PerformClick()
+                   Check.IsTrue(myfrmGrafik.Visible, "chart shown")
+               End Sub)
+    End Sub
+
+    ' ---- 20 Kassenabschluss, 19 Kassenbuch auswählen -----------------------------------------
+
+    Private Shared Sub CloseAndSwitchBack()
+        Book("Spenden", "Spende", "50")
+        Dim old = GloKBAbschnitt
+        Dim shown = Dialogs(Sub() myfrmMain_Start.KBAbschluss(), "2027")
+        Check.AreEqual("", String.Join(vbLf, shown), "messages")
+        Check.IsTrue(GloKBAbschnitt <> old, "new section is current")
+        ' The new section starts with the balance of each account of the plan.
+        Check.AreEqual("1|Anfangskassenstand|Girokonto|1050|Abschluß von 2026",
+                       Rows("SELECT Kassenbuch.BuchNr, [Position].NameI, Konto.NameI, Kassenbuch.Betrag, Kassenbuch.Verwendungszweck FROM (Kassenbuch INNER JOIN [Position] ON Kassenbuch.[Position] = [Position].ID) INNER JOIN Konto ON Kassenbuch.Konto = Konto.ID WHERE Abschnitt = " & GloKBAbschnitt), "opening booking")
+        Check.AreEqual(Rows("SELECT [Position], Folge, HPlan0 FROM Haushaltsplan WHERE Abschnitt = " & old & " ORDER BY Folge"),
+                       Rows("SELECT [Position], Folge, HPlan0 FROM Haushaltsplan WHERE Abschnitt = " & GloKBAbschnitt & " ORDER BY Folge"), "plan copied")
+        ' Kassenbuch > auswählen back to 2026.
+        Dim f = Open(Of frmKB_Select)(Sub() myfrmMain_Start.KBSelect())
+        Check.AreEqual("2027,2026", String.Join(",", f.coxBücher.Items.Cast(Of String)()), "sections")
+        f.coxBücher.Text = "2026"
+        f.mybtnOK.Button1.PerformClick()
+        Check.AreEqual(old, GloKBAbschnitt, "section chosen")
+        Check.AreEqual("2026", myfrmMain_Start.StatusZeile.Items("StatusKB").Text, "status bar")
+    End Sub
+
+    Public Sub TestAbschlussOpensNextSectionOnFile()
+        InMain(Sub()
+                   NewFileDatabase()
+                   CloseAndSwitchBack()
+               End Sub)
+    End Sub
+
+    Public Sub TestAbschlussOpensNextSectionOnServer()
+        InMain(Sub()
+                   NewServerDatabase()
+                   CloseAndSwitchBack()
+               End Sub)
+    End Sub
+
+    Public Sub TestAbschlussRejectsExistingNameAndSelectRenames()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dim shown = Dialogs(Sub() myfrmMain_Start.KBAbschluss(), "2026")
+                   Check.IsTrue(shown.Single().StartsWith("Kassenabschluss|Das Kassenbuch für 2026 existiert bereits!"), String.Join(vbLf, shown))
+                   Check.AreEqual("1", Rows("SELECT COUNT(*) FROM Abschnitt"), "no new section")
+                   Dim f = Open(Of frmKB_Select)(Sub() myfrmMain_Start.KBSelect())
+                   Dialogs(Sub() f.btnRename.PerformClick(), "Jahr2026")
+                   Check.AreEqual("Jahr2026", Rows("SELECT NameI FROM Abschnitt"), "renamed")
+               End Sub)
+    End Sub
+
+    ' ---- 11 Datei > Drucken (Kassenbuch) -----------------------------------------------------
+
+    Public Sub TestDruckKassenbuchIntoFile()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Book("Spenden", "Spende Müller", "25")
+                   Dim f = Open(Of frmKB_Print)(Sub() myfrmMain_Start.DruckKassenbuch())
+                   Dim file = Path.Combine(TempDir(), "kassenbuch.txt")
+                   f.radKBuch.Checked = True
+                   f.checkDatei.Checked = True
+                   Dim shown = Dialogs(Sub() f.btnPreview.PerformClick(), file:=file)
+                   Check.AreEqual("Druck in Datei|Fertig!", String.Join(vbLf, shown), "messages")
+                   Dim text = IO.File.ReadAllText(file, GloEncoding)
+                   For Each part In {"Kassenbuch", "Übertrag vom Vorjahr", "Spende Müller", "1.000,00 €", "25,00 €"}
+                       Check.IsTrue(text.Contains(part), part & " in " & text)
+                   Next
+               End Sub)
+    End Sub
+
+    ' ---- 21 Zuwendungsbestätigungen ----------------------------------------------------------
+
+    Public Sub TestZuwendungenFromPositionIntoFile()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dim m = FirstMember()
+                   Check.AreEqual("", String.Join(vbLf, Book("Spenden", "Spende", "75", m)), "booking")
+                   Dim f = Open(Of frmKB_Spenden)(Sub() CallMain("DetailRechnungen", False))
+                   f.tabctrSpenden.SelectedIndex = 1
+                   f.listPos.SelectedItem = "Spenden"
+                   f.btnTest.PerformClick()
+                   Check.AreEqual("1", f.laCountSingle.Text.Trim(), "found")
+                   f.btnAdd.PerformClick()
+                   Check.AreEqual(m & "|75", Rows("SELECT ID, Betrag FROM Zuwendungen"), "collected")
+                   Dim shown = Dialogs(Sub() f.btnEditor.PerformClick())
+                   Dim text = IO.File.ReadAllText(PathNameLong(f.texFName.Text), GloEncoding)
+                   Check.IsTrue(text.Contains("75"), text)
+               End Sub)
+    End Sub
+
+    ' ---- 22 Anlagen verwalten ----------------------------------------------------------------
+
+    Public Sub TestAnlagenShowsReceiptsOfBookings()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dim id = Rows("SELECT MIN(ID) FROM Kassenbuch")
+                   GloADOConn.Execute("INSERT INTO AnlKassenbuch (RelaID, Anlage) VALUES (" & id & ", 'Beleg1.pdf')")
+                   Dim f = Open(Of frm_RecordsGrid)(Sub() CallMain("KBAnlagen"))
+                   Dim g = f.MyGridRecord.DataGrid
+                   Check.IsTrue(Shown(g, 0, 1, 2).Contains("Beleg1.pdf"), Shown(g, 0, 1, 2))
+               End Sub)
+    End Sub
+
+    ' ---- 58 Kontoauszüge: MT940, CSV, Übertragen ---------------------------------------------
+
+    Public Sub TestMT940StatementLineBookedWithNewAccount()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dialogs(Sub() myfrmMain_Start.KBMaske())
+                   myfrmKB_Maske.btnMT940.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmKB_MT940)().Single()
+                   Dim file = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "kontoauszug.sta")
+                   Dialogs(Sub() f.btnDatRead.PerformClick(), file:=file)
+                   Check.AreEqual("12030000|1234567890|UNBEKANNT|15.03.2026|-12,50|20|00UEBERWEISUNG 20Porto Briefmarken;12030000|1234567890|UNBEKANNT|16.03.2026|150,00|51|00GUTSCHRIFT 20Spende Max Muster",
+                                  Shown(f.dgridMT940, 0, 1, 2, 3, 4, 5, 6).Replace(" €", ""), "statement lines")
+                   f.dgridMT940.ClearSelection()
+                   f.dgridMT940.Rows(1).Selected = True
+                   Dialogs(Sub() f.btnBuchen.PerformClick(), "Vereinskonto")
+                   Check.AreEqual("Vereinskonto|12030000|1234567890", Rows("SELECT NameI, Bankleitzahl, Kontonummer FROM Konto WHERE NameI = 'Vereinskonto'"), "new account")
+                   myfrmKB_Maske.coxPosition.Text = "Spenden"
+                   Check.AreEqual("", String.Join(vbLf, Dialogs(Sub() myfrmKB_Maske.btnBuchen.PerformClick())), "booking")
+                   Dim row = Rows("SELECT Kassenbuch.Betrag, Kassenbuch.Datum, Konto.NameI FROM Kassenbuch INNER JOIN Konto ON Kassenbuch.Konto = Konto.ID WHERE Verwendungszweck = '00GUTSCHRIFT 20Spende Max Muster'").Split("|"c)
+                   Check.AreEqual("150|16.03.2026|Vereinskonto", CDec(row(0)) & "|" & CDate(row(1)).ToShortDateString() & "|" & row(2), "booked")
+               End Sub)
+    End Sub
+
+    Public Sub TestCSVLineFillsMaskAndIsBooked()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dialogs(Sub() myfrmMain_Start.KBMaske())
+                   myfrmKB_Maske.btnCSV.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmKB_CSV)().Single()
+                   Dim file = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "kontoauszug.csv")
+                   Dialogs(Sub() f.btnRead.PerformClick(), file:=file)
+                   Check.AreEqual(3, f.dgridMT940.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow), "lines read")
+                   ' The user drags the columns into the order date, purpose, amount.
+                   f.dgridMT940.Columns(1).DisplayIndex = 0
+                   f.dgridMT940.Columns(0).DisplayIndex = 0
+                   ' Picking a line copies date, purpose and amount into the mask (the header is
+                   ' not copied).
+                   f.dgridMT940.Rows(2).Selected = True
+                   Check.AreEqual("Mitgliedsbeitrag Muster", myfrmKB_Maske.MyTexZweck.MyText, "purpose")
+                   myfrmKB_Maske.coxPosition.Text = "Beitrag KTO"
+                   Check.AreEqual("", String.Join(vbLf, Dialogs(Sub() myfrmKB_Maske.btnBuchen.PerformClick())), "booking")
+                   Dim row = Rows("SELECT Betrag, Datum FROM Kassenbuch WHERE Verwendungszweck = 'Mitgliedsbeitrag Muster'").Split("|"c)
+                   Check.AreEqual("60|02.03.2026", CDec(row(0)) & "|" & CDate(row(1)).ToShortDateString(), "booked")
+               End Sub)
+    End Sub
+
+    Public Sub TestUebertragenAddsBookingsToMemberField()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dim m = FirstMember()
+                   Book("Beitrag KTO", "Beitrag", "40", m)
+                   Dim before = CDec("0" & Rows("SELECT [Beitrag KTO] FROM Mitglieder WHERE MNr = " & m))
+                   Dim f = New frmKB_Übertragen()
+                   f.Show()
+                   f.coxPosition.Text = "Beitrag KTO"
+                   f.coxFields.Text = "Beitrag KTO"
+                   f.radAdd.Checked = True
+                   Dim shown = Dialogs(Sub() f.btnStart.PerformClick())
+                   Check.AreEqual("Buchungen zuweisen|Wollen Sie die gefundenen  1 Buchungen" & vbCrLf & "dem Mitglieder-Datenfeld zuweisen.", String.Join(vbLf, shown), "question")
+                   Check.AreEqual(before + 40, CDec(Rows("SELECT [Beitrag KTO] FROM Mitglieder WHERE MNr = " & m)), "member field")
                End Sub)
     End Sub
 End Class

@@ -65,12 +65,14 @@ Public Class MGJobsTests
     Private Shared Function WithDialog(Of T As Form)(body As Action, onDialog As Action(Of T)) As List(Of String)
         Dim shown As New List(Of String)
         Dim failure As Exception = Nothing
+        Dim handed As New HashSet(Of Form)
         Dim ticker As New Timer With {.Interval = 50}
         AddHandler ticker.Tick,
             Sub()
                 For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
                     If f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm" Then Continue For
                     If TypeOf f Is T Then
+                        If Not handed.Add(f) Then Continue For
                         Try
                             onDialog(CType(f, T))
                         Catch ex As Exception
@@ -97,16 +99,19 @@ Public Class MGJobsTests
 
     ''' <summary>Runs body; types file into the file dialog it opens and presses its Save/Open
     ''' button, answers message boxes with OK/Yes. Returns the captions of the message boxes.</summary>
-    Private Shared Function WithFile(dialog As FileDialog, file As String, body As Action) As List(Of String)
+    Private Shared Function WithFile(file As String, body As Action) As List(Of String)
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         Dim ticker As New Timer With {.Interval = 50}
         AddHandler ticker.Tick,
             Sub()
-                Dim form = CType(GetType(CommonDialog).GetField("form", flags).GetValue(dialog), Form)
-                If form Is Nothing OrElse Not form.Visible Then Exit Sub
-                ticker.Stop()
-                CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = file
-                GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(dialog, {dialog, EventArgs.Empty})
+                For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToList()
+                    Dim owner = GetType(Form).Assembly.GetType("System.Windows.Forms.CommonDialog+DialogForm").GetField("owner", flags)
+                    Dim dialog = TryCast(If(owner.DeclaringType.IsInstanceOfType(form), owner.GetValue(form), Nothing), FileDialog)
+                    If dialog Is Nothing Then Continue For
+                    ticker.Stop()
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = file
+                    GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(dialog, {dialog, EventArgs.Empty})
+                Next
             End Sub
         ticker.Start()
         Try
@@ -254,7 +259,7 @@ Public Class MGJobsTests
                    Dim rows = f.dgridSEPA.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "|" & CDec(r.Cells(3).Value).ToString("0.00") & "|" & CStr(r.Cells(6).Value)).ToList()
                    Check.AreEqual("Beispiel, Berta|60,00|DE17100500000123456789;Zander, Karl|20,00|DE29100100100987654321", String.Join(";", rows), "debits")
                    Dim sepa = Path.Combine(Path.GetDirectoryName(db), "Lastschrift.xml")
-                   WithFile(f.SaveFileDialog1, sepa, Sub() f.btnDatWrite.PerformClick())
+                   WithFile(sepa, Sub() f.btnDatWrite.PerformClick())
                    Dim xml = XDocument.Load(sepa)
                    Dim ns As XNamespace = "urn:iso:std:iso:20022:tech:xsd:pain.008.001.02"
                    Check.AreEqual("2", xml.Descendants(ns + "NbOfTxs").First().Value, "count")
@@ -284,8 +289,118 @@ Public Class MGJobsTests
                                                              Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.FormattedValue)))))
                    Check.AreEqual("2|01.09.2026|BeitragBTG/KTO|Umlage;1|01.03.2026|BeitragBTG/KTO|Beitrag 2026", rows(f.MyEinzugsparameter), "runs")
                    Check.AreEqual("Beispiel|Berta|Umlage|15,00 €", rows(f.MyEinzugsdaten), "debits of the newest run")
-                   f.MyEinzugsparameter.DataGrid.Rows(1).Selected = True
+                   f.MyEinzugsparameter.DataGrid.CurrentCell = f.MyEinzugsparameter.DataGrid.Rows(1).Cells(1)
                    Check.AreEqual("Mustermann|Max|Jahresbeitrag|120,00 €;Beispiel|Berta|Jahresbeitrag|60,00 €", rows(f.MyEinzugsdaten), "debits of the chosen run")
+                   f.Close()
+               End Sub)
+    End Sub
+    ''' <summary>Serienbrief: a sample set of fields is chosen; the editor shows the data and Yes
+    ''' writes the control file, a header and one line per member.</summary>
+    Public Sub TestSerienbriefWritesControlFileOfSampleSet()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   AddMember("Beispiel", "Berta", "Ort", "Köln")
+                   myfrmMain_Start.SerienbriefMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmMG_Serienbrief)().Single()
+                   f.btnBeispiele.PerformClick()
+                   f.lisStoredSerien.SelectedItem = "Bsp: Anschrift"
+                   Check.AreEqual("MNr.MNr|MNr.Anrede|MNr.Titel|MNr.Vorname|MNr.Nachname|MNr.Straße|MNr.Postleitzahl|MNr.Ort|MNr.Zusatzadresse",
+                                  String.Join("|", f.liAusgeben.Items.Cast(Of String)()), "fields of the set")
+                   Dim target = Path.Combine(Path.GetDirectoryName(db), "Anschrift.txt")
+                   f.texFName.Text = target
+                   Dim seen = ""
+                   Dim shown = WithDialog(Of frmTextEditor)(Sub() f.btnEditor.PerformClick(),
+                                                           Sub(ed)
+                                                               seen = ed.teText.Text
+                                                               ed.myCL.Button1.PerformClick()
+                                                           End Sub)
+                   Check.AreEqual("Serienbriefdatei", String.Join(";", shown), "asked to save")
+                   Check.AreEqual(seen, File.ReadAllText(target, GloEncoding), "file as shown")
+                   Dim lines = seen.Split({vbCrLf}, StringSplitOptions.None)
+                   Check.AreEqual("MNr.MNr;MNr.Anrede;MNr.Titel;MNr.Vorname;MNr.Nachname;MNr.Straße;MNr.Postleitzahl;MNr.Ort;MNr.Zusatzadresse", lines(0), "header")
+                   Check.AreEqual("2;;;Berta;Beispiel;;;Köln;", lines(1), "member line")
+                   Check.AreEqual("2", f.laBriefe.Text, "letters")
+                   f.Close()
+               End Sub)
+    End Sub
+    ''' <summary>Konten minus Beiträge: each active member's account (KTO) is charged its fee (BTG);
+    ''' with "zurück" checked, the fee is added back.</summary>
+    Public Sub TestKontenMinusBeitraegeChargesAndRestoresAccounts()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Dim berta = AddMember("Beispiel", "Berta", "BeitragBTG", 60D, "BeitragKTO", 10D)
+                   Dim run = Sub(back As Boolean)
+                                 WithDialog(Of frmMG_SOLLmIST)(Sub() myfrmMain_Start.KTOminBTGMenu.PerformClick(),
+                                                               Sub(d)
+                                                                   d.coxSOLLIST.SelectedItem = "BeitragKTO"
+                                                                   If back Then Raise(d.chBack, "OnClick", EventArgs.Empty)
+                                                                   Check.AreEqual(back, d.Label1.ForeColor = Color.Red, "warning shown")
+                                                                   ' posted: the questions it asks are answered by the ticker
+                                                                   d.BeginInvoke(Sub()
+                                                                                     d.myOK.Button1.PerformClick()
+                                                                                     d.myCL.Button1.PerformClick()
+                                                                                 End Sub)
+                                                               End Sub)
+                             End Sub
+                   run(False)
+                   Check.AreEqual(-50D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=" & berta)), "charged")
+                   Check.AreEqual(-240D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=1")), "sample member charged (-120 - 120)")
+                   run(True)
+                   Check.AreEqual(10D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=" & berta)), "restored")
+               End Sub)
+    End Sub
+    ''' <summary>Datenbanken vergleichen: another database file is chosen; the differing fields of
+    ''' the member are marked and copied from the right side to the open database.</summary>
+    Public Sub TestCompareCopiesDifferingFieldsFromOtherDatabase()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   Dim other = Path.Combine(TempDir(), "Kopie.accdb")
+                   File.Copy(db, other)
+                   Dim conn As New ADODB.Connection
+                   DBOpenMyADODBConn(conn, other)
+                   conn.Execute("UPDATE Mitglieder SET Ort='Bonn', Mobil='0170 1' WHERE MNr=1")
+                   conn.Close()
+                   WithFile(other, Sub() myfrmMain_Start.DBCompareMenu.PerformClick())
+                   Dim f = Application.OpenForms.OfType(Of frmDB_Compare)().Single()
+                   Dim red = Function(g As DataGridView) String.Join(",", g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Cells(3).Style.ForeColor = Color.Red).Select(Function(r) CStr(r.Cells(0).Value)))
+                   Check.AreEqual("Ort,Mobil", red(f.datgridOrg), "differences marked")
+                   f.chNoMsgCmp.Checked = True
+                   f.btnCmp2Org.PerformClick()
+                   Check.AreEqual("", red(f.datgridOrg), "no differences left")
+                   Check.AreEqual("Bonn", Scalar("SELECT Ort FROM Mitglieder WHERE MNr=1"), "copied")
+                   Check.AreEqual("0170 1", Scalar("SELECT WertNeu FROM Logbuch WHERE Datenfeld='Mobil'"), "logged")
+                   f.Close()
+               End Sub)
+    End Sub
+    ''' <summary>Gruppen > Datenaustausch: the sum of the members' fees per group is written into the
+    ''' groups; the task is stored for later use.</summary>
+    Public Sub TestAustauschSumsMemberFeesIntoGroups()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   GloADOConn.Execute("ALTER TABLE Mitglieder ADD COLUMN GNr_Bezirk INTEGER")
+                   GloADOConn.Execute("INSERT INTO Gruppen (GNr, Eintritt, Nachname, Gruppe) VALUES (11, #01/01/2020#, 'Nord', 'Bezirk Nord')")
+                   GloADOConn.Execute("INSERT INTO Gruppen (GNr, Eintritt, Nachname, Gruppe) VALUES (12, #01/01/2020#, 'Süd', 'Bezirk Süd')")
+                   AddMember("Beispiel", "Berta", "GNr_Bezirk", 11, "BeitragBTG", 60D)
+                   AddMember("Zander", "Karl", "GNr_Bezirk", 11, "BeitragBTG", 40D)
+                   AddMember("Ohnekonto", "Otto", "GNr_Bezirk", 12, "BeitragBTG", 30D)
+                   myfrmMain_Start.GRAustauschMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmBZ_Austausch)().Single()
+                   f.coxFld_Bez_Ref.SelectedItem = "GNr"
+                   f.coxFld_Mit_Ref.SelectedItem = "GNr_Bezirk"
+                   f.coxFld_Bez_Inh.SelectedItem = "BeitragBTG"
+                   f.coxFld_Mit_Inh.SelectedItem = "BeitragBTG"
+                   f.radSUM.Checked = True
+                   f.btnStart.PerformClick()
+                   Check.AreEqual(100D, CDec(Scalar("SELECT BeitragBTG FROM Gruppen WHERE GNr=11")), "sum of group 11")
+                   Check.AreEqual(30D, CDec(Scalar("SELECT BeitragBTG FROM Gruppen WHERE GNr=12")), "sum of group 12")
+                   Check.IsTrue(f.laSumMit.Text.EndsWith("130,00 €"), f.laSumMit.Text)
+                   f.texAufgaben.Text = "Beiträge je Bezirk"
+                   f.btnSave.PerformClick()
+                   Check.AreEqual("GNr|GNr_Bezirk|SUM", Scalar("SELECT Ref_Bez & '|' & Ref_Mit & '|' & Aktion FROM Verknüpfungen WHERE Aufgabe='Beiträge je Bezirk'"), "task stored")
                    f.Close()
                End Sub)
     End Sub

@@ -27,6 +27,7 @@ Public Module TestEnv
         myfrmMain_Start = Nothing
         Module1.Main()
         ticker.Dispose()
+        DropServerDatabases()
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
@@ -109,15 +110,29 @@ Public Module TestEnv
         Return db
     End Function
 
+    Private ReadOnly ServerDatabases As New List(Of String)
+
     ''' <summary>A new database on the MariaDB server, made as DBaseNewMySql makes it (it ends in
-    ''' DBaseOpen), and opened behind DBaseOpen's check.</summary>
+    ''' DBaseOpen), and opened behind DBaseOpen's check. InMain drops it at the end of the test.</summary>
     Public Function NewServerDatabase() As String
         Dim d = ServerDescriptor("cyvivan_test_" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        ServerDatabases.Add(d)
         GloMySQLPwd = ""
         Answering(Sub() CallMain("DBaseNewMySql", d))
         OpenBehindCheck()
         Return d
     End Function
+
+    Private Sub DropServerDatabases()
+        For Each d In ServerDatabases
+            Dim p = d.Split("/"c)
+            Dim conn As New ADODB.Connection
+            conn.Open($"Provider=MSDASQL.1;Server={p(0)};Port={p(1)};User={p(3)};Pwd={p(4)};")
+            conn.Execute("DROP DATABASE IF EXISTS `" & p(2) & "`")
+            conn.Close()
+        Next
+        ServerDatabases.Clear()
+    End Sub
 
     ''' <summary>
     ''' DBaseOpen stops at its check "If GloInfo = "" Then GoTo DBaseOpen_END"; this runs the code

@@ -1,0 +1,439 @@
+''' <summary>
+''' The jobs of the main window's Stammdaten, Spenden, Hilfe and Fenster menus, Externe Tabellen and
+''' Gruppen > Tabelle, run as a user runs them: the menu item, the form, its fields and buttons, the
+''' database or settings read back.
+''' </summary>
+Public Class StammdatenJobsTests
+    ''' <summary>What DBaseOpen does after its check and the status bar: account fields, the "#"
+    ''' tables of Externe Tabellen and the menus.</summary>
+    Private Shared Sub AsAfterOpen()
+        SollIstFillBoth(True)
+        Dim cat As New ADOX.Catalog
+        cat.ActiveConnection = GloADOConn
+        myfrmMain_Start.Menu_ExterneTabellen(cat)
+        CallMain("SetMenueEnabled", True)
+    End Sub
+
+    ''' <summary>Runs body; each window of type T that shows is handed to onShown (posted, so that
+    ''' the message boxes it opens are answered) and closed after it. Message boxes are answered with
+    ''' OK/Yes, or Cancel/No when accept is False. Returns "caption|text" of each message box.</summary>
+    Private Shared Function Shown(Of T As Form)(body As Action, onShown As Action(Of T), Optional accept As Boolean = True) As List(Of String)
+        Dim msgs As New List(Of String)
+        Dim failure As Exception = Nothing
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim ticker As New Timer With {.Interval = 50}
+        AddHandler ticker.Tick,
+            Sub()
+                Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToList()
+                ' A window is visible already while its Load shows a message box: that goes first.
+                Dim boxOpen = open.Any(Function(x) x.GetType().GetField("msgbox_text", flags) IsNot Nothing)
+                For Each f In open
+                    Dim textField = f.GetType().GetField("msgbox_text", flags)
+                    If TypeOf f Is T AndAlso f.Tag IsNot "seen" AndAlso Not boxOpen Then
+                        f.Tag = "seen"
+                        f.BeginInvoke(Sub()
+                                          Try
+                                              onShown(CType(f, T))
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                          If Not f.IsDisposed Then f.Close()
+                                      End Sub)
+                    ElseIf textField IsNot Nothing AndAlso f.DialogResult = DialogResult.None Then
+                        msgs.Add(f.Text & "|" & CStr(textField.GetValue(f)))
+                        Dim buttons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
+                        Dim yesNo = buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel
+                        f.DialogResult = If(accept, If(yesNo, DialogResult.Yes, DialogResult.OK), If(yesNo, DialogResult.No, DialogResult.Cancel))
+                    End If
+                Next
+            End Sub
+        ticker.Start()
+        Try
+            body()
+            ' A window shown without waiting is handed over by the next ticks.
+            Dim until = Date.Now.AddSeconds(5)
+            While Application.OpenForms.OfType(Of T)().Any(Function(x) Not x.IsDisposed) AndAlso Date.Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            End While
+        Finally
+            ticker.Dispose()
+        End Try
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        Return msgs
+    End Function
+
+    ''' <summary>The first column of the first row of sql.</summary>
+    Private Shared Function Scalar(sql As String) As Object
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(True, GloADOConn, rs, sql, False)
+        Scalar = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+    End Function
+
+    ''' <summary>The captions of the message boxes Shown answered.</summary>
+    Private Shared Function Captions(msgs As List(Of String)) As String
+        Return String.Join(",", msgs.Select(Function(m) m.Split("|"c)(0)))
+    End Function
+
+    ''' <summary>A new file or server database, opened as DBaseOpen opens it.</summary>
+    Private Shared Sub Open(server As Boolean)
+        If server Then NewServerDatabase() Else NewFileDatabase()
+        AsAfterOpen()
+    End Sub
+
+    ''' <summary>Adds a row with the given fields (name, value, ...) to table.</summary>
+    Private Shared Sub AddRow(table As String, ParamArray fields() As Object)
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM " & table, False)
+        rs.AddNew()
+        For i = 0 To fields.Length - 1 Step 2
+            rs.Fields(CStr(fields(i))).Value = fields(i + 1)
+        Next
+        rs.Update()
+        rs.Close()
+    End Sub
+
+    Private Shared Sub Click(item As ToolStripItem)
+        item.PerformClick()
+    End Sub
+
+    Private Shared Sub DatenbankartStoresTheChosenKind(server As Boolean)
+        Open(server)
+        Shown(Of frmST_Datenbankart)(Sub() Click(myfrmMain_Start.DatenbankartMenu),
+            Sub(f)
+                f.radKassenbuch.Checked = True
+                f.checkHaushaltsbuch.Checked = True
+            End Sub)
+        Check.AreEqual("KH", OptionGet("Datenbankart"), "stored")
+        Check.IsTrue(Not myfrmMain_Start.MitgliederMenu.Available, "members hidden")
+        Check.IsTrue(myfrmMain_Start.KassenbuchMenu.Available, "cash book shown")
+    End Sub
+
+    Public Sub TestDatenbankartStoresTheChosenKindOnFile()
+        InMain(Sub() DatenbankartStoresTheChosenKind(False))
+    End Sub
+
+    Public Sub TestDatenbankartStoresTheChosenKindOnServer()
+        InMain(Sub() DatenbankartStoresTheChosenKind(True))
+    End Sub
+
+    Public Sub TestLandescodeStoresTheChosenCountry()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Shown(Of frmST_LCode)(Sub() Click(myfrmMain_Start.LandescodeMenu),
+                       Sub(f)
+                           f.radCH.Checked = True
+                           f.myOK.Button1.PerformClick()
+                       End Sub)
+                   Check.AreEqual("CH", OptionGet("Landescode"), "stored")
+                   Dim shownAgain = False
+                   Shown(Of frmST_LCode)(Sub() Click(myfrmMain_Start.LandescodeMenu), Sub(f) shownAgain = f.radCH.Checked)
+                   Check.IsTrue(shownAgain, "shown again")
+               End Sub)
+    End Sub
+
+    ''' <summary>Datenfelder: a field inserted in the list and confirmed is a new column of Mitglieder,
+    ''' shown in the member table, and the members keep their data.</summary>
+    Private Shared Sub DatenfelderAddsAFieldShownInTheTable(server As Boolean)
+        Open(server)
+        Dim msgs = Shown(Of frmST_DBFields)(Sub() Click(myfrmMain_Start.DatenfelderMenu),
+            Sub(f)
+                Dim last = f.dgridFields.Rows.Count - 1
+                f.dgridFields.ClearSelection()
+                f.dgridFields.Rows(last).Selected = True
+                f.btnInsert.PerformClick()
+                f.dgridFields.Item(1, last).Value = "Hobby"
+                f.myOK.Button1.PerformClick()
+            End Sub)
+        Check.AreEqual("Datenbankstruktur ändern", Captions(msgs), String.Join(vbLf, msgs))
+        Click(myfrmMain_Start.DBTabelleMenu)
+        Dim g = Application.OpenForms.OfType(Of frmDB_DataGrid)().Single().DGridDB
+        Check.IsTrue(g.Columns.Contains("Hobby"), "column in the table")
+        Check.AreEqual("Mustermann", CStr(g(g.Columns(KEYFIELDNAMES(1)).Index, 0).Value), "data kept")
+    End Sub
+
+    Public Sub TestDatenfelderAddsAFieldShownInTheTableOnFile()
+        InMain(Sub() DatenfelderAddsAFieldShownInTheTable(False))
+    End Sub
+
+    Public Sub TestDatenfelderAddsAFieldShownInTheTableOnServer()
+        InMain(Sub() DatenfelderAddsAFieldShownInTheTable(True))
+    End Sub
+
+    ''' <summary>Feldberechnungen: a formula entered through Eingabehilfe, saved and run fills the
+    ''' field of every member.</summary>
+    Private Shared Sub FeldberechnungRunsOnAllMembers(server As Boolean)
+        Open(server)
+        AddRow("Mitglieder", "MNr", 2, "Eintritt", New Date(2020, 1, 1), "Nachname", "Beispiel", "Vorname", "Berta")
+        Dim msgs = Shown(Of frmST_Feldberechng)(Sub() Click(myfrmMain_Start.FunktionenMenu),
+            Sub(f)
+                f.dgridFktn.ClearSelection()
+                f.dgridFktn.Rows(0).Selected = True
+                f.btnAdd.PerformClick()
+                Shown(Of frmST_Feldeingabe)(Sub() f.btnEingabe.PerformClick(),
+                    Sub(e)
+                        e.texFunktion.Text = ""
+                        e.liFNames.SelectedItem = "Ort"
+                        Raise(e.liFNames, "OnClick")
+                        e.texFunktion.AppendText("Nachname + '-' + Vorname")
+                        e.myOK.Button1.PerformClick()
+                    End Sub)
+                Check.AreEqual("[Ort] := Nachname + '-' + Vorname", CStr(f.dgridFktn.Rows(0).Cells(1).Value), "formula")
+                f.btnSave.PerformClick()
+                f.dgridFktn.ClearSelection()
+                f.dgridFktn.Rows(0).Selected = True
+                f.btnRunFunktion.PerformClick()
+            End Sub)
+        Check.AreEqual("[Ort] := Nachname + '-' + Vorname", Scalar("SELECT Funktion FROM Funktionen WHERE Folge = 1"), "saved first")
+        Check.AreEqual("Berechnung ausführen", Captions(msgs), "asked")
+        Check.AreEqual("Mustermann-Max", Scalar("SELECT Ort FROM Mitglieder WHERE MNr = 1"), "member 1")
+        Check.AreEqual("Beispiel-Berta", Scalar("SELECT Ort FROM Mitglieder WHERE MNr = 2"), "member 2")
+    End Sub
+
+    Public Sub TestFeldberechnungRunsOnAllMembersOnFile()
+        InMain(Sub() FeldberechnungRunsOnAllMembers(False))
+    End Sub
+
+    Public Sub TestFeldberechnungRunsOnAllMembersOnServer()
+        InMain(Sub() FeldberechnungRunsOnAllMembers(True))
+    End Sub
+
+    Private Shared Sub Raise(c As Control, method As String)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Ordner: the documents folder lists its files that no member's Anlagen name;
+    ''' OK stores the folder.</summary>
+    Public Sub TestOrdnerListsFilesWithoutAnlage()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Dim dir = TempDir()
+                   File.WriteAllText(Path.Combine(dir, "a.txt"), "a")
+                   File.WriteAllText(Path.Combine(dir, "b.txt"), "b")
+                   GloADOConn.Execute("INSERT INTO AnlMitglieder (RelaID, Anlage) VALUES (1, 'a.txt')")
+                   OptionPut("Ordner_Dokumente", dir & "\")
+                   Click(myfrmMain_Start.OrdnerMenu)
+                   Dim f = Application.OpenForms.OfType(Of frmST_Ordner)().Single()
+                   f.radDokumente.Checked = True
+                   Check.AreEqual("2", f.laGesamt.Text, "files")
+                   Check.AreEqual("1", f.laOhne.Text, "without Anlage")
+                   Check.AreEqual("b.txt", String.Join(",", f.lisDateien.Items.Cast(Of String)()), "listed")
+                   Dim other = TempDir()
+                   f.texOrdner.Text = other
+                   f.myOK.Button1.PerformClick()
+                   Check.AreEqual(other, PathNameLong(OptionGet("Ordner_Dokumente")).TrimEnd("\"c), "stored")
+               End Sub)
+    End Sub
+
+    ''' <summary>E-Mail-Vorlagen: a template with subject and text is saved under its name and
+    ''' listed again on the next opening.</summary>
+    Private Shared Sub MailVorlageIsSaved(server As Boolean)
+        Open(server)
+        Click(myfrmMain_Start.MailVorlagenMenu)
+        Dim f = Application.OpenForms.OfType(Of frmST_EMail)().Single()
+        f.texStoredEMail.Text = "Einladung"
+        f.texBetreff.Text = "Jahresfest"
+        f.texHTML.Text = "Hallo {Vorname}"
+        Dim msgs = Answering(Sub() f.btnEMailSave.PerformClick())
+        Check.AreEqual("Vorlage gespeichert unter: Einladung", msgs.Single().Split("|"c)(1), "message")
+        Check.AreEqual("Jahresfest", Scalar("SELECT Betreff FROM EMails WHERE Name = 'Einladung'"), "subject")
+        Check.AreEqual("Hallo {Vorname}", Scalar("SELECT Inhalt FROM EMails WHERE Name = 'Einladung'"), "text")
+        f.btnParameter.PerformClick()
+        Dim para = Application.OpenForms.OfType(Of frmST_EMailPara)().Single()
+        para.texServer.Text = "mail.example.org"
+        para.texAdressFrom.Text = "verein@example.org"
+        para.myOK.Button1.PerformClick()
+        Check.AreEqual("mail.example.org", OptionGet("EMail_Server"), "server stored")
+        f.myOK.Button1.PerformClick()
+        Click(myfrmMain_Start.MailVorlagenMenu)
+        f = Application.OpenForms.OfType(Of frmST_EMail)().Single()
+        Check.IsTrue(f.lisStoredEMails.Items.Cast(Of Object)().Any(Function(i) CStr(i) = "Einladung"), "listed")
+        f.Close()
+    End Sub
+
+    Public Sub TestMailVorlageIsSavedOnFile()
+        InMain(Sub() MailVorlageIsSaved(False))
+    End Sub
+
+    Public Sub TestMailVorlageIsSavedOnServer()
+        InMain(Sub() MailVorlageIsSaved(True))
+    End Sub
+
+    ''' <summary>Datenschutz: a password set on the file database closes it; opening it again
+    ''' asks for the password.</summary>
+    Public Sub TestDatenschutzSetsFilePassword()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   Dim msgs = Shown(Of frmST_Schutz)(Sub() Click(myfrmMain_Start.DatenschutzMenu),
+                       Sub(f)
+                           f.teNeuPW.Text = "geheim"
+                           f.teKonPW.Text = "geheim"
+                           Check.IsTrue(f.myOK.Enabled, "OK enabled")
+                           f.myOK.Button1.PerformClick()
+                       End Sub)
+                   Check.AreEqual("Sicherheitskopie,Stammdaten Schutz|Ist eingetragen.", Captions(msgs) & "|" & msgs.Last().Split("|"c)(1), String.Join(vbLf, msgs))
+                   Check.AreEqual("", GloDBLocalOrServer & "", "closed")
+                   GloAccessPwd = ""
+                   Dim conn As New ADODB.Connection
+                   Dim name = db
+                   Dim asked = Answering(Sub() DBOpenMyADODBConn(conn, name), accept:=False)
+                   Check.AreEqual(1, asked.Count, "asked for the password")
+                   GloAccessPwd = "geheim"
+                   DBOpenMyADODBConn(conn, db)
+                   Check.AreEqual(1, conn.State, "opens with it")
+                   conn.Close()
+                   GloAccessPwd = ""
+               End Sub)
+    End Sub
+    ''' <summary>Spenden and Programm registrieren open; without a key the registration is refused.</summary>
+    Public Sub TestRegistrierenWithoutKeyStaysRefused()
+        InMain(Sub()
+                   Click(myfrmMain_Start.SpendenToolStripMenuItem1)
+                   Dim d = Application.OpenForms.OfType(Of frmDonate)().Single()
+                   d.myCL.Button1.PerformClick()
+                   Check.IsTrue(d.IsDisposed, "Spenden closed")
+                   Click(myfrmMain_Start.SpendenToolStripMenuItem2)
+                   Dim f = Application.OpenForms.OfType(Of frmRegistrieren)().Single()
+                   Check.AreEqual("Programm registrieren", f.Text, "caption")
+                   f.TextBox1.Text = "Beispielverein"
+                   f.btnRegi.PerformClick()
+                   Check.AreEqual("Registrierung fehlgeschlagen", myfrmMain_Start.laRegi.Text, "refused")
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Hilfe: Hilfe Index explains F1; Systeminformation reports the missing host program;
+    ''' Programminformationen shows name and version; Zum Autor opens with the hidden texts empty.</summary>
+    Public Sub TestHilfeMenuItems()
+        InMain(Sub()
+                   Dim msgs = Answering(Sub() Click(myfrmMain_Start.HilfeIndexMenu))
+                   Check.AreEqual("Hilfe", msgs.Single().Split("|"c)(0), "Hilfe Index")
+                   msgs = Answering(Sub() Click(myfrmMain_Start.SysInfoMenu))
+                   Check.AreEqual("Systeminformation|msinfo32.exe ist nicht installiert.", msgs.Single(), "Systeminformation")
+                   Click(myfrmMain_Start.ProgInfoMenu)
+                   Dim p = Application.OpenForms.OfType(Of frmHelp_ProgInfo)().Single()
+                   Check.AreEqual("CyviVan", p.laName.Text, "name")
+                   Check.AreEqual("3.6.2", p.laVersion.Text, "version")
+                   p.myCL.Button1.PerformClick()
+                   Click(myfrmMain_Start.AutorMenu)
+                   Dim a = Application.OpenForms.OfType(Of frmHelp_Autor)().Single()
+                   Check.AreEqual("", a.laLink.Text, "link stays hidden")
+                   a.myCL.Button1.PerformClick()
+               End Sub)
+    End Sub
+
+    ''' <summary>Testdaten erzeugen: members and bookings are added to the open database.</summary>
+    Private Shared Sub TestdatenAddsMembersAndBookings(server As Boolean)
+        Open(server)
+        Dim members = CInt(Scalar("SELECT count(*) FROM Mitglieder"))
+        Dim bookings = CInt(Scalar("SELECT count(*) FROM Kassenbuch"))
+        Dim msgs = Answering(Sub() Click(myfrmMain_Start.TestdatenMenu))
+        Check.AreEqual("Testdaten erzeugen", Captions(msgs), "asked")
+        Dim f = Application.OpenForms.OfType(Of frmHelp_Testdaten)().Single()
+        f.teMitglieder.Text = "5"
+        f.teBuchungen.Text = "3"
+        f.myOK.Button1.PerformClick()
+        Check.AreEqual(members + 5, CInt(Scalar("SELECT count(*) FROM Mitglieder")), "members")
+        Check.AreEqual(bookings + 3, CInt(Scalar("SELECT count(*) FROM Kassenbuch")), "bookings")
+        Check.IsTrue(CStr(Scalar("SELECT " & KEYFIELDNAMES(1) & " FROM Mitglieder WHERE MNr = " & (members + 5))) <> "", "named")
+        f.Close()
+    End Sub
+
+    Public Sub TestTestdatenAddsMembersAndBookingsOnFile()
+        InMain(Sub() TestdatenAddsMembersAndBookings(False))
+    End Sub
+
+    Public Sub TestTestdatenAddsMembersAndBookingsOnServer()
+        InMain(Sub() TestdatenAddsMembersAndBookings(True))
+    End Sub
+
+    ''' <summary>Fenster: two windows tiled side by side and one above the other; "Fenster freigeben"
+    ''' hides the layouts and opens the next window outside the main window.</summary>
+    Public Sub TestFensterArrangesAndFreesWindows()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   Click(myfrmMain_Start.DBTabelleMenu)
+                   Click(myfrmMain_Start.KBTabelleMenu)
+                   Dim a = Application.OpenForms.OfType(Of frmDB_DataGrid)().Single()
+                   Dim b = Application.OpenForms.OfType(Of frmKB_DataGrid)().Single()
+                   Click(myfrmMain_Start.FensterVerticalMenu)
+                   Check.IsTrue(a.Top = b.Top AndAlso a.Left <> b.Left, "side by side")
+                   Click(myfrmMain_Start.FensterHorizontalMenu)
+                   Check.IsTrue(a.Left = b.Left AndAlso a.Top <> b.Top, "one above the other")
+                   Click(myfrmMain_Start.FensterFreeMenu)
+                   Check.AreEqual("Fenster einbinden", myfrmMain_Start.FensterFreeMenu.Text, "item text")
+                   Check.IsTrue(Not myfrmMain_Start.FensterVerticalMenu.Available, "layouts hidden")
+                   a.Close()
+                   Click(myfrmMain_Start.DBTabelleMenu)
+                   Check.IsTrue(Application.OpenForms.OfType(Of frmDB_DataGrid)().Single().MdiParent Is Nothing, "free window")
+                   Click(myfrmMain_Start.FensterFreeMenu)
+               End Sub)
+    End Sub
+
+    ''' <summary>Externe Tabellen verwalten: a table of another database file is linked and one is
+    ''' copied; both are "#" tables with that file's rows and are listed in the menu.</summary>
+    Public Sub TestExterneTabellenLinksAndCopies()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   Dim other = Path.Combine(TempDir(), "Andere.accdb")
+                   File.Copy(db, other)
+                   OptionPut("LinkedDBName", other)
+                   Dim item = myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Externe Tabellen verwalten")
+                   item.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmEX_Tables)().Single()
+                   Check.IsTrue(f.listAuswahl.Items.Contains("Gruppen"), "tables of the other file")
+                   f.radAccess.Checked = True
+                   f.checkLink.Checked = True
+                   f.listAuswahl.SelectedItem = "Gruppen"
+                   f.texNewName.Text = "Bezirke"
+                   f.btnCopyOrLink.PerformClick()
+                   f.checkLink.Checked = False
+                   f.texNewName.Text = "Mitglieder"
+                   f.btnCopyOrLink.PerformClick()
+                   Check.AreEqual("#Bezirke (LINK),#Mitglieder", String.Join(",", f.listLinked.Items.Cast(Of String)().OrderBy(Function(x) x)), "listed")
+                   Check.AreEqual("#Bezirke (LINK),#Mitglieder,Externe Tabellen verwalten", String.Join(",", myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text).OrderBy(Function(x) x, StringComparer.Ordinal)), "menu")
+                   Check.AreEqual(Scalar("SELECT Nachname FROM Gruppen"), Scalar("SELECT Nachname FROM [#Bezirke]"), "linked rows")
+                   Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM [#Mitglieder]"), "copied rows")
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Gruppen > Tabelle: the groups are shown, and a name changed there is saved.</summary>
+    Private Shared Sub GruppenTableSavesEditedCell(server As Boolean)
+        Open(server)
+        AddRow("Gruppen", "GNr", 2, "Eintritt", New Date(2020, 1, 1), "Nachname", "Zentrum")
+        GloDatenbankart = "MKG"
+        SetDatenbankart()
+        KeyFieldsSet()
+        Click(myfrmMain_Start.GRTabelleMenu)
+        Dim f = Application.OpenForms.OfType(Of frmDB_DataGrid)().Single()
+        Dim g = f.DGridDB
+        Dim col = g.Columns("Nachname").Index
+        Dim r = g.Rows.Cast(Of DataGridViewRow)().Single(Function(x) CStr(x.Cells("GNr").Value) = "1").Index
+        Check.AreEqual(CStr(Scalar("SELECT Nachname FROM Gruppen WHERE GNr = 1")), CStr(g(col, r).Value), "group shown")
+        Check.AreEqual("Zentrum", CStr(g(col, 1 - r).Value), "second group shown")
+        g.CurrentCell = g(col, r)
+        g.BeginEdit(True)
+        g.EditingControl.Text = "Bezirk Nord"
+        g.EndEdit()
+        g.CurrentCell = g(col, 1 - r)
+        Dim msgs = Answering(Sub() f.myOK.Button1.PerformClick())
+        Check.AreEqual("Update der Datenbank", Captions(msgs), "message")
+        Check.AreEqual("Bezirk Nord", Scalar("SELECT Nachname FROM Gruppen WHERE GNr = 1"), "stored")
+        f.Close()
+    End Sub
+
+    Public Sub TestGruppenTableSavesEditedCellOnFile()
+        InMain(Sub() GruppenTableSavesEditedCell(False))
+    End Sub
+
+    Public Sub TestGruppenTableSavesEditedCellOnServer()
+        InMain(Sub() GruppenTableSavesEditedCell(True))
+    End Sub
+End Class
