@@ -373,9 +373,10 @@ Ende:
 
                 If zufügen Then
                     ' IDBuchung keeps the Kassenbuch ID so DataCollection can fetch its
-                    ' Verwendungszweck.
+                    ' Verwendungszweck. The date goes as yyyy-MM-dd, which Access and the server
+                    ' both read (the server stored the local date text as no date at all).
                     SQLString = "INSERT INTO Zuwendungen ([ID], [Datum], [Betrag], [Text], [IDBuchung]) VALUES (" & Position & ",'" _
-                    & adoRSetBew.Fields(2).Value & "','" _
+                    & Format(adoRSetBew.Fields(2).Value, "yyyy-MM-dd") & "','" _
                     & adoRSetBew.Fields(4).Value & "','" _
                     & Replace(texHinweis.Text, "'", "''") & "'," _
                     & adoRSetBew.Fields(5).Value & ")"

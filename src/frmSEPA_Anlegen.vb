@@ -1022,7 +1022,7 @@ MyError1:
 
         'Gibt es Abbuchungen mit diesem Datum schon?
         Call DBOpenADODBRecordSet(True, GloADOConn, adoRSet,
-                                  "SELECT * FROM Einzugsparameter WHERE Datum=" & DBDateToDBaseNorm(dtpDatFällig.Text, False), False)
+                                  "SELECT * FROM Einzugsparameter WHERE Datum=" & If(GloServerSelected, "'" & DBDateToDBaseNorm(dtpDatFällig.Text, True) & "'", DBDateToDBaseNorm(dtpDatFällig.Text, False)), False) ' the server's date form on a server
         If adoRSet.RecordCount > 0 Then
             If MessageBox.Show("Mit dem Datum " & dtpDatFällig.Text & " wurden bereits Konten berichtigt." & vbCrLf & vbCrLf &
                                 TButt & "?", TButt, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then

@@ -278,7 +278,8 @@ Public Class frmST_DBFields
             Call DBExecuteCommand("DROP TABLE `" & FieldsTableName & "old`;", True, False)
             On Error GoTo 0  'Löscht Tabelle FieldsTableNameOLD, wenn vorhanden
             Call DBExecuteCommand("ALTER TABLE `" & FieldsTableName & "` RENAME To `" & FieldsTableName & "old`;", False, False) 'Benennt die ursprüngliche um auf FieldsTableNameOLD
-            Call DBExecuteCommand("ALTER TABLE `" & FieldsTableName & "new` RENAME To `" & FieldsTableName & "`;", False, False) 'Benennt die neue um
+            ' "NEW" as the table was made: "new" is another table on a server with case-sensitive names.
+            Call DBExecuteCommand("ALTER TABLE `" & FieldsTableName & "NEW` RENAME To `" & FieldsTableName & "`;", False, False) 'Benennt die neue um
             Call DBExecuteCommand("DROP TABLE `" & FieldsTableName & "old`;", False, False) 'Löscht die FeldsTableNameOLD
         Else
             On Error Resume Next

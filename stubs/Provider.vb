@@ -323,6 +323,8 @@ Friend Module StubProvider
         s = Regex.Replace(s, "\bLeft\s*\(", "vb_left(", Opt)
         s = Regex.Replace(s, "\bRight\s*\(", "vb_right(", Opt)
         s = Regex.Replace(s, "\bMod\b", "%", Opt)
+        ' Access divides as floating point also two whole numbers; SQLite would cut the result
+        s = s.Replace("/", " * 1.0 /")
         s = IntegerDivision(s)
         s = s.Replace("&", "||")
         s = InlineSelectAliases(s, lits)

@@ -13,16 +13,26 @@ Public Class DateiJobsTests
     Private Shared Function Dialogs(body As Action, Optional target As String = "", Optional accept As Boolean = True, Optional fileDialog As FileDialog = Nothing, Optional handler As Action(Of Form) = Nothing) As List(Of String)
         Dim shown As New List(Of String)
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim pending As Form = Nothing
+        ' A dialog's OK may open a message box of its own: the click is posted, so that this tick
+        ' ends and the next one answers that box, and the dialog is skipped until its click is done.
+        Dim post = Sub(f As Form, click As Action)
+                       pending = f
+                       f.BeginInvoke(New MethodInvoker(Sub()
+                                                           click()
+                                                           pending = Nothing
+                                                       End Sub))
+                   End Sub
         Dim ticker As New Timer With {.Interval = 50}
         AddHandler ticker.Tick,
             Sub()
                 Dim fileForm = If(fileDialog Is Nothing, Nothing, GetType(FileDialog).GetField("form", flags).GetValue(fileDialog))
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso (x.DialogResult = DialogResult.None OrElse x Is fileForm)).ToList()
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x IsNot pending AndAlso x.Modal AndAlso x.Visible AndAlso (x.DialogResult = DialogResult.None OrElse x Is fileForm)).ToList()
                     Dim textField = f.GetType().GetField("msgbox_text", flags)
                     If f Is fileForm Then
                         ' Mono's own file dialog: the name typed in, then its Open/Save button.
                         CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fileDialog), ComboBox).Text = target
-                        CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fileDialog), Button).PerformClick()
+                        post(f, AddressOf CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fileDialog), Button).PerformClick)
                     ElseIf TypeOf f Is frmDatei_OpenFile Then
                         With CType(f, frmDatei_OpenFile)
                             Dim p = Split(target, "/")
@@ -34,7 +44,7 @@ Public Class DateiJobsTests
                                 .radLocal.Checked = True
                                 .texDatabase.Text = target
                             End If
-                            .MyOK.Button1.PerformClick()
+                            post(f, AddressOf .MyOK.Button1.PerformClick)
                         End With
                     ElseIf textField IsNot Nothing Then
                         shown.Add(f.Text & "|" & CStr(textField.GetValue(f)))
@@ -101,9 +111,14 @@ Public Class DateiJobsTests
                    Check.AreEqual("1", myfrmMain_Start.StatusZeile.Items("StatusMCount").Text, "members")
                End Sub)
         InMain(Sub()
-                   ' As Start_Load lists them after its check: one item per recent file, named by its index.
+                   ' A file gone meanwhile and a second entry of one are dropped from the list.
+                   Dim missing = Path.Combine(TempDir(), "Fehlt.accdb")
+                   SaveSetting(Application.ProductName, "Dateinamen", "2", missing)
+                   SaveSetting(Application.ProductName, "Dateinamen", "3", first)
                    Dim files = myfrmMain_Start.GetRegistryFiles()
                    Check.AreEqual(other & "|" & first, files(0) & "|" & files(1), "recent files")
+                   Check.IsTrue(Not files.Contains(missing) AndAlso files.Count(Function(x) x = first) = 1, String.Join(";", files))
+                   ' As Start_Load lists them after its check: one item per recent file, named by its index.
                    For i = 0 To UBound(files)
                        myfrmMain_Start.DateiMenu.DropDownItems.Add(files(i)).Name = CStr(i)
                    Next
@@ -212,9 +227,15 @@ Public Class DateiJobsTests
                    conn.Execute("UPDATE Mitglieder SET Nachname = 'Sicherung' WHERE MNr = 1")
                    conn.Close()
                    Dim written = File.GetLastWriteTime(db)
-                   Check.AreEqual("Datenbank öffnen;Datenbank schließen", Captions(Menu(myfrmMain_Start.FileOpenMenu, backup)), "questions")
-                   Check.AreEqual(backup, GloDBLocalOrServer, "backup opened")
-                   Check.AreEqual("Datensicherung;Datensicherung", Captions(Menu(myfrmMain_Start.FileCloseMenu)), "question and report")
+                   Try
+                       Check.AreEqual("Datenbank öffnen;Datenbank schließen", Captions(Menu(myfrmMain_Start.FileOpenMenu, backup)), "questions")
+                       Check.AreEqual(backup, GloDBLocalOrServer, "backup opened")
+                       AsAfterOpen()
+                       Check.AreEqual("Datensicherung;Datensicherung", Captions(Menu(myfrmMain_Start.FileCloseMenu)), "question and report")
+                   Finally
+                       ' Leaving the program would ask the question once more.
+                       If GloDBLocalOrServer <> "" Then Dialogs(Sub() myfrmMain_Start.CloseDBase(), accept:=False)
+                   End Try
                    Dim kept = Path.Combine(Path.GetDirectoryName(db), "Verein#" & Format(written, "yyyy-MMdd-HHmm") & ".accdb")
                    Check.IsTrue(Not File.Exists(backup) AndAlso File.Exists(kept), String.Join(", ", Directory.GetFiles(Path.GetDirectoryName(db))))
                    DBOpenMyADODBConn(conn, db)
@@ -340,6 +361,23 @@ Public Class DateiJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Every control of c and of its children.</summary>
+    Private Shared Function Controls(c As Control) As List(Of Control)
+        Dim all As New List(Of Control) From {c}
+        For Each k As Control In c.Controls
+            all.AddRange(Controls(k))
+        Next
+        Return all
+    End Function
+
+    Private Shared Sub Raise(c As Control, method As String, e As EventArgs)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
+    Private Shared Sub RightClick(c As Control)
+        Raise(c, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0))
+    End Sub
+
     ''' <summary>Datei > Standarddrucker festlegen: the CUPS printer PDF is listed and chosen as the
     ''' default; a printer that does not exist is refused with the message.</summary>
     Public Sub TestSetPrinterChoosesDefault()
@@ -370,10 +408,41 @@ Public Class DateiJobsTests
                    Dim f = Application.OpenForms.OfType(Of frmDruck)().Single()
                    Dialogs(Sub() f.btnNeu.PerformClick(), handler:=Sub(d) CType(d, frmDruck_Neu).myOK.Button1.PerformClick())
                    Check.IsTrue(f.picListe.ObjektExist(), "list designed")
+                   ' The first field in larger bold type (right mouse button: frmDruck_FieldProps).
+                   Dim feld = Controls(f.picListe).OfType(Of Label)().First(Function(l) l.Name = "La 1")
+                   Dialogs(Sub() RightClick(feld), handler:=Sub(d)
+                                                               With CType(d, frmDruck_FieldProps)
+                                                                   .texFeld.Font = New Font(.texFeld.Font.FontFamily, 14, FontStyle.Bold)
+                                                                   .mybOK.Button1.PerformClick()
+                                                               End With
+                                                           End Sub)
+                   Check.IsTrue(CStr(feld.Tag).Contains(";FSize=14;FBold=True;"), CStr(feld.Tag))
+                   ' A line placed on the sheet with the line tool, its pen 3 wide (frmDruck_LineProps);
+                   ' the sheet's frame as an ellipse (frmDruck_GrafProps).
+                   f.picBlatt.ObjType = "LinH"
+                   Raise(f.picBlatt.picCont, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 100, 300, 0))
+                   f.picBlatt.ObjType = ""
+                   Dim linie = Controls(f.picBlatt).OfType(Of PictureBox)().First(Function(b) ("" & b.Tag).StartsWith("LinH"))
+                   Dialogs(Sub() RightClick(linie), handler:=Sub(d)
+                                                                With CType(d, frmDruck_LineProps)
+                                                                    .updownPen.Value = 3
+                                                                    .mybOK.Button1.PerformClick()
+                                                                End With
+                                                            End Sub)
+                   Check.IsTrue(CStr(linie.Tag).Contains(";PWidt=3;"), CStr(linie.Tag))
+                   Dim rahmen = Controls(f.picBlatt).OfType(Of PictureBox)().First(Function(b) ("" & b.Tag).StartsWith("RaRe"))
+                   Dialogs(Sub() RightClick(rahmen), handler:=Sub(d)
+                                                                 With CType(d, frmDruck_GrafProps)
+                                                                     .radEllipse.Checked = True
+                                                                     .mybOK.Button1.PerformClick()
+                                                                 End With
+                                                             End Sub)
+                   Check.IsTrue(CStr(rahmen.Tag).StartsWith("RaRu;"), CStr(rahmen.Tag))
                    f.texStoredListen.Text = "Testliste"
                    Dim shown = Dialogs(Sub() f.btnListSpeichern.PerformClick())
                    Check.AreEqual("Listenbeschreibung speichern|Gespeichert unter: Testliste", String.Join(vbLf, shown), "stored")
-                   Check.IsTrue(CStr(Scalar("SELECT Liste FROM Listen WHERE Name = 'Testliste'")).StartsWith("[Daten]"), "row in Listen")
+                   Dim stored = CStr(Scalar("SELECT Liste FROM Listen WHERE Name = 'Testliste'"))
+                   Check.IsTrue(stored.StartsWith("[Daten]") AndAlso stored.Contains(";FSize=14;FBold=True;") AndAlso stored.Contains("LinH;") AndAlso stored.Contains("RaRu;"), stored)
                    Check.IsTrue(f.lisStoredListen.Items.Contains("Testliste"), "listed")
 
                    Dim txt = Path.Combine(TempDir(), "Liste.txt")

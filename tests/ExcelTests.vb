@@ -59,30 +59,35 @@ Public Class ExcelTests
             Book.SaveAs(File)
         End Using
 
-        InMain(Sub()
-                   GloWingolf = True
-                   NewFileDatabase()
-                   Dim Frm As New frmDatei_Gaudeam
-                   Frm.Show()
-                   Frm.CheckPhilisterverein.Checked = False
-                   Dim Shown = Answering(Sub() ChooseFile(Frm.OpenFileDialogExcel, File, Sub() Frm.btnReadFileA.PerformClick()))
-                   Check.AreEqual("", String.Join(vbLf, Shown), "messages")
+        ' GAUDEAM's import is for the fraternity layout of Mitglieder (Leibbursch, Aktivität).
+        GloWingolf = True
+        Try
+            InMain(Sub()
+                       NewFileDatabase()
+                       Dim Frm As New frmDatei_Gaudeam
+                       Frm.Show()
+                       Frm.CheckPhilisterverein.Checked = False
+                       Dim Shown = ChooseFile(Frm.OpenFileDialogExcel, File, Sub() Frm.btnReadFileA.PerformClick())
+                       Check.AreEqual("", String.Join(vbLf, Shown), "messages")
 
-                   Dim Rs As New ADODB.Recordset
-                   DBOpenADODBRecordSet(False, GloADOConn, Rs, "SELECT * FROM GAUDEAM", False)
-                   Check.AreEqual(1, CInt(Rs.RecordCount), "only the Philister without 'Mitglied seit' stays")
-                   Check.AreEqual(101, CInt(Rs.Fields("ID").Value), "ID")
-                   Check.AreEqual("Müller", Rs.Fields("Nachname").Value, "Nachname")
-                   Check.AreEqual("Hans", Rs.Fields("Vorname").Value, "Vorname")
-                   Check.AreEqual(#2/1/1960#, CDate(Rs.Fields("Geburtstag").Value), "Geburtstag")
-                   Check.AreEqual("Bonn 1985", Rs.Fields("Aktivität").Value, "Aktivität from column 2")
-                   Check.AreEqual(#7/8/1990#, CDate(Rs.Fields("Eintritt").Value), "Eintritt from Philistrierung")
-                   Check.AreEqual("Hauptstr. 1", Rs.Fields("Straße").Value, "Straße")
-                   Check.AreEqual("Bonn", Rs.Fields("Ort").Value, "Ort")
-                   Check.AreEqual("0228 123", Rs.Fields("Telefon").Value, "Telefon without +49")
-                   Rs.Close()
-                   Frm.Close()
-               End Sub)
+                       Dim Rs As New ADODB.Recordset
+                       DBOpenADODBRecordSet(False, GloADOConn, Rs, "SELECT * FROM GAUDEAM", False)
+                       Check.AreEqual(1, CInt(Rs.RecordCount), "only the Philister without 'Mitglied seit' stays")
+                       Check.AreEqual(101, CInt(Rs.Fields("ID").Value), "ID")
+                       Check.AreEqual("Müller", Rs.Fields("Nachname").Value, "Nachname")
+                       Check.AreEqual("Hans", Rs.Fields("Vorname").Value, "Vorname")
+                       Check.AreEqual(#2/1/1960#, CDate(Rs.Fields("Geburtstag").Value), "Geburtstag")
+                       Check.AreEqual("Bonn 1985", Rs.Fields("Aktivität").Value, "Aktivität from column 2")
+                       Check.AreEqual(#7/8/1990#, CDate(Rs.Fields("Eintritt").Value), "Eintritt from Philistrierung")
+                       Check.AreEqual("Hauptstr. 1", Rs.Fields("Straße").Value, "Straße")
+                       Check.AreEqual("Bonn", Rs.Fields("Ort").Value, "Ort")
+                       Check.AreEqual("0228 123", Rs.Fields("Telefon").Value, "Telefon without +49")
+                       Rs.Close()
+                       Frm.Close()
+                   End Sub)
+        Finally
+            GloWingolf = False
+        End Try
     End Sub
 
     ' Header and rows into a sheet.
@@ -126,16 +131,23 @@ Public Class ExcelTests
         Throw New Exception("no new workbook with sheet " & SheetName & " in " & Folder)
     End Function
 
-    ' Runs body while answering the file dialog (Mono's own dialog form) with the given file.
-    Private Shared Sub ChooseFile(Dialog As FileDialog, File As String, body As Action)
+    ' Runs body while answering the file dialog (Mono's own dialog form) with the given file and
+    ' each message box with OK; returns the message boxes' texts.
+    Private Shared Function ChooseFile(Dialog As FileDialog, File As String, body As Action) As List(Of String)
+        Dim Shown As New List(Of String), Chosen As Boolean
         Dim Ticker As New Timer With {.Interval = 50}
         AddHandler Ticker.Tick,
             Sub()
                 Dim Form As Form = GetType(CommonDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog)
-                If Form Is Nothing OrElse Not Form.Visible Then Exit Sub
-                Ticker.Stop()
-                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog), ComboBox).Text = File
-                GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Dialog, {Dialog, EventArgs.Empty})
+                If Not Chosen AndAlso Form IsNot Nothing AndAlso Form.Visible Then
+                    Chosen = True
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog), ComboBox).Text = File
+                    GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Dialog, {Dialog, EventArgs.Empty})
+                End If
+                For Each Box In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.GetType().Name = "MessageBoxForm" AndAlso F.DialogResult = DialogResult.None).ToList()
+                    Shown.Add(Box.Text & "|" & CStr(Box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box)))
+                    Box.DialogResult = DialogResult.OK
+                Next
             End Sub
         Ticker.Start()
         Try
@@ -143,5 +155,6 @@ Public Class ExcelTests
         Finally
             Ticker.Dispose()
         End Try
-    End Sub
+        Return Shown
+    End Function
 End Class

@@ -4,10 +4,19 @@
 ''' database holds section 2026 with one booking "Übertrag vom Vorjahr" (1000 on Girokonto).
 ''' </summary>
 Public Class KassenbuchJobsTests
+    ''' <summary>A new database opened as the program starts with it: the cash-book queries of
+    ''' an earlier test (the program keeps them across opening another database) are cleared.</summary>
+    Private Shared Sub Start(server As Boolean)
+        GloKBQueryOpen = ""
+        GloKBQuery = ""
+        If server Then NewServerDatabase() Else NewFileDatabase()
+    End Sub
+
     ''' <summary>The rows of a query through GloADOConn, "a|b;c|d".</summary>
     Private Shared Function Rows(sql As String) As String
         Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(True, GloADOConn, rs, If(GloServerSelected, QueryConvert(sql, True), sql), False)
+        Dim errors = Dialogs(Sub() DBOpenADODBRecordSet(True, GloADOConn, rs, If(GloServerSelected, QueryConvert(sql, True), sql), False))
+        If errors.Count > 0 Then Throw New Exception(String.Join(vbLf, errors))
         Dim lines As New List(Of String)
         Do While Not rs.EOF
             lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) "" & rs.Fields(i).Value)))
@@ -22,7 +31,7 @@ Public Class KassenbuchJobsTests
     ''' input, Mono's file dialogs with file, other dialogs with their accept button or closed.
     ''' Returns "caption|text" of each message box.
     ''' </summary>
-    Private Shared Function Dialogs(body As Action, Optional input As String = "", Optional file As String = "", Optional accept As Boolean = True) As List(Of String)
+    Private Shared Function Dialogs(body As Action, Optional input As String = "", Optional file As String = "", Optional accept As Boolean = True, Optional ready As Func(Of Boolean) = Nothing) As List(Of String)
         Dim shown As New List(Of String)
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         Dim ticker As New Timer With {.Interval = 50}
@@ -44,6 +53,8 @@ Public Class KassenbuchJobsTests
                         Dim fd = owner.GetValue(f)
                         CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fd), ComboBox).Text = file
                         CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fd), Button).PerformClick()
+                    ElseIf ready IsNot Nothing AndAlso Not ready() Then
+                        ' (a print preview stays open until its pages are made)
                     ElseIf accept AndAlso f.AcceptButton IsNot Nothing Then
                         f.AcceptButton.PerformClick()
                     Else
@@ -115,61 +126,111 @@ Public Class KassenbuchJobsTests
 
     Public Sub TestBuchenBooksEntryOnFile()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    BookAndReadBack()
                End Sub)
     End Sub
 
     Public Sub TestBuchenBooksEntryOnServer()
         InMain(Sub()
-                   NewServerDatabase()
+                   Start(True)
                    BookAndReadBack()
+               End Sub)
+    End Sub
+
+    Public Sub TestBuchenOnMemberAccountAsksBeforeBoth()
+        InMain(Sub()
+                   Start(False)
+                   Dim m = FirstMember()
+                   Dim account = "SELECT BeitragKTO FROM Mitglieder WHERE MNr = " & m
+                   Dim before = Val(Rows(account)), count = Rows("SELECT COUNT(*) FROM Kassenbuch")
+                   Dialogs(Sub() myfrmMain_Start.KBMaske())
+                   With myfrmKB_Maske
+                       .coxPosition.Text = "Beitrag KTO"
+                       .chMitglied.Checked = True
+                       .coxMitgl.SelectedIndex = .coxMitgl.FindString(MitgliedPlusID(m, False))
+                       .chKonto.Checked = True
+                       .coxKonten.Text = "BeitragKTO"
+                       Type(.MyTexZweck, "Beitrag")
+                       Type(.MyTexBetrag, "40")
+                       ' Cancelled: neither the member's account nor the cash book changes.
+                       Dim shown = Dialogs(Sub() .btnBuchen.PerformClick(), accept:=False)
+                       Check.IsTrue(shown.Single().Contains("Betrag alt:"), String.Join(vbLf, shown))
+                       Check.AreEqual(count, Rows("SELECT COUNT(*) FROM Kassenbuch"), "no booking")
+                       Check.AreEqual(before, Val(Rows(account)), "account kept")
+                       ' Confirmed: the account first, then the booking linked to the member.
+                       Dialogs(Sub() .btnBuchen.PerformClick())
+                   End With
+                   Check.AreEqual(before + 40, Val(Rows(account)), "account")
+                   Check.AreEqual("40", Rows("SELECT Betrag FROM Kassenbuch WHERE MNr = " & m), "booking")
                End Sub)
     End Sub
 
     ' ---- 14 Kassenbuch > anzeigen ------------------------------------------------------------
 
-    Public Sub TestTabelleShowsBookingsWithBalanceAndDeletes()
+    Private Shared Sub TabelleJob()
+        Book("Miete", "Miete Januar", "-300")
+        Dim f = Open(Of frmKB_DataGrid)(Sub() myfrmMain_Start.KBTabelle())
+        ' The booking rows with the running balance, then the sum row.
+        Check.AreEqual("Übertrag vom Vorjahr|1.000,00 €|1.000,00 €;Miete Januar|-300,00 €|700,00 €;2 Buchungen|700,00 €|700,00 €",
+                       Shown(f.dgridKBuch, 5, 12, 15), "grid")
+        f.dgridKBuch.ClearSelection()
+        f.dgridKBuch.Rows(1).Selected = True
+        Check.AreEqual("Datensatz löschen|Wollen Sie wirklich die ausgewählte Buchung löschen?", String.Join(vbLf, Dialogs(Sub() f.btnDelete.PerformClick())), "question")
+        Check.AreEqual("Übertrag vom Vorjahr", Rows("SELECT Verwendungszweck FROM Kassenbuch"), "left in the database")
+        Check.AreEqual("Übertrag vom Vorjahr|1.000,00 €;1 Buchungen|1.000,00 €", Shown(f.dgridKBuch, 5, 12), "grid after delete")
+    End Sub
+
+    Public Sub TestTabelleShowsBookingsWithBalanceAndDeletesOnFile()
         InMain(Sub()
-                   NewFileDatabase()
-                   Book("Miete", "Miete Januar", "-300")
-                   Dim f = Open(Of frmKB_DataGrid)(Sub() myfrmMain_Start.KBTabelle())
-                   ' The booking rows with the running balance, then the sum row.
-                   Check.AreEqual("Übertrag vom Vorjahr|1.000,00 €|1.000,00 €;Miete Januar|-300,00 €|700,00 €;2 Buchungen|700,00 €|700,00 €",
-                                  Shown(f.dgridKBuch, 5, 12, 15), "grid")
-                   f.dgridKBuch.ClearSelection()
-                   f.dgridKBuch.Rows(1).Selected = True
-                   Check.AreEqual("Datensatz löschen|Wollen Sie wirklich die ausgewählte Buchung löschen?", String.Join(vbLf, Dialogs(Sub() f.btnDelete.PerformClick())), "question")
-                   Check.AreEqual("Übertrag vom Vorjahr", Rows("SELECT Verwendungszweck FROM Kassenbuch"), "left in the database")
-                   Check.AreEqual("Übertrag vom Vorjahr|1.000,00 €;1 Buchungen|1.000,00 €", Shown(f.dgridKBuch, 5, 12), "grid after delete")
+                   Start(False)
+                   TabelleJob()
+               End Sub)
+    End Sub
+
+    Public Sub TestTabelleShowsBookingsWithBalanceAndDeletesOnServer()
+        InMain(Sub()
+                   Start(True)
+                   TabelleJob()
                End Sub)
     End Sub
 
     ' ---- 16 Buchungen auswählen --------------------------------------------------------------
 
-    Public Sub TestQuerySelectsBookingsByPurpose()
+    Private Shared Sub QueryJob()
+        Book("Spenden", "Spende Müller", "20")
+        Book("Spenden", "Spende Meier", "30")
+        Dim grid = Open(Of frmKB_DataGrid)(Sub() myfrmMain_Start.KBTabelle())
+        Dim f = Open(Of frmKB_Query)(Sub() myfrmMain_Start.KBQuery())
+        f.rad2Zweck.Checked = True
+        f.MyTexZweck.MyText = "Spende M"
+        f.btnQueryTest.PerformClick()
+        Check.AreEqual("Anzahl der ausgewählten Buchungen: 2", f.Text, "test count")
+        f.MyTexZweck.MyText = "Müller"
+        Check.AreEqual("", String.Join(vbLf, Dialogs(Sub() f.MyOK.Button1.PerformClick())), "messages")
+        Check.IsTrue(GloKBQuery.Contains("LIKE '%Müller%'"), GloKBQuery)
+        ' The grid shows the selection (reference 4).
+        grid.MyQSelection.ra4.PerformClick()
+        Check.AreEqual("Spende Müller;1 Buchungen", Shown(grid.dgridKBuch, 5), "selected")
+    End Sub
+
+    Public Sub TestQuerySelectsBookingsByPurposeOnFile()
         InMain(Sub()
-                   NewFileDatabase()
-                   Book("Spenden", "Spende Müller", "20")
-                   Book("Spenden", "Spende Meier", "30")
-                   Dim grid = Open(Of frmKB_DataGrid)(Sub() myfrmMain_Start.KBTabelle())
-                   Dim f = Open(Of frmKB_Query)(Sub() myfrmMain_Start.KBQuery())
-                   f.rad2Zweck.Checked = True
-                   f.MyTexZweck.MyText = "Spende M"
-                   f.btnQueryTest.PerformClick()
-                   Check.AreEqual("Anzahl der ausgewählten Buchungen: 2", f.Text, "test count")
-                   f.MyTexZweck.MyText = "Müller"
-                   Check.AreEqual("", String.Join(vbLf, Dialogs(Sub() f.MyOK.Button1.PerformClick())), "messages")
-                   Check.IsTrue(GloKBQuery.Contains("LIKE '%Müller%'"), GloKBQuery)
-                   ' The grid shows the selection (reference 4).
-                   grid.MyQSelection.MyRefValue = 4
-                   Check.AreEqual("Spende Müller;", Shown(grid.dgridKBuch, 5), "selected")
+                   Start(False)
+                   QueryJob()
+               End Sub)
+    End Sub
+
+    Public Sub TestQuerySelectsBookingsByPurposeOnServer()
+        InMain(Sub()
+                   Start(True)
+                   QueryJob()
                End Sub)
     End Sub
 
     Public Sub TestQueryWithoutHitKeepsDefault()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    Dim f = Open(Of frmKB_Query)(Sub() myfrmMain_Start.KBQuery())
                    f.rad2Zweck.Checked = True
                    f.MyTexZweck.MyText = "nirgends"
@@ -182,7 +243,7 @@ Public Class KassenbuchJobsTests
 
     Public Sub TestKontenAndPositionenShowSums()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    Book("Spenden", "Spende", "50")
                    Book("Porto", "Briefmarken", "-12,40")
                    Dim konten = Open(Of frmKB_KontPos)(Sub() myfrmMain_Start.KontenShow())
@@ -198,7 +259,7 @@ Public Class KassenbuchJobsTests
 
     Public Sub TestJahresuebersichtSumsByMonthAndDrawsChart()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    Book("Spenden", "Spende", "120")
                    Dim f = Open(Of frmKB_Jahresübersicht)(Sub() myfrmMain_Start.MonateShow())
                    Dim row = f.dgridInfo.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "Spenden")
@@ -219,9 +280,11 @@ Public Class KassenbuchJobsTests
         Check.AreEqual("", String.Join(vbLf, shown), "messages")
         Check.IsTrue(GloKBAbschnitt <> old, "new section is current")
         ' The new section starts with the balance of each account of the plan.
-        Check.AreEqual("1|Anfangskassenstand|Girokonto|1050|Abschluß von 2026",
-                       Rows("SELECT Kassenbuch.BuchNr, [Position].NameI, Konto.NameI, Kassenbuch.Betrag, Kassenbuch.Verwendungszweck FROM (Kassenbuch INNER JOIN [Position] ON Kassenbuch.[Position] = [Position].ID) INNER JOIN Konto ON Kassenbuch.Konto = Konto.ID WHERE Abschnitt = " & GloKBAbschnitt), "opening booking")
-        Check.AreEqual(Rows("SELECT [Position], Folge, HPlan0 FROM Haushaltsplan WHERE Abschnitt = " & old & " ORDER BY Folge"),
+        Check.AreEqual(1050D, CDec(Rows("SELECT Betrag FROM Kassenbuch WHERE Abschnitt = " & GloKBAbschnitt)), "opening balance")
+        Check.AreEqual("1|Anfangskassenstand|Girokonto|Abschluß von 2026",
+                       Rows("SELECT Kassenbuch.Folge, [Position].NameI, Konto.NameI, Kassenbuch.Verwendungszweck FROM (Kassenbuch INNER JOIN [Position] ON Kassenbuch.[Position] = [Position].ID) INNER JOIN Konto ON Kassenbuch.Konto = Konto.ID WHERE Abschnitt = " & GloKBAbschnitt), "opening booking")
+        ' The plan moves one year on: next year's amounts become this year's.
+        Check.AreEqual(Rows("SELECT [Position], Folge, HPlan1 FROM Haushaltsplan WHERE Abschnitt = " & old & " ORDER BY Folge"),
                        Rows("SELECT [Position], Folge, HPlan0 FROM Haushaltsplan WHERE Abschnitt = " & GloKBAbschnitt & " ORDER BY Folge"), "plan copied")
         ' Kassenbuch > auswählen back to 2026.
         Dim f = Open(Of frmKB_Select)(Sub() myfrmMain_Start.KBSelect())
@@ -234,21 +297,21 @@ Public Class KassenbuchJobsTests
 
     Public Sub TestAbschlussOpensNextSectionOnFile()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    CloseAndSwitchBack()
                End Sub)
     End Sub
 
     Public Sub TestAbschlussOpensNextSectionOnServer()
         InMain(Sub()
-                   NewServerDatabase()
+                   Start(True)
                    CloseAndSwitchBack()
                End Sub)
     End Sub
 
     Public Sub TestAbschlussRejectsExistingNameAndSelectRenames()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    Dim shown = Dialogs(Sub() myfrmMain_Start.KBAbschluss(), "2026")
                    Check.IsTrue(shown.Single().StartsWith("Kassenabschluss|Das Kassenbuch für 2026 existiert bereits!"), String.Join(vbLf, shown))
                    Check.AreEqual("1", Rows("SELECT COUNT(*) FROM Abschnitt"), "no new section")
@@ -262,13 +325,15 @@ Public Class KassenbuchJobsTests
 
     Public Sub TestDruckKassenbuchIntoFile()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    Book("Spenden", "Spende Müller", "25")
                    Dim f = Open(Of frmKB_Print)(Sub() myfrmMain_Start.DruckKassenbuch())
                    Dim file = Path.Combine(TempDir(), "kassenbuch.txt")
                    f.radKBuch.Checked = True
                    f.checkDatei.Checked = True
-                   Dim shown = Dialogs(Sub() f.btnPreview.PerformClick(), file:=file)
+                   Dim printed = False
+                   AddHandler f.PrintDocument1.EndPrint, Sub() printed = True
+                   Dim shown = Dialogs(Sub() f.btnPreview.PerformClick(), file:=file, ready:=Function() printed)
                    Check.AreEqual("Druck in Datei|Fertig!", String.Join(vbLf, shown), "messages")
                    Dim text = IO.File.ReadAllText(file, GloEncoding)
                    For Each part In {"Kassenbuch", "Übertrag vom Vorjahr", "Spende Müller", "1.000,00 €", "25,00 €"}
@@ -279,21 +344,36 @@ Public Class KassenbuchJobsTests
 
     ' ---- 21 Zuwendungsbestätigungen ----------------------------------------------------------
 
-    Public Sub TestZuwendungenFromPositionIntoFile()
+    Private Shared Sub ZuwendungenJob()
+        Dim m = FirstMember()
+        Check.AreEqual("", String.Join(vbLf, Book("Spenden", "Spende", "75,50", m)), "booking")
+        Dim f = Open(Of frmKB_Spenden)(Sub() CallMain("DetailRechnungen", False))
+        f.tabctrSpenden.SelectedIndex = 1
+        f.listPos.SelectedItem = "Spenden"
+        f.btnTest.PerformClick()
+        Check.AreEqual("1", f.laCountSingle.Text.Trim(), "found")
+        f.btnAdd.PerformClick()
+        Dim z = Rows("SELECT ID, Betrag FROM Zuwendungen").Split("|"c)
+        Check.AreEqual(m & "|75,50", z(0) & "|" & Format(CDec(z(1)), "0.00"), "collected")
+        Dim shown = Dialogs(Sub() f.btnEditor.PerformClick())
+        Check.IsTrue(shown.Contains("Serienbriefdatei|Es wurden Daten für 1 Briefe ausgegeben." & vbCrLf & vbCrLf & f.labMaxZahlung.Text & " 1"), String.Join(vbLf, shown))
+        ' One line per member with a donation: the member's fields, the sum in stars and words.
+        Dim lines = IO.File.ReadAllLines(PathNameLong(f.texFName.Text), GloEncoding)
+        Dim name = Rows("SELECT Nachname FROM Mitglieder WHERE MNr = " & m)
+        Check.IsTrue(lines.Length = 2 AndAlso lines(1).Contains(name) AndAlso lines(1).Contains("*75,50 €") AndAlso lines(1).Contains("Fünfundsiebzig") AndAlso lines(1).Contains(Today.ToShortDateString()), String.Join(vbLf, lines))
+    End Sub
+
+    Public Sub TestZuwendungenFromPositionIntoFileOnFile()
         InMain(Sub()
-                   NewFileDatabase()
-                   Dim m = FirstMember()
-                   Check.AreEqual("", String.Join(vbLf, Book("Spenden", "Spende", "75", m)), "booking")
-                   Dim f = Open(Of frmKB_Spenden)(Sub() CallMain("DetailRechnungen", False))
-                   f.tabctrSpenden.SelectedIndex = 1
-                   f.listPos.SelectedItem = "Spenden"
-                   f.btnTest.PerformClick()
-                   Check.AreEqual("1", f.laCountSingle.Text.Trim(), "found")
-                   f.btnAdd.PerformClick()
-                   Check.AreEqual(m & "|75", Rows("SELECT ID, Betrag FROM Zuwendungen"), "collected")
-                   Dim shown = Dialogs(Sub() f.btnEditor.PerformClick())
-                   Dim text = IO.File.ReadAllText(PathNameLong(f.texFName.Text), GloEncoding)
-                   Check.IsTrue(text.Contains("75"), text)
+                   Start(False)
+                   ZuwendungenJob()
+               End Sub)
+    End Sub
+
+    Public Sub TestZuwendungenFromPositionIntoFileOnServer()
+        InMain(Sub()
+                   Start(True)
+                   ZuwendungenJob()
                End Sub)
     End Sub
 
@@ -301,12 +381,12 @@ Public Class KassenbuchJobsTests
 
     Public Sub TestAnlagenShowsReceiptsOfBookings()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    Dim id = Rows("SELECT MIN(ID) FROM Kassenbuch")
                    GloADOConn.Execute("INSERT INTO AnlKassenbuch (RelaID, Anlage) VALUES (" & id & ", 'Beleg1.pdf')")
                    Dim f = Open(Of frm_RecordsGrid)(Sub() CallMain("KBAnlagen"))
                    Dim g = f.MyGridRecord.DataGrid
-                   Check.IsTrue(Shown(g, 0, 1, 2).Contains("Beleg1.pdf"), Shown(g, 0, 1, 2))
+                   Check.AreEqual("Übertrag vom Vorjahr|Beleg1.pdf", Shown(g, 2, 4), "receipts")
                End Sub)
     End Sub
 
@@ -314,7 +394,7 @@ Public Class KassenbuchJobsTests
 
     Public Sub TestMT940StatementLineBookedWithNewAccount()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    Dialogs(Sub() myfrmMain_Start.KBMaske())
                    myfrmKB_Maske.btnMT940.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmKB_MT940)().Single()
@@ -329,13 +409,13 @@ Public Class KassenbuchJobsTests
                    myfrmKB_Maske.coxPosition.Text = "Spenden"
                    Check.AreEqual("", String.Join(vbLf, Dialogs(Sub() myfrmKB_Maske.btnBuchen.PerformClick())), "booking")
                    Dim row = Rows("SELECT Kassenbuch.Betrag, Kassenbuch.Datum, Konto.NameI FROM Kassenbuch INNER JOIN Konto ON Kassenbuch.Konto = Konto.ID WHERE Verwendungszweck = '00GUTSCHRIFT 20Spende Max Muster'").Split("|"c)
-                   Check.AreEqual("150|16.03.2026|Vereinskonto", CDec(row(0)) & "|" & CDate(row(1)).ToShortDateString() & "|" & row(2), "booked")
+                   Check.AreEqual("150,00|16.03.2026|Vereinskonto", Format(CDec(row(0)), "0.00") & "|" & CDate(row(1)).ToShortDateString() & "|" & row(2), "booked")
                End Sub)
     End Sub
 
     Public Sub TestCSVLineFillsMaskAndIsBooked()
         InMain(Sub()
-                   NewFileDatabase()
+                   Start(False)
                    Dialogs(Sub() myfrmMain_Start.KBMaske())
                    myfrmKB_Maske.btnCSV.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmKB_CSV)().Single()
@@ -352,24 +432,35 @@ Public Class KassenbuchJobsTests
                    myfrmKB_Maske.coxPosition.Text = "Beitrag KTO"
                    Check.AreEqual("", String.Join(vbLf, Dialogs(Sub() myfrmKB_Maske.btnBuchen.PerformClick())), "booking")
                    Dim row = Rows("SELECT Betrag, Datum FROM Kassenbuch WHERE Verwendungszweck = 'Mitgliedsbeitrag Muster'").Split("|"c)
-                   Check.AreEqual("60|02.03.2026", CDec(row(0)) & "|" & CDate(row(1)).ToShortDateString(), "booked")
+                   Check.AreEqual("60,00|02.03.2026", Format(CDec(row(0)), "0.00") & "|" & CDate(row(1)).ToShortDateString(), "booked")
                End Sub)
     End Sub
 
-    Public Sub TestUebertragenAddsBookingsToMemberField()
+    Private Shared Sub UebertragenJob()
+        Dim m = FirstMember()
+        Book("Beitrag KTO", "Beitrag", "40", m)
+        Dim before = Val(Rows("SELECT [BeitragKTO] FROM Mitglieder WHERE MNr = " & m))
+        Dim f = New frmKB_Übertragen()
+        f.Show()
+        f.coxPosition.Text = "Beitrag KTO"
+        f.coxFields.Text = "BeitragKTO"
+        f.radAdd.Checked = True
+        Dim shown = Dialogs(Sub() f.btnStart.PerformClick())
+        Check.AreEqual("Buchungen zuweisen|Wollen Sie die gefundenen  1 Buchungen" & vbCrLf & "dem Mitglieder-Datenfeld zuweisen.", String.Join(vbLf, shown), "question")
+        Check.AreEqual(CDec(before + 40), CDec(Rows("SELECT [BeitragKTO] FROM Mitglieder WHERE MNr = " & m)), "member field")
+    End Sub
+
+    Public Sub TestUebertragenAddsBookingsToMemberFieldOnFile()
         InMain(Sub()
-                   NewFileDatabase()
-                   Dim m = FirstMember()
-                   Book("Beitrag KTO", "Beitrag", "40", m)
-                   Dim before = CDec("0" & Rows("SELECT [Beitrag KTO] FROM Mitglieder WHERE MNr = " & m))
-                   Dim f = New frmKB_Übertragen()
-                   f.Show()
-                   f.coxPosition.Text = "Beitrag KTO"
-                   f.coxFields.Text = "Beitrag KTO"
-                   f.radAdd.Checked = True
-                   Dim shown = Dialogs(Sub() f.btnStart.PerformClick())
-                   Check.AreEqual("Buchungen zuweisen|Wollen Sie die gefundenen  1 Buchungen" & vbCrLf & "dem Mitglieder-Datenfeld zuweisen.", String.Join(vbLf, shown), "question")
-                   Check.AreEqual(before + 40, CDec(Rows("SELECT [Beitrag KTO] FROM Mitglieder WHERE MNr = " & m)), "member field")
+                   Start(False)
+                   UebertragenJob()
+               End Sub)
+    End Sub
+
+    Public Sub TestUebertragenAddsBookingsToMemberFieldOnServer()
+        InMain(Sub()
+                   Start(True)
+                   UebertragenJob()
                End Sub)
     End Sub
 End Class

@@ -70,7 +70,6 @@ Public Class MGJobsTests
         AddHandler ticker.Tick,
             Sub()
                 For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
-                    If f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm" Then Continue For
                     If TypeOf f Is T Then
                         If Not handed.Add(f) Then Continue For
                         Try
@@ -79,6 +78,8 @@ Public Class MGJobsTests
                             failure = ex
                             f.DialogResult = DialogResult.Cancel
                         End Try
+                    ElseIf f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm" Then
+                        Continue For
                     Else
                         Dim buttons = f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                         Dim yesNo = buttons IsNot Nothing AndAlso {MessageBoxButtons.YesNo, MessageBoxButtons.YesNoCancel}.Contains(CType(buttons.GetValue(f), MessageBoxButtons))
@@ -163,6 +164,67 @@ Public Class MGJobsTests
                    MaskeAddEditSave()
                End Sub)
     End Sub
+
+    ''' <summary>Rules of the mask: Gruppen > Eingabemaske numbers a new group by GNr and logs it to
+    ''' GruppeLogbuch; deleting a member in the mask removes it and logs the deletion.</summary>
+    Public Sub TestGroupMaskAddsGroupAndMemberMaskDeletes()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Console.WriteLine("DBG step 1")
+                   AsAfterOpen()
+                   Console.WriteLine("DBG step 2")
+                   Dim berta = AddMember("Beispiel", "Berta")
+                   Console.WriteLine("DBG step 3")
+                   GloDatenbankart &= "G" ' with groups, as Stammdaten > Art der Datenbank sets it
+                   SetDatenbankart()
+                   Console.WriteLine("DBG step 4")
+                   KeyFieldsSet()
+                   Console.WriteLine("DBG step 5")
+                   myfrmMain_Start.GRMaskeMenu.PerformClick()
+                   Console.WriteLine("DBG step 6")
+                   Dim g = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
+                   Console.WriteLine("DBG step 7")
+                   Check.IsTrue(Not g.btnBeleg.Visible AndAlso Not g.btnZählerstände.Visible, "no attachments or meters for groups")
+                   Console.WriteLine("DBG step 8")
+                   Raise(g.chUpdate, "OnClick", EventArgs.Empty)
+                   Console.WriteLine("DBG step 9")
+                   Dim gnr = GetNextGMNr(GloADOConn, True)
+                   Console.WriteLine("DBG step 10")
+                   g.btnNew.PerformClick()
+                   Console.WriteLine("DBG step 11")
+                   TypeInto(Box(g, GloKeyFBz(1)), "Bezirk")
+                   Console.WriteLine("DBG step 12")
+                   TypeInto(Box(g, GloKeyFBz(26)), "Bezirk West")
+                   Console.WriteLine("DBG step 13")
+                   Check.AreEqual("Bezirk West", Scalar("SELECT Gruppe FROM Gruppen WHERE GNr=" & gnr), "group saved")
+                   Console.WriteLine("DBG step 14")
+                   Check.AreEqual("Bezirk West", Scalar("SELECT WertNeu FROM GruppeLogbuch WHERE MNr=" & gnr & " ORDER BY ID DESC"), "group change logged")
+                   Console.WriteLine("DBG step 15")
+                   Raise(g.chUpdate, "OnClick", EventArgs.Empty)
+                   Console.WriteLine("DBG step 16")
+                   Answering(Sub() g.btnCancel.Button1.PerformClick(), accept:=False)
+                   Console.WriteLine("DBG step 17")
+                   DBMaskeStart(False, 1, True, berta)
+                   Console.WriteLine("DBG step 18")
+                   Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single(Function(x) x IsNot g AndAlso x.Visible)
+                   Console.WriteLine("DBG step 19")
+                   Check.AreEqual(CStr(berta), Box(f, 0).MyText, "member shown")
+                   Console.WriteLine("DBG step 20")
+                   Dim shown = Answering(Sub() f.btnDelete.PerformClick())
+                   Console.WriteLine("DBG step 21")
+                   Check.IsTrue(shown(0).StartsWith("Datensatz löschen|"), String.Join(vbLf, shown))
+                   Console.WriteLine("DBG step 22")
+                   Check.AreEqual(0, CInt(Scalar("SELECT COUNT(*) FROM Mitglieder WHERE MNr=" & berta)), "deleted")
+                   Console.WriteLine("DBG step 23")
+                   Check.AreEqual("D", Scalar("SELECT Art FROM Logbuch WHERE MNr=" & berta & " ORDER BY ID DESC"), "deletion logged")
+                   Console.WriteLine("DBG step 24")
+                   Check.AreEqual("1", Box(f, 0).MyText, "the mask shows the member before")
+                   Console.WriteLine("DBG step 25")
+                   Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+                   Console.WriteLine("DBG step 26")
+               End Sub)
+    End Sub
+
     ''' <summary>Nach Namen suchen: typing the first letters selects a member, Enter opens the mask
     ''' on it; two selected members open the mask on both.</summary>
     Public Sub TestNamenSuchenOpensMaskOnChosenMembers()
@@ -189,6 +251,7 @@ Public Class MGJobsTests
                    Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
                End Sub)
     End Sub
+
     ''' <summary>Auswählen: a condition built from field, operator and value counts its members; OK
     ''' makes it the members' selection, which the mask then shows.</summary>
     Private Shared Sub QueryChoosesMembers()
@@ -227,6 +290,7 @@ Public Class MGJobsTests
                    QueryChoosesMembers()
                End Sub)
     End Sub
+
     ''' <summary>Members paying by SEPA debit (Zahlungsart 1, fee due, IBAN and BIC).</summary>
     Private Shared Sub AddDebitMembers()
         AddMember("Beispiel", "Berta", "Zahlungsart", "1", "BeitragBTG", 60D, "BeitragKTO", -60D, "IBAN", "DE17100500000123456789",
@@ -237,40 +301,91 @@ Public Class MGJobsTests
         GloADOConn.Execute("UPDATE Mitglieder SET Zahlungsart=NULL WHERE Nachname='Mustermann'")
     End Sub
 
+    ''' <summary>Beiträge einziehen as the user runs it: account, creditor data, "einziehen", then
+    ''' the file written into the database's folder. Returns the open form.</summary>
+    Private Shared Function DebitAndWrite(db As String, ByRef sepa As String) As frmSEPA_Anlegen
+        GloKENNZFile = Application.StartupPath & "\TaltaNoKENNZ.accdb"
+        AddDebitMembers()
+        myfrmMain_Start.SEPALastschriftMenu.PerformClick()
+        Dim f = Application.OpenForms.OfType(Of frmSEPA_Anlegen)().Single()
+        f.coxKonto.SelectedItem = "BeitragBTG/KTO"
+        Check.AreEqual("3", f.laCount.Text, "members to debit")
+        f.teVerN.Text = "Turnverein"
+        f.teGläubID.Text = "DE98ZZZ09999999999"
+        f.teIBAN.Text = "DE29100100100987654321"
+        f.teBIC.Text = "PBNKDEFFXXX"
+        Dim shown = Answering(Sub() f.btnBeitrEinziehen.PerformClick())
+        Check.AreEqual("Beitrag einziehen;Fehler im Mitgliederdatensatz;Beitragseinzug;Beitragseinzugsstatistik", String.Join(";", shown.Select(Function(x) x.Split("|"c)(0))), String.Join(vbLf, shown))
+        sepa = Path.Combine(If(GloServerSelected, TempDir(), Path.GetDirectoryName(db)), "Lastschrift.xml")
+        WithFile(sepa, Sub() f.btnDatWrite.PerformClick())
+        Return f
+    End Function
+
     ''' <summary>Beiträge einziehen (SEPA): the debit lists the members with IBAN and BIC, writes the
     ''' pain.008 file and books the debits to the members' accounts (Einzugsparameter/Einzugsdaten).</summary>
-    Public Sub TestSepaDebitWritesFileAndBooksAccounts()
+    Private Shared Sub SepaDebit(db As String)
+        AsAfterOpen()
+        Dim sepa = ""
+        Dim f = DebitAndWrite(db, sepa)
+        Check.AreEqual("X", Scalar("SELECT Zahlungsart FROM Mitglieder WHERE Nachname='Ohnekonto'"), "member without IBAN taken out")
+        Dim rows = f.dgridSEPA.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "|" & CDec(r.Cells(3).Value).ToString("0.00") & "|" & CStr(r.Cells(6).Value)).ToList()
+        Check.AreEqual("Beispiel, Berta|60,00|DE17100500000123456789;Zander, Karl|20,00|DE29100100100987654321", String.Join(";", rows), "debits")
+        Dim xml = XDocument.Load(sepa)
+        Dim ns As XNamespace = "urn:iso:std:iso:20022:tech:xsd:pain.008.001.02"
+        Check.AreEqual("2", xml.Descendants(ns + "NbOfTxs").First().Value, "count")
+        Check.AreEqual("80.00", xml.Descendants(ns + "CtrlSum").First().Value, "sum")
+        Check.AreEqual("DE17100500000123456789;DE29100100100987654321", String.Join(";", xml.Descendants(ns + "DrctDbtTxInf").Select(Function(x) x.Descendants(ns + "IBAN").Single().Value)), "debtors")
+        Answering(Sub() f.btnKtoBerichtigen.PerformClick())
+        Check.AreEqual(0D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE Nachname='Beispiel'")), "account booked")
+        Check.AreEqual(2, CInt(Scalar("SELECT COUNT(*) FROM Einzugsdaten")), "debits stored")
+        f.Close()
+    End Sub
+
+    Public Sub TestSepaDebitWritesFileAndBooksAccountsOnFile()
+        InMain(Sub() SepaDebit(NewFileDatabase()))
+    End Sub
+
+    Public Sub TestSepaDebitWritesFileAndBooksAccountsOnServer()
+        InMain(Sub() SepaDebit(NewServerDatabase()))
+    End Sub
+
+    ''' <summary>SEPA bearbeiten reads a written file back into its list; SEPA drucken previews it.</summary>
+    Public Sub TestSepaFileReadBackAndPrinted()
         InMain(Sub()
                    Dim db = NewFileDatabase()
                    AsAfterOpen()
-                   GloKENNZFile = Application.StartupPath & "\TaltaNoKENNZ.accdb"
-                   AddDebitMembers()
-                   myfrmMain_Start.SEPALastschriftMenu.PerformClick()
+                   Dim sepa = ""
+                   DebitAndWrite(db, sepa).Close()
+                   myfrmMain_Start.SEPAEditMenu.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmSEPA_Anlegen)().Single()
-                   f.coxKonto.SelectedItem = "BeitragBTG/KTO"
-                   Check.AreEqual("3", f.laCount.Text, "members to debit")
-                   f.teVerN.Text = "Turnverein"
-                   f.teGläubID.Text = "DE98ZZZ09999999999"
-                   f.teIBAN.Text = "DE29100100100987654321"
-                   f.teBIC.Text = "PBNKDEFFXXX"
-                   Dim shown = Answering(Sub() f.btnBeitrEinziehen.PerformClick())
-                   Check.AreEqual("Beitrag einziehen;Fehler im Mitgliederdatensatz;Beitragseinzug;Beitragseinzugsstatistik", String.Join(";", shown.Select(Function(s) s.Split("|"c)(0))), String.Join(vbLf, shown))
-                   Check.AreEqual("X", Scalar("SELECT Zahlungsart FROM Mitglieder WHERE Nachname='Ohnekonto'"), "member without IBAN taken out")
-                   Dim rows = f.dgridSEPA.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "|" & CDec(r.Cells(3).Value).ToString("0.00") & "|" & CStr(r.Cells(6).Value)).ToList()
-                   Check.AreEqual("Beispiel, Berta|60,00|DE17100500000123456789;Zander, Karl|20,00|DE29100100100987654321", String.Join(";", rows), "debits")
-                   Dim sepa = Path.Combine(Path.GetDirectoryName(db), "Lastschrift.xml")
-                   WithFile(sepa, Sub() f.btnDatWrite.PerformClick())
-                   Dim xml = XDocument.Load(sepa)
-                   Dim ns As XNamespace = "urn:iso:std:iso:20022:tech:xsd:pain.008.001.02"
-                   Check.AreEqual("2", xml.Descendants(ns + "NbOfTxs").First().Value, "count")
-                   Check.AreEqual("80.00", xml.Descendants(ns + "CtrlSum").First().Value, "sum")
-                   Check.AreEqual("DE17100500000123456789;DE29100100100987654321", String.Join(";", xml.Descendants(ns + "DrctDbtTxInf").Select(Function(x) x.Descendants(ns + "IBAN").Single().Value)), "debtors")
-                   Answering(Sub() f.btnKtoBerichtigen.PerformClick())
-                   Check.AreEqual(0D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE Nachname='Beispiel'")), "account booked")
-                   Check.AreEqual(2, CInt(Scalar("SELECT COUNT(*) FROM Einzugsdaten")), "debits stored")
+                   WithFile(sepa, Sub() f.btnDatRead.PerformClick())
+                   Dim rows = f.dgridSEPA.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value) & "|" & CStr(r.Cells(1).Value) & "|" & CDec(r.Cells(3).Value).ToString("0.00")).ToList()
+                   Check.AreEqual("Beispiel, Berta|2|60,00;Zander, Karl|3|20,00", String.Join(";", rows), "debits read back")
+                   Check.AreEqual("Turnverein|DE98ZZZ09999999999|3.3", f.teVerN.Text & "|" & f.teGläubID.Text & "|" & f.laVersnr.Text, "header read back")
                    f.Close()
+                   myfrmMain_Start.SEPADruckMenu.PerformClick()
+                   Dim p = Application.OpenForms.OfType(Of frmSEPA_Print)().Single()
+                   WithFile(sepa, Sub() p.btnFilename.PerformClick())
+                   Check.IsTrue(p.btnPreview.Enabled AndAlso p.btnPrint.Enabled, "file chosen")
+                   Dim pages = 0
+                   AddHandler p.PrintDocument1.PrintPage, Sub(sender, e) pages += 1
+                   WithDialog(Of PrintPreviewDialog)(Sub() p.btnPreview.PerformClick(),
+                                                     Sub(d)
+                                                         ' the preview renders when first painted
+                                                         Dim waited = 0
+                                                         Dim t As New Timer With {.Interval = 100, .Enabled = True}
+                                                         AddHandler t.Tick, Sub()
+                                                                                waited += 1
+                                                                                If pages = 0 AndAlso waited < 50 Then Exit Sub
+                                                                                t.Dispose()
+                                                                                d.Close()
+                                                                            End Sub
+                                                     End Sub)
+                   Check.AreEqual(1, pages, "preview pages")
+                   p.Close()
                End Sub)
     End Sub
+
     ''' <summary>Beitragseinzüge verwalten: the runs are listed newest first; the selected run shows
     ''' its debits with the members' names.</summary>
     Public Sub TestEinzuegeShowDebitsOfSelectedRun()
@@ -294,6 +409,7 @@ Public Class MGJobsTests
                    f.Close()
                End Sub)
     End Sub
+
     ''' <summary>Serienbrief: a sample set of fields is chosen; the editor shows the data and Yes
     ''' writes the control file, a header and one line per member.</summary>
     Public Sub TestSerienbriefWritesControlFileOfSampleSet()
@@ -324,33 +440,46 @@ Public Class MGJobsTests
                    f.Close()
                End Sub)
     End Sub
+
     ''' <summary>Konten minus Beiträge: each active member's account (KTO) is charged its fee (BTG);
     ''' with "zurück" checked, the fee is added back.</summary>
-    Public Sub TestKontenMinusBeitraegeChargesAndRestoresAccounts()
+    Private Shared Sub KontenMinusBeitraege()
+        AsAfterOpen()
+        Dim berta = AddMember("Beispiel", "Berta", "BeitragBTG", 60D, "BeitragKTO", 10D)
+        Dim run = Sub(back As Boolean)
+                      WithDialog(Of frmMG_SOLLmIST)(Sub() myfrmMain_Start.KTOminBTGMenu.PerformClick(),
+                                                    Sub(d)
+                                                        d.coxSOLLIST.SelectedItem = "BeitragKTO"
+                                                        If back Then Raise(d.chBack, "OnClick", EventArgs.Empty)
+                                                        Check.AreEqual(back, d.Label1.ForeColor = Color.Red, "warning shown")
+                                                        ' posted: the questions it asks are answered by the ticker
+                                                        d.BeginInvoke(Sub()
+                                                                          d.myOK.Button1.PerformClick()
+                                                                          d.myCL.Button1.PerformClick()
+                                                                      End Sub)
+                                                    End Sub)
+                  End Sub
+        run(False)
+        Check.AreEqual(-50D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=" & berta)), "charged")
+        Check.AreEqual(-240D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=1")), "sample member charged (-120 - 120)")
+        run(True)
+        Check.AreEqual(10D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=" & berta)), "restored")
+    End Sub
+
+    Public Sub TestKontenMinusBeitraegeOnFile()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
-                   Dim berta = AddMember("Beispiel", "Berta", "BeitragBTG", 60D, "BeitragKTO", 10D)
-                   Dim run = Sub(back As Boolean)
-                                 WithDialog(Of frmMG_SOLLmIST)(Sub() myfrmMain_Start.KTOminBTGMenu.PerformClick(),
-                                                               Sub(d)
-                                                                   d.coxSOLLIST.SelectedItem = "BeitragKTO"
-                                                                   If back Then Raise(d.chBack, "OnClick", EventArgs.Empty)
-                                                                   Check.AreEqual(back, d.Label1.ForeColor = Color.Red, "warning shown")
-                                                                   ' posted: the questions it asks are answered by the ticker
-                                                                   d.BeginInvoke(Sub()
-                                                                                     d.myOK.Button1.PerformClick()
-                                                                                     d.myCL.Button1.PerformClick()
-                                                                                 End Sub)
-                                                               End Sub)
-                             End Sub
-                   run(False)
-                   Check.AreEqual(-50D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=" & berta)), "charged")
-                   Check.AreEqual(-240D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=1")), "sample member charged (-120 - 120)")
-                   run(True)
-                   Check.AreEqual(10D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=" & berta)), "restored")
+                   KontenMinusBeitraege()
                End Sub)
     End Sub
+
+    Public Sub TestKontenMinusBeitraegeOnServer()
+        InMain(Sub()
+                   NewServerDatabase()
+                   KontenMinusBeitraege()
+               End Sub)
+    End Sub
+
     ''' <summary>Datenbanken vergleichen: another database file is chosen; the differing fields of
     ''' the member are marked and copied from the right side to the open database.</summary>
     Public Sub TestCompareCopiesDifferingFieldsFromOtherDatabase()
@@ -375,6 +504,7 @@ Public Class MGJobsTests
                    f.Close()
                End Sub)
     End Sub
+
     ''' <summary>Gruppen > Datenaustausch: the sum of the members' fees per group is written into the
     ''' groups; the task is stored for later use.</summary>
     Public Sub TestAustauschSumsMemberFeesIntoGroups()
@@ -387,20 +517,91 @@ Public Class MGJobsTests
                    AddMember("Beispiel", "Berta", "GNr_Bezirk", 11, "BeitragBTG", 60D)
                    AddMember("Zander", "Karl", "GNr_Bezirk", 11, "BeitragBTG", 40D)
                    AddMember("Ohnekonto", "Otto", "GNr_Bezirk", 12, "BeitragBTG", 30D)
-                   myfrmMain_Start.GRAustauschMenu.PerformClick()
+                   Dim shown = WithDialog(Of frmMG_Maske)(Sub() myfrmMain_Start.GRAustauschMenu.PerformClick(), Nothing)
+                   Check.AreEqual("", String.Join(";", shown), "no message")
                    Dim f = Application.OpenForms.OfType(Of frmBZ_Austausch)().Single()
                    f.coxFld_Bez_Ref.SelectedItem = "GNr"
                    f.coxFld_Mit_Ref.SelectedItem = "GNr_Bezirk"
                    f.coxFld_Bez_Inh.SelectedItem = "BeitragBTG"
                    f.coxFld_Mit_Inh.SelectedItem = "BeitragBTG"
                    f.radSUM.Checked = True
-                   f.btnStart.PerformClick()
+                   shown = WithDialog(Of frmMG_Maske)(Sub() f.btnStart.PerformClick(), Nothing)
+                   Check.AreEqual(3, shown.Count, "a report per group, the sample group too")
                    Check.AreEqual(100D, CDec(Scalar("SELECT BeitragBTG FROM Gruppen WHERE GNr=11")), "sum of group 11")
                    Check.AreEqual(30D, CDec(Scalar("SELECT BeitragBTG FROM Gruppen WHERE GNr=12")), "sum of group 12")
                    Check.IsTrue(f.laSumMit.Text.EndsWith("130,00 €"), f.laSumMit.Text)
                    f.texAufgaben.Text = "Beiträge je Bezirk"
                    f.btnSave.PerformClick()
                    Check.AreEqual("GNr|GNr_Bezirk|SUM", Scalar("SELECT Ref_Bez & '|' & Ref_Mit & '|' & Aktion FROM Verknüpfungen WHERE Aufgabe='Beiträge je Bezirk'"), "task stored")
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>A DTAUS debit file of two entries (A, C, C, E records) as the banks took it.</summary>
+    Private Shared Function DtausFile() As String
+        Dim t = Function(s As String, n As Integer) s.PadRight(n).Substring(0, n)
+        Dim z = Function(v As Long, n As Integer) v.ToString().PadLeft(n, "0"c)
+        Dim c = Function(name As String, kto As Long, cents As Long) "0187C" & z(0, 8) & "10050000" & z(kto, 10) & z(0, 13) & "05000 " & z(0, 11) & "10050000" & z(999, 10) &
+                                                                  z(cents, 11) & Space(3) & t(name, 27) & Space(8) & t("TURNVEREIN", 27) & t("BEITRAG 2026", 27) & "1" & Space(2) & "00" & Space(69)
+        Dim text = "0128ALK10050000" & z(0, 8) & t("TURNVEREIN", 27) & "141226" & Space(4) & z(999, 10) & z(0, 10) & Space(47) & "1" &
+                   c("BEISPIEL, BERTA", 123456789, 6000) & c("ZANDER, KARL", 987654321, 2000) &
+                   "0128E" & Space(5) & z(2, 7) & z(0, 13) & z(1111111110, 17) & z(20100000, 17) & z(8000, 13) & Space(51)
+        Dim file = Path.Combine(TempDir(), "DTAUS0.TXT")
+        IO.File.WriteAllText(file, text, System.Text.Encoding.GetEncoding(852))
+        Return file
+    End Function
+
+    ''' <summary>DTAUS drucken: a DTAUS file's entries are printed into a text file.</summary>
+    Public Sub TestDtausPrintWritesEntriesToFile()
+        InMain(Sub()
+                   Dim dtaus = DtausFile()
+                   myfrmMain_Start.DTAUSDruckMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDTAUS_Print)().Single()
+                   WithFile(dtaus, Sub() f.btnFilename.PerformClick())
+                   Check.AreEqual(dtaus, f.laFilename.Text, "file chosen")
+                   f.radInhalt.Checked = True
+                   f.checkFile.Checked = True
+                   Dim target = Path.Combine(Path.GetDirectoryName(dtaus), "Liste.txt")
+                   Dim shown = WithFile(target, Sub() f.btnPrint.PerformClick())
+                   Check.AreEqual("DTAUS-Datei drucken", String.Join(";", shown), "done")
+                   Dim lines = File.ReadAllLines(target)
+                   Check.IsTrue(lines.Contains("Summe EUR-Beträge: 80,00 EUR") AndAlso lines.Contains("Anzahl: 2") AndAlso lines.Contains("TURNVEREIN                 "), String.Join(vbLf, lines))
+                   Check.AreEqual("BEISPIEL, BERTA" & Space(25) & "60,00 EUR    10050000    0123456789;ZANDER, KARL" & Space(28) & "20,00 EUR    10050000    0987654321",
+                                  String.Join(";", lines.Skip(lines.Length - 2)), "entries")
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>The visible cells of a grid's rows, one "a|b|c" per row.</summary>
+    Private Shared Function Shown(g As DataGridView) As String
+        Return String.Join(";", g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+                           Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Where(Function(c) c.OwningColumn.Visible).Select(Function(c) CStr(c.FormattedValue)))))
+    End Function
+
+    ''' <summary>Mitglieder > Notizen lists every member's notes and saves an edited note; Anlagen
+    ''' verwalten lists the members' attachments.</summary>
+    Public Sub TestNotizenSavesEditedNoteAndAnlagenAreListed()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   GloADOConn.Execute("INSERT INTO Notizen (MNr, Datum, Notiz) VALUES (1, #03/01/2026#, 'Anruf')")
+                   GloADOConn.Execute("INSERT INTO AnlMitglieder (RelaID, Anlage) VALUES (1, 'Vertrag.pdf')")
+                   myfrmMain_Start.NotizenMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
+                   Dim g = f.MyGridRecord.DataGrid
+                   Check.AreEqual("Notizen", f.Text, "caption")
+                   Check.AreEqual("01.03.2026|Anruf", Shown(g), "notes")
+                   Dim cell = g.Rows(0).Cells(g.ColumnCount - 1)
+                   g.CurrentCell = cell
+                   g.BeginEdit(False)
+                   g.EditingControl.Text = "Rückruf am Montag"
+                   g.EndEdit()
+                   Check.AreEqual("Rückruf am Montag", Scalar("SELECT Notiz FROM Notizen WHERE MNr=1"), "note saved")
+                   f.Close()
+                   myfrmMain_Start.DBAnlagenMenu.PerformClick()
+                   f = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
+                   Check.AreEqual("AnlMitglieder", f.Text, "caption")
+                   Check.AreEqual("Mustermann|Max|Vertrag.pdf", Shown(f.MyGridRecord.DataGrid), "attachments")
                    f.Close()
                End Sub)
     End Sub

@@ -436,4 +436,63 @@ Public Class StammdatenJobsTests
     Public Sub TestGruppenTableSavesEditedCellOnServer()
         InMain(Sub() GruppenTableSavesEditedCell(True))
     End Sub
+    ''' <summary>Art der Datenbank with Bezirke on a database without it: Mitglieder gets the GNr
+    ''' field (told by a message) and the Gruppen menu shows.</summary>
+    Public Sub TestBezirkAddsGNrToMembers()
+        InMain(Sub()
+                   Open(False)
+                   Dim msgs = Shown(Of frmST_Datenbankart)(Sub() Click(myfrmMain_Start.DatenbankartMenu), Sub(f) f.checkBezirk.Checked = True)
+                   Check.AreEqual("|Dem Mitgliederdatensatz wurde das Feld 'GNr' hinzugefügt.", msgs.Single(), "told")
+                   Check.AreEqual("MKG", OptionGet("Datenbankart"), "stored")
+                   Check.IsTrue(Scalar("SELECT GNr FROM Mitglieder WHERE MNr = 1") Is DBNull.Value, "field added")
+                   Check.IsTrue(myfrmMain_Start.GruppenMenu.Available, "groups shown")
+               End Sub)
+    End Sub
+
+    ''' <summary>Datenfelder: a field inserted under a name that exists is told and numbered.</summary>
+    Public Sub TestDatenfelderNumbersADuplicateName()
+        InMain(Sub()
+                   Open(False)
+                   Dim name = ""
+                   Dim msgs = Shown(Of frmST_DBFields)(Sub() Click(myfrmMain_Start.DatenfelderMenu),
+                       Sub(f)
+                           Dim last = f.dgridFields.Rows.Count - 1
+                           f.dgridFields.ClearSelection()
+                           f.dgridFields.Rows(last).Selected = True
+                           f.btnInsert.PerformClick()
+                           f.dgridFields.CurrentCell = f.dgridFields(1, last)
+                           f.dgridFields.BeginEdit(True)
+                           f.dgridFields.EditingControl.Text = "Ort"
+                           f.dgridFields.EndEdit()
+                           name = CStr(f.dgridFields(1, last).Value)
+                       End Sub)
+                   Check.AreEqual("Feld einfügen|Ort ist bereits vorhanden", msgs.FirstOrDefault(), "told")
+                   Check.AreEqual("Ort 2", name, "numbered")
+               End Sub)
+    End Sub
+
+    ''' <summary>Datenschutz: OK only with the right old password and a confirmed new one; on a
+    ''' server database the menu points to the user's rights instead.</summary>
+    Public Sub TestDatenschutzNeedsOldPasswordAndIsNotForServers()
+        InMain(Sub()
+                   Open(False)
+                   GloAccessPwd = "alt"
+                   Dim enabled As New List(Of Boolean)
+                   Shown(Of frmST_Schutz)(Sub() Click(myfrmMain_Start.DatenschutzMenu),
+                       Sub(f)
+                           f.teNeuPW.Text = "neu" : f.teKonPW.Text = "neu"
+                           enabled.Add(f.myOK.Enabled)
+                           f.teAltPW.Text = "alt"
+                           enabled.Add(f.myOK.Enabled)
+                           f.teKonPW.Text = "neo"
+                           enabled.Add(f.myOK.Enabled)
+                       End Sub)
+                   GloAccessPwd = ""
+                   Check.AreEqual("False,True,False", String.Join(",", enabled), "OK enabled")
+                   Open(True)
+                   Dim msgs = Answering(Sub() Click(myfrmMain_Start.DatenschutzMenu))
+                   Check.AreEqual("Datenschutz|Auf dem Server müssen Sie die Zugriffsrechte für den Benutzer entsprechend einstellen.", msgs.Single(), "server")
+                   Check.IsTrue(Not Application.OpenForms.OfType(Of frmST_Schutz)().Any(Function(x) Not x.IsDisposed), "no form")
+               End Sub)
+    End Sub
 End Class

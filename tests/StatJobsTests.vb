@@ -112,7 +112,14 @@ Public Class StatScratchTests
                    Member(2, "A", "Bonn", #5/1/1980#, #1/1/2015#, 10)
                    Member(3, "B", "Bonn", #5/1/1990#, #1/1/2020#, -20)
                    Member(4, "C", "Köln", #5/1/2000#, #1/1/2022#, 0)
-                   Dim shown = Answering(Sub() myfrmMain_Start.Statistik1())
+                   Dim shown As List(Of String)
+                   shown = Answering(Sub() myfrmMain_Start.Statistik2())
+                   Console.WriteLine("S2 " & String.Join(" // ", shown))
+                   Dim f2 = Application.OpenForms.OfType(Of frmStati_Beiträge)().Single()
+                   Dump(f2.DataGrid, f2.Text)
+                   f2.Close()
+
+                   shown = Answering(Sub() myfrmMain_Start.Statistik1())
                    Console.WriteLine("S1 " & String.Join(" // ", shown))
                    Dim f1 = Application.OpenForms.OfType(Of frmStati_Mitgl)().Single()
                    Console.WriteLine("fields " & f1.coxField.Items.Count & " text " & f1.coxField.Text & " mz " & f1.labMZahl.Text)
@@ -129,12 +136,6 @@ Public Class StatScratchTests
                    Console.WriteLine("chart " & String.Join(";", myfrmGrafik.MSChart.Series(0).Points.Select(Function(p) p.AxisLabel & "=" & p.YValues(0))))
                    f1.Close()
 
-                   shown = Answering(Sub() myfrmMain_Start.Statistik2())
-                   Console.WriteLine("S2 " & String.Join(" // ", shown))
-                   Dim f2 = Application.OpenForms.OfType(Of frmStati_Beiträge)().Single()
-                   Dump(f2.DataGrid, f2.Text)
-                   f2.Close()
-
                    shown = Answering(Sub() myfrmMain_Start.Statistik3())
                    Console.WriteLine("S3 " & String.Join(" // ", shown))
                    Dim f3 = Application.OpenForms.OfType(Of frmStati_Pivot)().Single()
@@ -150,6 +151,119 @@ Public Class StatScratchTests
                    Dim f4 = Application.OpenForms.OfType(Of frmKB_Statistik)().Single()
                    Dump(f4.dgridStati, f4.Text)
                    f4.Close()
+               End Sub)
+    End Sub
+End Class
+Public Class AllgScratchTests
+    Private Shared Function Rows(sql As String) As String
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(True, GloADOConn, rs, sql, False)
+        Dim lines As New List(Of String)
+        Do While Not rs.EOF
+            lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) "" & rs.Fields(i).Value)))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Return String.Join(";", lines)
+    End Function
+    Private Shared Function OpenFileAnswer(body As Action, target As String) As List(Of String)
+        Dim shown As New List(Of String)
+        Dim ticker As New Timer With {.Interval = 50}
+        AddHandler ticker.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                    If TypeOf f Is frmDatei_OpenFile Then
+                        With CType(f, frmDatei_OpenFile)
+                            .radLocal.Checked = True
+                            .texDatabase.Text = target
+                            .MyOK.Button1.PerformClick()
+                        End With
+                    Else
+                        shown.Add(f.Text)
+                        f.DialogResult = DialogResult.OK
+                    End If
+                Next
+            End Sub
+        ticker.Start()
+        Try
+            body()
+        Finally
+            ticker.Dispose()
+        End Try
+        Return shown
+    End Function
+    Public Sub TestStruktur()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   Answering(Sub() CallMain("AccessTreeList"))
+                   Dim f = Application.OpenForms.OfType(Of frmAllg_Struktur)().Single()
+                   Dim shown = OpenFileAnswer(Sub() f.btnOpen.PerformClick(), db)
+                   Console.WriteLine("shown " & String.Join(" // ", shown))
+                   For Each n As TreeNode In f.TreeView1.Nodes
+                       Console.WriteLine(n.Text & " (" & n.Nodes.Count & "): " & String.Join(", ", n.Nodes.Cast(Of TreeNode).Take(40).Select(Function(x) x.Text & "[" & x.Nodes.Count & "]")))
+                   Next
+                   Dim mit = f.TreeView1.Nodes(2).Nodes.Cast(Of TreeNode).First(Function(x) x.Text = "Mitglieder")
+                   For Each n As TreeNode In mit.Nodes
+                       Console.WriteLine("  " & n.Text & ": " & String.Join(", ", n.Nodes.Cast(Of TreeNode).Take(8).Select(Function(x) x.Text)))
+                   Next
+                   f.TreeView1.SelectedNode = mit
+                   GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.TreeView1, {EventArgs.Empty})
+                   Dim t = Application.OpenForms.OfType(Of frmAllg_DBTable)().Single()
+                   Console.WriteLine(t.Text & " rows " & t.dgridTable.RowCount & " cols " & t.dgridTable.ColumnCount & " " & CStr(t.dgridTable(1, 0).Value))
+                   f.myCL.Button1.PerformClick()
+                   Console.WriteLine("after close: " & GloDBLocalOrServer)
+               End Sub)
+    End Sub
+    Public Sub TestRO()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   Console.WriteLine("version " & OptionGet("Version") & " / " & Application.ProductVersion)
+                   Console.WriteLine("opts " & Rows("SELECT COUNT(*) FROM Optionen") & " file " & GloDBLocalOrServer)
+                   Dim c2 As New ADODB.Connection
+                   DBOpenMyADODBConn(c2, db)
+                   Dim r2 = c2.Execute("SELECT COUNT(*) FROM Optionen")
+                   Console.WriteLine("fresh conn count " & r2.Fields(0).Value)
+                   r2.Close() : c2.Close()
+                   FileSystem.SetAttr(db, FileAttribute.ReadOnly)
+                   myfrmMain_Start.CloseDBase()
+                   GloDBLocalOrServer = db
+                   DBOpenMyADODBConn(GloADOConn, GloDBLocalOrServer)
+                   Console.WriteLine("opts2 " & Rows("SELECT COUNT(*) FROM Optionen") & " file " & GloDBLocalOrServer & " " & OptionGet("Version"))
+                   Try
+                       myfrmMain_Start.DBaseOpen()
+                   Catch ex As Exception
+                       Console.WriteLine("open " & ex.Message & " version " & OptionGet("Version") & " file " & GloDBLocalOrServer)
+                       Console.WriteLine(Rows("SELECT * FROM Optionen"))
+                   End Try
+                   Return
+                   Dim shown = Answering(Sub() CallMain("DBFileRO"))
+                   Console.WriteLine("shown " & String.Join(" // ", shown))
+                   Console.WriteLine("attr " & File.GetAttributes(db).ToString() & " RO " & GloDBFileRO & " db " & GloDBLocalOrServer)
+                   shown = Answering(Sub() CallMain("DBFileRO"))
+                   Console.WriteLine("shown " & String.Join(" // ", shown))
+                   Console.WriteLine("attr " & File.GetAttributes(db).ToString() & " RO " & GloDBFileRO & " db " & GloDBLocalOrServer)
+                   shown = Answering(Sub() CallMain("ToolsReset"))
+                   Console.WriteLine("shown " & String.Join(" // ", shown) & " setting " & GetSetting(Application.ProductName, "Parameter", "Tools", "x"))
+               End Sub)
+    End Sub
+    Public Sub TestOptionen()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   Dim shown = Answering(Sub() CallMain("Optionen"))
+                   Dim f = Application.OpenForms.OfType(Of frmAllg_Einstellungen)().Single()
+                   Console.WriteLine("shown " & String.Join(" // ", shown) & " ok visible " & f.myOK.Visible & " csv " & f.teCSVChar.Text)
+                   f.teCSVChar.Text = "|"
+                   f.checkRed4.Checked = True
+                   f.checkAuto.Checked = False
+                   shown = Answering(Sub() f.myOK.Button1.PerformClick())
+                   Console.WriteLine("shown " & String.Join(" // ", shown) & " disposed " & f.IsDisposed)
+                   Console.WriteLine("csv " & GloCSVChar & " / " & GetSetting(Application.ProductName, "Parameter", "CSVChar", "x") & " red " & GloFunctionReduc & " / " & GetSetting(Application.ProductName, "Parameter", "FunktionenAus", "x"))
+                   shown = Answering(Sub() myfrmMain_Start.Datenbankart(True))
+                   Console.WriteLine("dbart " & String.Join(" // ", shown))
+                   Answering(Sub() CallMain("Optionen"))
+                   f = Application.OpenForms.OfType(Of frmAllg_Einstellungen)().Single()
+                   Console.WriteLine("again csv " & f.teCSVChar.Text & " red4 " & f.checkRed4.Checked & " auto " & f.checkAuto.Checked)
+                   f.Close()
                End Sub)
     End Sub
 End Class
