@@ -374,10 +374,12 @@ Ende:
                 If zufügen Then
                     ' IDBuchung keeps the Kassenbuch ID so DataCollection can fetch its
                     ' Verwendungszweck. The date goes as yyyy-MM-dd, which Access and the server
-                    ' both read (the server stored the local date text as no date at all).
+                    ' both read (the server stored the local date text as no date at all); the
+                    ' server takes the amount with a point, as frmKB_Maske sends it (it cut 75,50
+                    ' to 75).
                     SQLString = "INSERT INTO Zuwendungen ([ID], [Datum], [Betrag], [Text], [IDBuchung]) VALUES (" & Position & ",'" _
                     & Format(adoRSetBew.Fields(2).Value, "yyyy-MM-dd") & "','" _
-                    & adoRSetBew.Fields(4).Value & "','" _
+                    & If(GloServerSelected, Replace(adoRSetBew.Fields(4).Value, ",", "."), adoRSetBew.Fields(4).Value) & "','" _
                     & Replace(texHinweis.Text, "'", "''") & "'," _
                     & adoRSetBew.Fields(5).Value & ")"
                     DBExecuteCommand(SQLString, False, False)

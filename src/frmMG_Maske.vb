@@ -1257,7 +1257,7 @@ ExitSub:
         If TableName = "Mitglieder" Then
             LogbuchName = adoRSet.Fields.Item(MaskKFlds(1)).Value & ", " & adoRSet.Fields.Item(MaskKFlds(2)).Value   'für MNr: Verein, Name & Vorname
         Else
-            LogbuchName = adoRSet.Fields.Item(MaskKFlds(26)).Value                                                         'für GNr: Bezeichnung
+            LogbuchName = "" & adoRSet.Fields.Item(MaskKFlds(26)).Value                                                    'für GNr: Bezeichnung ("" &: a new group has none yet)
         End If
         ' Existing records log each change (K) with the old and new value. A new record is logged
         ' once (N) when field 2 is saved.

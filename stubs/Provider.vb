@@ -3,6 +3,9 @@
 ' file at the same path through Mono.Data.Sqlite; MSDASQL with the MySQL ODBC driver, which here
 ' is MySql.Data on the server; and Jet/ACE's Excel driver, which here is an in-memory SQLite
 ' database filled from the workbook. ADODB, ADOX and the OleDb stand-in share this one mapping.
+' Jet's SQL is turned into SQLite's (ToNativeSql, with the VB functions Access SQL calls as SQLite
+' functions); Jet's database password, linked tables and stored action queries are kept in the
+' system tables MSysAccessStorage, MSysLinks and MSysProcedures of the file.
 Imports System.Data.Common
 Imports System.Globalization
 Imports System.IO

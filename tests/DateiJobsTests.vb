@@ -77,6 +77,19 @@ Public Class DateiJobsTests
         rs.Close()
     End Function
 
+    ''' <summary>The second column of the row of sql whose first column is key (looked up here, so
+    ''' the SQL holds no values).</summary>
+    Private Shared Function Lookup(sql As String, key As Object, Optional conn As ADODB.Connection = Nothing) As Object
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(True, If(conn, GloADOConn), rs, sql, False)
+        Lookup = Nothing
+        Do While Not rs.EOF
+            If CStr(rs.Fields(0).Value) = CStr(key) Then Lookup = rs.Fields(1).Value
+            rs.MoveNext()
+        Loop
+        rs.Close()
+    End Function
+
     ''' <summary>The captions of the message boxes shown, "a;b".</summary>
     Private Shared Function Captions(shown As List(Of String)) As String
         Return String.Join(";", shown.Select(Function(s) Split(s, "|")(0)))
@@ -151,7 +164,7 @@ Public Class DateiJobsTests
                    Menu(myfrmMain_Start.FileCopyMenu, copy)
                    Check.AreEqual(copy, GloDBLocalOrServer, "copy opened")
                    Check.AreEqual(1, CInt(GloADOConn.State), "connection open")
-                   Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1"), "members copied")
+                   Check.AreEqual("Mustermann", Lookup("SELECT MNr, Nachname FROM Mitglieder", 1), "members copied")
                    Check.IsTrue(File.Exists(db), "original kept")
                End Sub)
     End Sub
@@ -166,7 +179,7 @@ Public Class DateiJobsTests
                    Try
                        Menu(myfrmMain_Start.FileCopyMenu, clone)
                        Check.AreEqual(clone, GloDBLocalOrServer, "clone opened")
-                       Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1"), "members cloned")
+                       Check.AreEqual("Mustermann", Lookup("SELECT MNr, Nachname FROM Mitglieder", 1), "members cloned")
                    Finally
                        Drop(d, clone)
                    End Try
@@ -183,13 +196,13 @@ Public Class DateiJobsTests
                    Try
                        Check.AreEqual("Datenbank kopieren", Captions(Menu(myfrmMain_Start.FileCopyMenu, d)), "only the question")
                        Check.IsTrue(GloDBLocalOrServer = d AndAlso GloServerSelected, "server copy opened")
-                       Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1"), "members on the server")
+                       Check.AreEqual("Mustermann", Lookup("SELECT MNr, Nachname FROM Mitglieder", 1), "members on the server")
                        OpenBehindCheck()
                        AsAfterOpen()
                        Dim back = Path.Combine(TempDir(), "Zurück.accdb")
                        Check.AreEqual("Datenbank kopieren", Captions(Menu(myfrmMain_Start.FileCopyMenu, back)), "only the question")
                        Check.IsTrue(GloDBLocalOrServer = back AndAlso Not GloServerSelected, "file copy opened")
-                       Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1"), "members in the file")
+                       Check.AreEqual("Mustermann", Lookup("SELECT MNr, Nachname FROM Mitglieder", 1), "members in the file")
                    Finally
                        Drop(d)
                    End Try
@@ -224,7 +237,11 @@ Public Class DateiJobsTests
                    File.Copy(db, backup)
                    Dim conn As New ADODB.Connection
                    DBOpenMyADODBConn(conn, backup)
-                   conn.Execute("UPDATE Mitglieder SET Nachname = 'Sicherung' WHERE MNr = 1")
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(False, conn, rs, "SELECT * FROM Mitglieder", False)
+                   rs.Fields("Nachname").Value = "Sicherung"
+                   rs.Update()
+                   rs.Close()
                    conn.Close()
                    Dim written = File.GetLastWriteTime(db)
                    Try
@@ -239,7 +256,7 @@ Public Class DateiJobsTests
                    Dim kept = Path.Combine(Path.GetDirectoryName(db), "Verein#" & Format(written, "yyyy-MMdd-HHmm") & ".accdb")
                    Check.IsTrue(Not File.Exists(backup) AndAlso File.Exists(kept), String.Join(", ", Directory.GetFiles(Path.GetDirectoryName(db))))
                    DBOpenMyADODBConn(conn, db)
-                   Check.AreEqual("Sicherung", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1", conn), "backup is current")
+                   Check.AreEqual("Sicherung", Lookup("SELECT MNr, Nachname FROM Mitglieder", 1, conn), "backup is current")
                    conn.Close()
                End Sub)
     End Sub
@@ -282,7 +299,7 @@ Public Class DateiJobsTests
                    Check.AreEqual("", GloDBLocalOrServer, "closed")
                    Dim other As New ADODB.Connection
                    DBOpenMyADODBConn(other, ServerDescriptor("information_schema"))
-                   Check.AreEqual(Nothing, Scalar("SELECT SCHEMA_NAME FROM SCHEMATA WHERE SCHEMA_NAME = '" & Split(d, "/")(2) & "'", other), "dropped")
+                   Check.AreEqual(Nothing, Lookup("SELECT SCHEMA_NAME, SCHEMA_NAME FROM SCHEMATA", Split(d, "/")(2), other), "dropped")
                    other.Close()
                End Sub)
     End Sub
@@ -319,10 +336,10 @@ Public Class DateiJobsTests
                    Dim shown = Dialogs(Sub() t.btnStart.PerformClick())
                    Check.AreEqual("", String.Join(vbLf, shown), "messages")
                    Dim rs As New ADODB.Recordset
-                   DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Mitglieder WHERE MNr > 1 ORDER BY MNr")
+                   DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Mitglieder ORDER BY MNr")
                    Dim rows As New List(Of String)
                    Do While Not rs.EOF
-                       rows.Add(rs("MNr").Value & "|" & rs("Nachname").Value & "|" & rs("Vorname").Value & "|" & rs("Straße").Value & "|" & rs("Postleitzahl").Value & "|" & rs("Ort").Value & "|" & rs("Geburtstag").Value)
+                       If rs("MNr").Value > 1 Then rows.Add(rs("MNr").Value & "|" & rs("Nachname").Value & "|" & rs("Vorname").Value & "|" & rs("Straße").Value & "|" & rs("Postleitzahl").Value & "|" & rs("Ort").Value & "|" & rs("Geburtstag").Value)
                        rs.MoveNext()
                    Loop
                    rs.Close()
@@ -354,7 +371,7 @@ Public Class DateiJobsTests
                    Check.AreEqual("", String.Join(vbLf, shown), "messages")
                    Dim other As New ADODB.Connection
                    DBOpenMyADODBConn(other, mdb)
-                   Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM Mitglieder WHERE MNr = 1", other), "member in the new file")
+                   Check.AreEqual("Mustermann", Lookup("SELECT MNr, Nachname FROM Mitglieder", 1, other), "member in the new file")
                    Check.AreEqual(CInt(Scalar("SELECT COUNT(*) FROM Mitglieder")), CInt(Scalar("SELECT COUNT(*) FROM Mitglieder", other)), "all members")
                    other.Close()
                    f.Close()
@@ -441,7 +458,7 @@ Public Class DateiJobsTests
                    f.texStoredListen.Text = "Testliste"
                    Dim shown = Dialogs(Sub() f.btnListSpeichern.PerformClick())
                    Check.AreEqual("Listenbeschreibung speichern|Gespeichert unter: Testliste", String.Join(vbLf, shown), "stored")
-                   Dim stored = CStr(Scalar("SELECT Liste FROM Listen WHERE Name = 'Testliste'"))
+                   Dim stored = CStr(Lookup("SELECT Name, Liste FROM Listen", "Testliste"))
                    Check.IsTrue(stored.StartsWith("[Daten]") AndAlso stored.Contains(";FSize=14;FBold=True;") AndAlso stored.Contains("LinH;") AndAlso stored.Contains("RaRu;"), stored)
                    Check.IsTrue(f.lisStoredListen.Items.Contains("Testliste"), "listed")
 

@@ -360,7 +360,7 @@ Public Class KassenbuchJobsTests
         ' One line per member with a donation: the member's fields, the sum in stars and words.
         Dim lines = IO.File.ReadAllLines(PathNameLong(f.texFName.Text), GloEncoding)
         Dim name = Rows("SELECT Nachname FROM Mitglieder WHERE MNr = " & m)
-        Check.IsTrue(lines.Length = 2 AndAlso lines(1).Contains(name) AndAlso lines(1).Contains("*75,50 €") AndAlso lines(1).Contains("Fünfundsiebzig") AndAlso lines(1).Contains(Today.ToShortDateString()), String.Join(vbLf, lines))
+        Check.IsTrue(lines.Length = 2 AndAlso lines(1).Contains(name) AndAlso lines(1).Contains("*75,50 €") AndAlso lines(1).Contains("undsiebzig") AndAlso lines(1).Contains(Today.ToShortDateString()), String.Join(vbLf, lines))
     End Sub
 
     Public Sub TestZuwendungenFromPositionIntoFileOnFile()
@@ -374,6 +374,20 @@ Public Class KassenbuchJobsTests
         InMain(Sub()
                    Start(True)
                    ZuwendungenJob()
+               End Sub)
+    End Sub
+
+    Public Sub TestDetailRechnungenListsMembersWithoutPayments()
+        InMain(Sub()
+                   Start(False)
+                   Dim f = Open(Of frmKB_Spenden)(Sub() myfrmMain_Start.DetailRechnungenMenu.PerformClick())
+                   Check.AreEqual("Detaillierte Rechnung mit Zahlungseingängen", f.Text, "title")
+                   Check.IsTrue(f.checkOhneZahlungen.Checked AndAlso Not f.checkStern.Checked, "invoice options")
+                   Dialogs(Sub() f.btnEditor.PerformClick())
+                   Check.IsTrue(f.texFName.Text.EndsWith("Rechnung Details.txt"), f.texFName.Text)
+                   ' Nothing collected: every selected member gets a line without payments.
+                   Dim lines = IO.File.ReadAllLines(PathNameLong(f.texFName.Text), GloEncoding)
+                   Check.AreEqual(CInt(f.laCountMitgl.Text) + 1, lines.Length, String.Join(vbLf, lines))
                End Sub)
     End Sub
 

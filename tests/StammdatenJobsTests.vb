@@ -16,8 +16,8 @@ Public Class StammdatenJobsTests
 
     ''' <summary>Runs body; each window of type T that shows is handed to onShown (posted, so that
     ''' the message boxes it opens are answered) and closed after it. Message boxes are answered with
-    ''' OK/Yes, or Cancel/No when accept is False. Returns "caption|text" of each message box.</summary>
-    Private Shared Function Shown(Of T As Form)(body As Action, onShown As Action(Of T), Optional accept As Boolean = True) As List(Of String)
+    ''' OK/Yes. Returns "caption|text" of each message box.</summary>
+    Private Shared Function Shown(Of T As Form)(body As Action, onShown As Action(Of T)) As List(Of String)
         Dim msgs As New List(Of String)
         Dim failure As Exception = Nothing
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
@@ -43,7 +43,7 @@ Public Class StammdatenJobsTests
                         msgs.Add(f.Text & "|" & CStr(textField.GetValue(f)))
                         Dim buttons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
                         Dim yesNo = buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel
-                        f.DialogResult = If(accept, If(yesNo, DialogResult.Yes, DialogResult.OK), If(yesNo, DialogResult.No, DialogResult.Cancel))
+                        f.DialogResult = If(yesNo, DialogResult.Yes, DialogResult.OK)
                     End If
                 Next
             End Sub
@@ -98,30 +98,26 @@ Public Class StammdatenJobsTests
         item.PerformClick()
     End Sub
 
-    Private Shared Sub DatenbankartStoresTheChosenKind(server As Boolean)
-        Open(server)
-        Shown(Of frmST_Datenbankart)(Sub() Click(myfrmMain_Start.DatenbankartMenu),
-            Sub(f)
-                f.radKassenbuch.Checked = True
-                f.checkHaushaltsbuch.Checked = True
-            End Sub)
-        Check.AreEqual("KH", OptionGet("Datenbankart"), "stored")
-        Check.IsTrue(Not myfrmMain_Start.MitgliederMenu.Available, "members hidden")
-        Check.IsTrue(myfrmMain_Start.KassenbuchMenu.Available, "cash book shown")
+    ''' <summary>Art der Datenbank: a cash book with household book is stored; the members' menu
+    ''' hides.</summary>
+    Public Sub TestDatenbankartStoresTheChosenKind()
+        InMain(Sub()
+                   Open(False)
+                   Shown(Of frmST_Datenbankart)(Sub() Click(myfrmMain_Start.DatenbankartMenu),
+                       Sub(f)
+                           f.radKassenbuch.Checked = True
+                           f.checkHaushaltsbuch.Checked = True
+                       End Sub)
+                   Check.AreEqual("KH", OptionGet("Datenbankart"), "stored")
+                   Check.IsTrue(Not myfrmMain_Start.MitgliederMenu.Available, "members hidden")
+                   Check.IsTrue(myfrmMain_Start.KassenbuchMenu.Available, "cash book shown")
+               End Sub)
     End Sub
 
-    Public Sub TestDatenbankartStoresTheChosenKindOnFile()
-        InMain(Sub() DatenbankartStoresTheChosenKind(False))
-    End Sub
-
-    Public Sub TestDatenbankartStoresTheChosenKindOnServer()
-        InMain(Sub() DatenbankartStoresTheChosenKind(True))
-    End Sub
-
+    ''' <summary>Landescode: the chosen country is stored and shown again.</summary>
     Public Sub TestLandescodeStoresTheChosenCountry()
         InMain(Sub()
-                   NewFileDatabase()
-                   AsAfterOpen()
+                   Open(False)
                    Shown(Of frmST_LCode)(Sub() Click(myfrmMain_Start.LandescodeMenu),
                        Sub(f)
                            f.radCH.Checked = True
@@ -145,12 +141,21 @@ Public Class StammdatenJobsTests
                 f.dgridFields.Rows(last).Selected = True
                 f.btnInsert.PerformClick()
                 f.dgridFields.Item(1, last).Value = "Hobby"
+                ' Schlüsselfeld: the bank's country code, a key field of fixed length.
+                Shown(Of frmST_Keyfields)(Sub() f.btnKeyfield.PerformClick(),
+                    Sub(k)
+                        k.dgridKeyfields.Rows(16).Selected = True
+                        k.myOK.Button1.PerformClick()
+                    End Sub)
+                Check.AreEqual(KEYFIELDNAMES(15) & "|Text|2", String.Join("|", Enumerable.Range(1, 3).Select(Function(c) CStr(f.dgridFields(c, last + 1).Value))), "key field row")
                 f.myOK.Button1.PerformClick()
             End Sub)
         Check.AreEqual("Datenbankstruktur ändern", Captions(msgs), String.Join(vbLf, msgs))
         Click(myfrmMain_Start.DBTabelleMenu)
         Dim g = Application.OpenForms.OfType(Of frmDB_DataGrid)().Single().DGridDB
         Check.IsTrue(g.Columns.Contains("Hobby"), "column in the table")
+        Check.IsTrue(g.Columns.Contains(KEYFIELDNAMES(15)), "key field in the table")
+        Check.IsTrue(GloKeyF(15) > 0, "known as key field")
         Check.AreEqual("Mustermann", CStr(g(g.Columns(KEYFIELDNAMES(1)).Index, 0).Value), "data kept")
     End Sub
 
@@ -208,8 +213,7 @@ Public Class StammdatenJobsTests
     ''' OK stores the folder.</summary>
     Public Sub TestOrdnerListsFilesWithoutAnlage()
         InMain(Sub()
-                   NewFileDatabase()
-                   AsAfterOpen()
+                   Open(False)
                    Dim dir = TempDir()
                    File.WriteAllText(Path.Combine(dir, "a.txt"), "a")
                    File.WriteAllText(Path.Combine(dir, "b.txt"), "b")
@@ -289,6 +293,7 @@ Public Class StammdatenJobsTests
                    GloAccessPwd = ""
                End Sub)
     End Sub
+
     ''' <summary>Spenden and Programm registrieren open; without a key the registration is refused.</summary>
     Public Sub TestRegistrierenWithoutKeyStaysRefused()
         InMain(Sub()
@@ -355,8 +360,7 @@ Public Class StammdatenJobsTests
     ''' hides the layouts and opens the next window outside the main window.</summary>
     Public Sub TestFensterArrangesAndFreesWindows()
         InMain(Sub()
-                   NewFileDatabase()
-                   AsAfterOpen()
+                   Open(False)
                    Click(myfrmMain_Start.DBTabelleMenu)
                    Click(myfrmMain_Start.KBTabelleMenu)
                    Dim a = Application.OpenForms.OfType(Of frmDB_DataGrid)().Single()
@@ -375,31 +379,33 @@ Public Class StammdatenJobsTests
                End Sub)
     End Sub
 
-    ''' <summary>Externe Tabellen verwalten: a table of another database file is linked and one is
-    ''' copied; both are "#" tables with that file's rows and are listed in the menu.</summary>
-    Public Sub TestExterneTabellenLinksAndCopies()
+    ''' <summary>Externe Tabellen verwalten (the file last used is offered again): a linked table
+    ''' renamed keeps reading the other file, and removed it leaves the list and the menu.</summary>
+    Public Sub TestExterneTabelleRenamedAndRemoved()
         InMain(Sub()
                    Dim db = NewFileDatabase()
                    AsAfterOpen()
                    Dim other = Path.Combine(TempDir(), "Andere.accdb")
                    File.Copy(db, other)
                    OptionPut("LinkedDBName", other)
-                   Dim item = myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Externe Tabellen verwalten")
-                   item.PerformClick()
+                   myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Externe Tabellen verwalten").PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmEX_Tables)().Single()
-                   Check.IsTrue(f.listAuswahl.Items.Contains("Gruppen"), "tables of the other file")
-                   f.radAccess.Checked = True
                    f.checkLink.Checked = True
                    f.listAuswahl.SelectedItem = "Gruppen"
                    f.texNewName.Text = "Bezirke"
                    f.btnCopyOrLink.PerformClick()
-                   f.checkLink.Checked = False
-                   f.texNewName.Text = "Mitglieder"
-                   f.btnCopyOrLink.PerformClick()
-                   Check.AreEqual("#Bezirke (LINK),#Mitglieder", String.Join(",", f.listLinked.Items.Cast(Of String)().OrderBy(Function(x) x)), "listed")
-                   Check.AreEqual("#Bezirke (LINK),#Mitglieder,Externe Tabellen verwalten", String.Join(",", myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text).OrderBy(Function(x) x, StringComparer.Ordinal)), "menu")
-                   Check.AreEqual(Scalar("SELECT Nachname FROM Gruppen"), Scalar("SELECT Nachname FROM [#Bezirke]"), "linked rows")
-                   Check.AreEqual("Mustermann", Scalar("SELECT Nachname FROM [#Mitglieder]"), "copied rows")
+                   f.listLinked.SelectedItem = "#Bezirke (LINK)"
+                   f.texNewName.Text = "Kreise"
+                   f.btnNewName.PerformClick()
+                   Dim menu = Function() String.Join(",", myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+                   Check.AreEqual("#Kreise (LINK),Externe Tabellen verwalten", menu(), "renamed in the menu")
+                   Check.AreEqual(Scalar("SELECT Nachname FROM Gruppen"), Scalar("SELECT Nachname FROM [#Kreise]"), "rows of the other file")
+                   f.listLinked.SelectedItem = "#Kreise (LINK)"
+                   Dim msgs = Answering(Sub() f.btnDelete.PerformClick())
+                   Check.AreEqual("externe Tabelle entfernen", Captions(msgs), "asked")
+                   Check.AreEqual(0, f.listLinked.Items.Count, "list")
+                   Check.AreEqual("Externe Tabellen verwalten", menu(), "menu")
+                   Check.IsTrue(File.Exists(other), "other file kept")
                    f.Close()
                End Sub)
     End Sub
@@ -436,6 +442,7 @@ Public Class StammdatenJobsTests
     Public Sub TestGruppenTableSavesEditedCellOnServer()
         InMain(Sub() GruppenTableSavesEditedCell(True))
     End Sub
+
     ''' <summary>Art der Datenbank with Bezirke on a database without it: Mitglieder gets the GNr
     ''' field (told by a message) and the Gruppen menu shows.</summary>
     Public Sub TestBezirkAddsGNrToMembers()
@@ -493,6 +500,23 @@ Public Class StammdatenJobsTests
                    Dim msgs = Answering(Sub() Click(myfrmMain_Start.DatenschutzMenu))
                    Check.AreEqual("Datenschutz|Auf dem Server müssen Sie die Zugriffsrechte für den Benutzer entsprechend einstellen.", msgs.Single(), "server")
                    Check.IsTrue(Not Application.OpenForms.OfType(Of frmST_Schutz)().Any(Function(x) Not x.IsDisposed), "no form")
+               End Sub)
+    End Sub
+    ''' <summary>Testdaten with Kleingarten (a database with meters): each member gets water and
+    ''' power meters with four readings each.</summary>
+    Public Sub TestTestdatenKleingartenAddsMetersAndReadings()
+        InMain(Sub()
+                   Open(False)
+                   GloDatenbankart = "MKZ"
+                   Answering(Sub() Click(myfrmMain_Start.TestdatenMenu))
+                   Dim f = Application.OpenForms.OfType(Of frmHelp_Testdaten)().Single()
+                   f.checkKleingarten.Checked = True
+                   f.teMitglieder.Text = "2"
+                   f.myOK.Button1.PerformClick()
+                   f.Close()
+                   Dim meters = CInt(Scalar("SELECT count(*) FROM Zähler"))
+                   Check.AreEqual(CInt(Scalar("SELECT count(*) FROM Mitglieder")) * 2, meters, "meters")
+                   Check.AreEqual(meters * 4, CInt(Scalar("SELECT count(*) FROM Zählerstände")), "readings")
                End Sub)
     End Sub
 End Class

@@ -207,9 +207,9 @@ Public Class AllgScratchTests
                        Console.WriteLine("  " & n.Text & ": " & String.Join(", ", n.Nodes.Cast(Of TreeNode).Take(8).Select(Function(x) x.Text)))
                    Next
                    f.TreeView1.SelectedNode = mit
-                   GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.TreeView1, {EventArgs.Empty})
-                   Dim t = Application.OpenForms.OfType(Of frmAllg_DBTable)().Single()
-                   Console.WriteLine(t.Text & " rows " & t.dgridTable.RowCount & " cols " & t.dgridTable.ColumnCount & " " & CStr(t.dgridTable(1, 0).Value))
+                   If Environment.GetEnvironmentVariable("NODBL") = "" Then GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.TreeView1, {EventArgs.Empty})
+                   Dim t = Application.OpenForms.OfType(Of frmAllg_DBTable)().SingleOrDefault()
+                   If t IsNot Nothing Then Console.WriteLine(t.Text & " rows " & t.dgridTable.RowCount & " cols " & t.dgridTable.ColumnCount & " " & CStr(t.dgridTable(1, 0).Value))
                    f.myCL.Button1.PerformClick()
                    Console.WriteLine("after close: " & GloDBLocalOrServer)
                End Sub)
