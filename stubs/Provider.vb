@@ -146,7 +146,10 @@ Friend Module StubProvider
         ElseIf create Then
             Throw New COMException("Die Datenbank ist bereits vorhanden.", E_FAIL)
         End If
-        Dim sc As New SqliteConnection("Data Source=" & file & ";Version=3;Default Timeout=30;")
+        ' A file with the read-only attribute opens read-only, as Jet opens it for every user
+        ' (root could otherwise write it here).
+        Dim ro = Not create AndAlso (IO.File.GetAttributes(file) And FileAttributes.ReadOnly) <> 0
+        Dim sc As New SqliteConnection("Data Source=" & file & ";Version=3;Default Timeout=30;" & If(ro, "Read Only=True;", ""))
         sc.Open()
         Execute(sc, "PRAGMA foreign_keys = ON")
         If Not create Then

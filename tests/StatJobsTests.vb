@@ -1,7 +1,10 @@
 ''' <summary>
-''' Scratch.
+''' The jobs of the Allgemein menu (Datenbank erforschen, Schreibschutz, Symbolleiste zurücksetzen,
+''' Einstellungen), the Statistiken menu (1-4) and the Zähler menu (Zähler verwalten, Stände
+''' erfassen, abrechnen, gespeicherte Abrechnungen), run through the main window's routines.
 ''' </summary>
 Public Class StatJobsTests
+    ''' <summary>The rows of a query through GloADOConn, "a|b;c|d".</summary>
     Private Shared Function Rows(sql As String) As String
         Dim rs As New ADODB.Recordset
         DBOpenADODBRecordSet(True, GloADOConn, rs, sql, False)
@@ -14,256 +17,375 @@ Public Class StatJobsTests
         Return String.Join(";", lines)
     End Function
 
-    Private Shared Sub Type(g As DataGridView, col As Integer, row As Integer, text As String)
+    ''' <summary>The grid's rows as shown, "a|b;c|d".</summary>
+    Private Shared Function Shown(g As DataGridView) As String
+        Return String.Join(";", g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+            Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) If(IsDBNull(c.Value), "", CStr(c.Value))))))
+    End Function
+
+    ''' <summary>Types text into a grid cell and ends the edit, as a user does.</summary>
+    Private Shared Sub TypeInto(g As DataGridView, col As Integer, row As Integer, text As String)
         g.CurrentCell = g(col, row)
         g.BeginEdit(True)
         g.EditingControl.Text = text
         g.EndEdit()
     End Sub
 
-    Public Sub TestZaehler()
-        InMain(Sub()
-                   NewFileDatabase()
-                   Console.WriteLine("members: " & Rows("SELECT MNr, Nachname FROM Mitglieder"))
-                   Console.WriteLine("types: " & Rows("SELECT * FROM Zählertypen"))
-                   GloADOConn.Execute("INSERT INTO Zählertypen (Typ, PreisProEinheit, PreisProTag, Steuer) VALUES ('Wasser', 2.5, 0.1, 1.07)")
-                   Dim shown = Answering(Sub() myfrmMain_Start.Objekte())
-                   Console.WriteLine("shown " & String.Join(" // ", shown))
-                   Dim fo = Application.OpenForms.OfType(Of frmZähler_Mitglieder)().Single()
-                   fo.DataGridMitgl.Rows(0).Selected = True
-                   shown = Answering(Sub() fo.btnNeu.PerformClick())
-                   Console.WriteLine("neu " & String.Join(" // ", shown) & " rows " & fo.DataGridZhl.RowCount)
-                   Type(fo.DataGridZhl, 3, 0, "W-1")
-                   Console.WriteLine("Zähler: " & Rows("SELECT * FROM Zähler"))
-                   fo.mybtnCancel.Button1.PerformClick()
-
-                   shown = Answering(Sub() myfrmMain_Start.Zählerstände())
-                   Dim fs = Application.OpenForms.OfType(Of frmZähler_Stände)().Single()
-                   Console.WriteLine("zähler rows " & fs.gridZähler.RowCount)
-                   fs.gridZähler.ClearSelection()
-                   fs.gridZähler.Rows(0).Selected = True
-                   For Each p In {(New Date(2024, 1, 1), "100"), (New Date(2024, 12, 31), "220,5")}
-                       fs.DatePicker.Value = p.Item1
-                       fs.btnNewRow.PerformClick()
-                       Console.WriteLine("stände rows " & fs.gridStände.RowCount & " ds " & (fs.gridStände.DataSource IsNot Nothing) & " cols " & fs.gridStände.ColumnCount & " add " & fs.gridStände.AllowUserToAddRows)
-                       Type(fs.gridStände, 3, fs.gridStände.RowCount - 1, p.Item2)
-                   Next
-                   shown = Answering(Sub() fs.mybtnOK.Button1.PerformClick())
-                   Console.WriteLine("ok " & String.Join(" // ", shown) & " disposed " & fs.IsDisposed)
-                   Console.WriteLine("Stände: " & Rows("SELECT * FROM Zählerstände"))
-
-                   shown = Answering(Sub() myfrmMain_Start.Zählerabrechnung())
-                   Dim fa = Application.OpenForms.OfType(Of frmZähler_Abrechnung)().Single()
-                   For Each r As DataGridViewRow In fa.DGridDatum.Rows
-                       Console.WriteLine("datum row: " & String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) "" & CStr(c.Value))))
-                   Next
-                   Console.WriteLine("Stände: " & Rows("SELECT * FROM Zählerstände"))
-                   fa.DGridDatum.CurrentCell = fa.DGridDatum(3, 1)
-                   GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fa.DGridDatum, {New DataGridViewCellEventArgs(3, 1)})
-                   Console.WriteLine("selected meters " & fa.gridZähler.SelectedRows.Count)
-                   shown = Answering(Sub() fa.btnSTART.PerformClick())
-                   Console.WriteLine("start " & String.Join(" // ", shown))
-                   Dim fl = Application.OpenForms.OfType(Of frmZähler_Abrechnungsliste)().Single()
-                   Console.WriteLine(fl.Text)
-                   For Each r As DataGridViewRow In fl.DGridAbrechnungen.Rows
-                       Console.WriteLine("abr row: " & String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) "" & CStr(c.Value))))
-                   Next
-                   shown = Answering(Sub() fl.btnSavDel.PerformClick())
-                   Console.WriteLine("save " & String.Join(" // ", shown))
-                   Console.WriteLine("Abr: " & Rows("SELECT * FROM Zählerabrechnung"))
-                   shown = Answering(Sub() fl.btnÜbernehmen.PerformClick())
-                   Console.WriteLine("übern " & String.Join(" // ", shown))
-                   fl.Close()
-                   shown = Answering(Sub() myfrmMain_Start.LetzteAbrechnung())
-                   fl = Application.OpenForms.OfType(Of frmZähler_Abrechnungsliste)().Single()
-                   Console.WriteLine("cobox " & String.Join(",", fl.CoBox.Items.Cast(Of Object)))
-                   fl.CoBox.SelectedIndex = 0
-                   Console.WriteLine(fl.Text & " / " & fl.btnSavDel.Text)
-                   For Each r As DataGridViewRow In fl.DGridAbrechnungen.Rows
-                       Console.WriteLine("abr row: " & String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) "" & CStr(c.Value))))
-                   Next
-               End Sub)
+    Private Shared Sub Raise(c As Control, method As String, e As EventArgs)
+        c.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
     End Sub
-End Class
-Public Class StatScratchTests
-    Private Shared Sub Dump(g As DataGridView, name As String)
-        Console.WriteLine(name & ": " & String.Join(" | ", g.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText)))
-        For Each r As DataGridViewRow In g.Rows
-            Console.WriteLine("   " & String.Join(" | ", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) "" & CStr(If(IsDBNull(c.Value), "", c.Value)))))
-        Next
+
+    ''' <summary>The only open window of type T.</summary>
+    Private Shared Function Open(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().Single()
+    End Function
+
+    ''' <summary>Runs body; frmDatei_OpenFile gets the file name and OK, message boxes OK.</summary>
+    Private Shared Sub ChoosingFile(body As Action, file As String)
+        Dim ticker As New Timer With {.Interval = 50}
+        AddHandler ticker.Tick,
+            Sub()
+                For Each f In Application.OpenForms.OfType(Of frmDatei_OpenFile)().Where(Function(x) x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                    f.radLocal.Checked = True
+                    f.texDatabase.Text = file
+                    f.MyOK.Button1.PerformClick()
+                Next
+            End Sub
+        ticker.Start()
+        Try
+            Answering(body)
+        Finally
+            ticker.Dispose()
+        End Try
     End Sub
-    Private Shared Sub Member(mnr As Integer, name As String, ort As String, geb As Date, ein As Date, kto As Decimal)
+
+    ''' <summary>Adds a member with place, birthday, entry and account balance.</summary>
+    Private Shared Sub AddMember(mnr As Integer, name As String, ort As String, geburtstag As Date, eintritt As Date, kto As Decimal)
         Dim rs As New ADODB.Recordset
         DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Mitglieder", False)
         rs.AddNew()
         rs.Fields("MNr").Value = mnr
         rs.Fields("Nachname").Value = name
         rs.Fields("Ort").Value = ort
-        rs.Fields("Geburtstag").Value = geb
-        rs.Fields("Eintritt").Value = ein
+        rs.Fields("Geburtstag").Value = geburtstag
+        rs.Fields("Eintritt").Value = eintritt
         rs.Fields("BeitragKTO").Value = kto
         rs.Update()
         rs.Close()
     End Sub
-    Public Sub TestStats()
-        InMain(Sub()
-                   NewFileDatabase()
-                   SollIstFillBoth(True)
-                   Member(2, "A", "Bonn", #5/1/1980#, #1/1/2015#, 10)
-                   Member(3, "B", "Bonn", #5/1/1990#, #1/1/2020#, -20)
-                   Member(4, "C", "Köln", #5/1/2000#, #1/1/2022#, 0)
-                   Dim shown As List(Of String)
-                   shown = Answering(Sub() myfrmMain_Start.Statistik2())
-                   Console.WriteLine("S2 " & String.Join(" // ", shown))
-                   Dim f2 = Application.OpenForms.OfType(Of frmStati_Beiträge)().Single()
-                   Dump(f2.DataGrid, f2.Text)
-                   f2.Close()
 
-                   shown = Answering(Sub() myfrmMain_Start.Statistik1())
-                   Console.WriteLine("S1 " & String.Join(" // ", shown))
-                   Dim f1 = Application.OpenForms.OfType(Of frmStati_Mitgl)().Single()
-                   Console.WriteLine("fields " & f1.coxField.Items.Count & " text " & f1.coxField.Text & " mz " & f1.labMZahl.Text)
-                   f1.radDatenfeld.Checked = True
-                   f1.coxField.SelectedItem = "Ort"
-                   Dump(f1.dgridStatistic, f1.Text)
-                   f1.radEntwicklung.Checked = True
-                   Dump(f1.dgridStatistic, f1.Text)
-                   f1.radZugehörig.Checked = True
-                   Dump(f1.dgridStatistic, f1.Text)
-                   f1.radAlter.Checked = True
-                   Dump(f1.dgridStatistic, f1.Text)
-                   f1.btnGrafic.PerformClick()
-                   Console.WriteLine("chart " & String.Join(";", myfrmGrafik.MSChart.Series(0).Points.Select(Function(p) p.AxisLabel & "=" & p.YValues(0))))
-                   f1.Close()
+    ' ------------------------------------------------------------------ Allgemein
 
-                   shown = Answering(Sub() myfrmMain_Start.Statistik3())
-                   Console.WriteLine("S3 " & String.Join(" // ", shown))
-                   Dim f3 = Application.OpenForms.OfType(Of frmStati_Pivot)().Single()
-                   Console.WriteLine("row " & f3.coxFieldRow.Text & " col " & f3.coxFieldCol.Text & " dist " & f3.texDistance.Text)
-                   f3.coxFieldRow.SelectedItem = "Ort"
-                   f3.coxFieldCol.SelectedItem = "Geburtstag"
-                   f3.texDistance.Text = "10"
-                   Dump(f3.dgridPivot, f3.Text)
-                   f3.Close()
-
-                   shown = Answering(Sub() myfrmMain_Start.Statistik4())
-                   Console.WriteLine("S4 " & String.Join(" // ", shown))
-                   Dim f4 = Application.OpenForms.OfType(Of frmKB_Statistik)().Single()
-                   Dump(f4.dgridStati, f4.Text)
-                   f4.Close()
-               End Sub)
-    End Sub
-End Class
-Public Class AllgScratchTests
-    Private Shared Function Rows(sql As String) As String
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(True, GloADOConn, rs, sql, False)
-        Dim lines As New List(Of String)
-        Do While Not rs.EOF
-            lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) "" & rs.Fields(i).Value)))
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        Return String.Join(";", lines)
-    End Function
-    Private Shared Function OpenFileAnswer(body As Action, target As String) As List(Of String)
-        Dim shown As New List(Of String)
-        Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
-                    If TypeOf f Is frmDatei_OpenFile Then
-                        With CType(f, frmDatei_OpenFile)
-                            .radLocal.Checked = True
-                            .texDatabase.Text = target
-                            .MyOK.Button1.PerformClick()
-                        End With
-                    Else
-                        shown.Add(f.Text)
-                        f.DialogResult = DialogResult.OK
-                    End If
-                Next
-            End Sub
-        ticker.Start()
-        Try
-            body()
-        Finally
-            ticker.Dispose()
-        End Try
-        Return shown
-    End Function
-    Public Sub TestStruktur()
+    ''' <summary>Datenbank erforschen: the chosen file's tables with their keys and fields; a
+    ''' double-click on a table shows its rows. Closing the window forgets the name (the program's
+    ''' own rule), so the database is closed here as well.</summary>
+    Public Sub TestErforschenShowsTablesFieldsAndRows()
         InMain(Sub()
                    Dim db = NewFileDatabase()
                    Answering(Sub() CallMain("AccessTreeList"))
-                   Dim f = Application.OpenForms.OfType(Of frmAllg_Struktur)().Single()
-                   Dim shown = OpenFileAnswer(Sub() f.btnOpen.PerformClick(), db)
-                   Console.WriteLine("shown " & String.Join(" // ", shown))
-                   For Each n As TreeNode In f.TreeView1.Nodes
-                       Console.WriteLine(n.Text & " (" & n.Nodes.Count & "): " & String.Join(", ", n.Nodes.Cast(Of TreeNode).Take(40).Select(Function(x) x.Text & "[" & x.Nodes.Count & "]")))
-                   Next
-                   Dim mit = f.TreeView1.Nodes(2).Nodes.Cast(Of TreeNode).First(Function(x) x.Text = "Mitglieder")
-                   For Each n As TreeNode In mit.Nodes
-                       Console.WriteLine("  " & n.Text & ": " & String.Join(", ", n.Nodes.Cast(Of TreeNode).Take(8).Select(Function(x) x.Text)))
-                   Next
-                   f.TreeView1.SelectedNode = mit
-                   If Environment.GetEnvironmentVariable("NODBL") = "" Then GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.TreeView1, {EventArgs.Empty})
-                   Dim t = Application.OpenForms.OfType(Of frmAllg_DBTable)().SingleOrDefault()
-                   If t IsNot Nothing Then Console.WriteLine(t.Text & " rows " & t.dgridTable.RowCount & " cols " & t.dgridTable.ColumnCount & " " & CStr(t.dgridTable(1, 0).Value))
+                   Dim f = Open(Of frmAllg_Struktur)()
+                   ChoosingFile(Sub() f.btnOpen.PerformClick(), db)
+                   Check.AreEqual(db, f.TreeView1.Nodes(0).Text, "database")
+                   Dim tables = f.TreeView1.Nodes(2).Nodes.Cast(Of TreeNode)()
+                   Check.AreEqual(37, tables.Count(), "tables")
+                   Dim zaehler = tables.Single(Function(n) n.Text = "Zähler")
+                   Check.AreEqual("INDIZES:ID|KEYS (Relationen zu...):Mitglieder,Zählertypen|FIELDS:ID; Typ:Ganzzahl 32 Bit,MNr; Typ:Ganzzahl 32 Bit,Zählertyp; Typ:Ganzzahl 32 Bit,Zählername; Typ:Text; Länge:10",
+                                  String.Join("|", zaehler.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text & ":" & String.Join(",", n.Nodes.Cast(Of TreeNode)().Select(Function(x) x.Text).OrderBy(Function(x) x)))), "Zähler")
+                   f.TreeView1.SelectedNode = tables.Single(Function(n) n.Text = "Mitglieder")
+                   Raise(f.TreeView1, "OnDoubleClick", EventArgs.Empty)
+                   Dim t = Open(Of frmAllg_DBTable)()
+                   Check.AreEqual("Mitglieder", t.Text, "title")
+                   Check.AreEqual("1|Mustermann", t.dgridTable(0, 0).Value & "|" & t.dgridTable("Nachname", 0).Value, "rows")
                    f.myCL.Button1.PerformClick()
-                   Console.WriteLine("after close: " & GloDBLocalOrServer)
-               End Sub)
-    End Sub
-    Public Sub TestRO()
-        InMain(Sub()
-                   Dim db = NewFileDatabase()
-                   Console.WriteLine("version " & OptionGet("Version") & " / " & Application.ProductVersion)
-                   Console.WriteLine("opts " & Rows("SELECT COUNT(*) FROM Optionen") & " file " & GloDBLocalOrServer)
-                   Dim c2 As New ADODB.Connection
-                   DBOpenMyADODBConn(c2, db)
-                   Dim r2 = c2.Execute("SELECT COUNT(*) FROM Optionen")
-                   Console.WriteLine("fresh conn count " & r2.Fields(0).Value)
-                   r2.Close() : c2.Close()
-                   FileSystem.SetAttr(db, FileAttribute.ReadOnly)
+                   Check.AreEqual("", GloDBLocalOrServer, "name forgotten")
                    myfrmMain_Start.CloseDBase()
-                   GloDBLocalOrServer = db
-                   DBOpenMyADODBConn(GloADOConn, GloDBLocalOrServer)
-                   Console.WriteLine("opts2 " & Rows("SELECT COUNT(*) FROM Optionen") & " file " & GloDBLocalOrServer & " " & OptionGet("Version"))
-                   Try
-                       myfrmMain_Start.DBaseOpen()
-                   Catch ex As Exception
-                       Console.WriteLine("open " & ex.Message & " version " & OptionGet("Version") & " file " & GloDBLocalOrServer)
-                       Console.WriteLine(Rows("SELECT * FROM Optionen"))
-                   End Try
-                   Return
-                   Dim shown = Answering(Sub() CallMain("DBFileRO"))
-                   Console.WriteLine("shown " & String.Join(" // ", shown))
-                   Console.WriteLine("attr " & File.GetAttributes(db).ToString() & " RO " & GloDBFileRO & " db " & GloDBLocalOrServer)
-                   shown = Answering(Sub() CallMain("DBFileRO"))
-                   Console.WriteLine("shown " & String.Join(" // ", shown))
-                   Console.WriteLine("attr " & File.GetAttributes(db).ToString() & " RO " & GloDBFileRO & " db " & GloDBLocalOrServer)
-                   shown = Answering(Sub() CallMain("ToolsReset"))
-                   Console.WriteLine("shown " & String.Join(" // ", shown) & " setting " & GetSetting(Application.ProductName, "Parameter", "Tools", "x"))
                End Sub)
     End Sub
-    Public Sub TestOptionen()
+
+    ''' <summary>Schreibschutz: the file gets the read-only attribute and reopens read-only (the
+    ''' program notes it and stores nothing); the second call clears it and the file is written again.</summary>
+    Public Sub TestSchreibschutzOnAndOff()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   Dim shown = Answering(Sub() CallMain("Optionen"))
-                   Dim f = Application.OpenForms.OfType(Of frmAllg_Einstellungen)().Single()
-                   Console.WriteLine("shown " & String.Join(" // ", shown) & " ok visible " & f.myOK.Visible & " csv " & f.teCSVChar.Text)
-                   f.teCSVChar.Text = "|"
-                   f.checkRed4.Checked = True
-                   f.checkAuto.Checked = False
-                   shown = Answering(Sub() f.myOK.Button1.PerformClick())
-                   Console.WriteLine("shown " & String.Join(" // ", shown) & " disposed " & f.IsDisposed)
-                   Console.WriteLine("csv " & GloCSVChar & " / " & GetSetting(Application.ProductName, "Parameter", "CSVChar", "x") & " red " & GloFunctionReduc & " / " & GetSetting(Application.ProductName, "Parameter", "FunktionenAus", "x"))
-                   shown = Answering(Sub() myfrmMain_Start.Datenbankart(True))
-                   Console.WriteLine("dbart " & String.Join(" // ", shown))
+                   Dim shown = Answering(Sub() CallMain("DBFileRO"))
+                   Check.AreEqual("Dateiattribut ""Schreibschutz"" setzen.|" & db, String.Join("|", shown.Select(Function(s) Split(s, "|")(0))), "asked, then read-only noted")
+                   Check.IsTrue((File.GetAttributes(db) And FileAttributes.ReadOnly) <> 0, "attribute set")
+                   Check.IsTrue(GloDBFileRO AndAlso GloADOConn.State = 1 AndAlso GloDBLocalOrServer = db, "reopened read-only")
+                   OptionPut("Test", "x")
+                   Check.AreEqual("", OptionGet("Test"), "nothing stored")
+                   shown = Answering(Sub() CallMain("DBFileRO"))
+                   Check.AreEqual("Dateiattribut ""Schreibschutz"" löschen.", String.Join("|", shown.Select(Function(s) Split(s, "|")(0))), "asked")
+                   Check.IsTrue((File.GetAttributes(db) And FileAttributes.ReadOnly) = 0 AndAlso Not GloDBFileRO, "attribute cleared")
+                   OptionPut("Test", "x")
+                   Check.AreEqual("x", OptionGet("Test"), "stored again")
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>On a server database there is no file to compact or protect: both say so and
+    ''' leave the database open.</summary>
+    Public Sub TestServerHasNoCompactOrReadOnly()
+        InMain(Sub()
+                   Dim d = NewServerDatabase()
+                   Try
+                       For Each job In {"AccessCompact", "DBFileRO"}
+                           Dim shown = Answering(Sub() CallMain(job))
+                           Check.AreEqual("Datenschutz|Auf dem Server müssen Sie die Zugriffsrechte für den Benutzer entsprechend einstellen.", String.Join(";", shown), job)
+                           Check.AreEqual(d, GloDBLocalOrServer, job & " keeps the database")
+                       Next
+                   Finally
+                       DBExecuteCommand("DROP DATABASE `" & Split(d, "/")(2) & "`")
+                       myfrmMain_Start.CloseDBase()
+                   End Try
+               End Sub)
+    End Sub
+
+    ''' <summary>Symbolleiste zurücksetzen: the stored toolbar flag is reset for the next start.</summary>
+    Public Sub TestSymbolleisteZuruecksetzen()
+        InMain(Sub()
+                   SaveSetting(Application.ProductName, "Parameter", "Tools", "1")
+                   Dim shown = Answering(Sub() CallMain("ToolsReset"))
+                   Check.AreEqual("Symbolleiste zurücksetzen|Ausführung beim nächsten Programmstart", String.Join(";", shown), "message")
+                   Check.AreEqual("0", GetSetting(Application.ProductName, "Parameter", "Tools", ""), "stored")
+               End Sub)
+    End Sub
+
+    ''' <summary>Einstellungen: a new separator, autocompletion off and the Datenbankart function
+    ''' switched off are stored by OK, shown again by the next opening, and the switched-off
+    ''' function refuses to open.</summary>
+    Public Sub TestEinstellungenStoredAndReadBack()
+        InMain(Sub()
+                   NewFileDatabase()
                    Answering(Sub() CallMain("Optionen"))
-                   f = Application.OpenForms.OfType(Of frmAllg_Einstellungen)().Single()
-                   Console.WriteLine("again csv " & f.teCSVChar.Text & " red4 " & f.checkRed4.Checked & " auto " & f.checkAuto.Checked)
+                   Dim f = Open(Of frmAllg_Einstellungen)()
+                   f.teCSVChar.Text = "|"
+                   f.checkAuto.Checked = False
+                   f.checkRed4.Checked = True
+                   Answering(Sub() f.myOK.Button1.PerformClick())
+                   Check.IsTrue(f.IsDisposed, "closed by OK")
+                   Check.AreEqual("|;False;8", GetSetting(Application.ProductName, "Parameter", "CSVChar", "") & ";" & GetSetting(Application.ProductName, "Parameter", "AutoComplete", "") & ";" & GetSetting(Application.ProductName, "Parameter", "FunktionenAus", ""), "stored")
+                   Answering(Sub() CallMain("Optionen"))
+                   f = Open(Of frmAllg_Einstellungen)()
+                   Check.AreEqual("|;False;True", f.teCSVChar.Text & ";" & f.checkAuto.Checked & ";" & f.checkRed4.Checked, "read back")
                    f.Close()
+                   Dim shown = Answering(Sub() myfrmMain_Start.Datenbankart(True))
+                   Check.AreEqual("Datenbankart|Funktion ausgeschaltet", String.Join(";", shown), "switched off")
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>A password set in Einstellungen locks the next opening (no OK) until it is typed.</summary>
+    Public Sub TestEinstellungenPasswordLocks()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Answering(Sub() CallMain("Optionen"))
+                   Dim f = Open(Of frmAllg_Einstellungen)()
+                   f.texPWD_1.Text = "geheim"
+                   f.texPWD_2.Text = "geheim"
+                   Answering(Sub() f.myOK.Button1.PerformClick())
+                   Answering(Sub() CallMain("Optionen"))
+                   f = Open(Of frmAllg_Einstellungen)()
+                   Check.IsTrue(Not f.myOK.Visible AndAlso Not f.groupFont.Enabled, "locked")
+                   f.texPWD_1.Text = "geheim"
+                   Check.IsTrue(f.myOK.Visible AndAlso f.groupFont.Enabled, "unlocked by the password")
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ' ------------------------------------------------------------------ Statistiken
+
+    ''' <summary>Statistik 1: members by a field's values, by year (Entwicklung), by years of
+    ''' membership and by age; the chart shows the grid's rows.</summary>
+    Public Sub TestStatistik1Mitglieder()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AddMember(2, "A", "Bonn", #5/1/1980#, New Date(Year(Now) - 10, 1, 1), 0)
+                   AddMember(3, "B", "Bonn", #5/1/1990#, New Date(Year(Now) - 5, 1, 1), 0)
+                   Answering(Sub() myfrmMain_Start.Statistik1())
+                   Dim f = Open(Of frmStati_Mitgl)()
+                   Check.AreEqual("3", f.labMZahl.Text, "members")
+                   f.radDatenfeld.Checked = True
+                   f.coxField.SelectedItem = "Ort"
+                   Check.AreEqual("Bonn|2;Musterstadt|1", Shown(f.dgridStatistic), "by place")
+                   f.radEntwicklung.Checked = True
+                   Check.AreEqual(11, f.dgridStatistic.RowCount, "a row per year")
+                   Check.AreEqual((Year(Now) - 10) & "|1;" & (Year(Now) - 5) & "|2;" & Year(Now) & "|3",
+                                  String.Join(";", Shown(f.dgridStatistic).Split(";"c).Where(Function(r) {0, 5, 10}.Contains(CInt(Split(r, "|")(0)) - Year(Now) + 10))), "members each year")
+                   f.radZugehörig.Checked = True
+                   f.texDistance.Text = "5"
+                   Check.AreEqual("0|1;5|1;10|1", Shown(f.dgridStatistic), "years of membership in steps of 5")
+                   f.btnGrafic.PerformClick()
+                   Check.AreEqual("0=1;5=1;10=1", String.Join(";", myfrmGrafik.MSChart.Series(0).Points.Select(Function(p) p.AxisLabel & "=" & p.YValues(0))), "chart")
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>Statistik 2: dues and balances summed per account field, split by sign.</summary>
+    Public Sub TestStatistik2Beitraege()
+        InMain(Sub()
+                   NewFileDatabase()
+                   SollIstFillBoth(True)
+                   AddMember(2, "A", "Bonn", #5/1/1980#, #1/1/2015#, 10)
+                   AddMember(3, "B", "Bonn", #5/1/1990#, #1/1/2020#, -50)
+                   GloADOConn.Execute("UPDATE Mitglieder SET BeitragBTG = 30")
+                   Answering(Sub() myfrmMain_Start.Statistik2())
+                   Dim f = Open(Of frmStati_Beiträge)()
+                   Check.AreEqual("Summe BTG|3|90;Summe KTO|3|-40;größer Null|1|10;gleich Null|1|0;kleiner Null|1|-50;kleiner BTG|1|-50",
+                                  Shown(f.DataGrid).Replace(",00", ""), "sums and counts")
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>Statistik 3: the cross table of place against birth decade.</summary>
+    Public Sub TestStatistik3Kreuztabelle()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AddMember(2, "A", "Bonn", #5/1/1980#, #1/1/2015#, 0)
+                   AddMember(3, "B", "Bonn", #5/1/1990#, #1/1/2020#, 0)
+                   AddMember(4, "C", "Köln", #5/1/1995#, #1/1/2020#, 0)
+                   Answering(Sub() myfrmMain_Start.Statistik3())
+                   Dim f = Open(Of frmStati_Pivot)()
+                   f.coxFieldRow.SelectedItem = "Ort"
+                   f.coxFieldCol.SelectedItem = "Geburtstag"
+                   f.texDistance.Text = "10"
+                   Check.AreEqual("Datenfeldinhalt|Gesamt|<>|1980|1990", String.Join("|", f.dgridPivot.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText)), "columns")
+                   Check.AreEqual("Bonn|2||1|1;Köln|1|||1;Musterstadt|1|1||", Shown(f.dgridPivot), "counts")
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>Statistik 4: a position's bookings of this year counted and summed per member
+    ''' field value, with the total row.</summary>
+    Public Sub TestStatistik4Kassenbuch()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AddMember(2, "A", "Bonn", #5/1/1980#, #1/1/2015#, 0)
+                   AddMember(3, "B", "Köln", #5/1/1990#, #1/1/2020#, 0)
+                   Dim pos = Rows("SELECT ID FROM [Position] WHERE NameI = 'Spenden'")
+                   For Each b In {(2, 10D), (2, 5.5D), (3, 20D)}
+                       DBExecuteCommand("INSERT INTO Kassenbuch (Datum, [Position], Konto, Betrag, MNr, Verwendungszweck) VALUES (" & DBDateToDBaseNorm(CStr(Today), False) & ", " & pos & ", 1, " & Str(b.Item2) & ", " & b.Item1 & ", 'Spende')", False, False)
+                   Next
+                   Answering(Sub() myfrmMain_Start.Statistik4())
+                   Dim f = Open(Of frmKB_Statistik)()
+                   f.coxMitglieder.SelectedItem = "Ort"
+                   f.coxKBuch.SelectedItem = "Spenden"
+                   f.btnStart.PerformClick()
+                   Check.AreEqual("Bonn|2|15,5;Köln|1|20;Summe:|3|35,5", Shown(f.dgridStati).Replace(",0000", "").Replace("0000", ""), "per place")
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ' ------------------------------------------------------------------ Zähler
+
+    ''' <summary>A water tariff (2,50 per unit, 0,10 per day, factor 1,07) on a new database.</summary>
+    Private Shared Sub WaterTariff()
+        DBExecuteCommand("INSERT INTO Zählertypen (Typ, PreisProEinheit, PreisProTag, Steuer) VALUES ('Wasser', 2.5, 0.1, 1.07)", False, False)
+    End Sub
+
+    ''' <summary>Zähler verwalten: a new meter for the chosen member, renamed in the grid.</summary>
+    Private Shared Sub NewMeter(name As String)
+        Answering(Sub() myfrmMain_Start.Objekte())
+        Dim f = Open(Of frmZähler_Mitglieder)()
+        f.DataGridMitgl.Rows(0).Selected = True
+        Answering(Sub() f.btnNeu.PerformClick())
+        TypeInto(f.DataGridZhl, 3, 0, name)
+        f.mybtnCancel.Button1.PerformClick()
+    End Sub
+
+    ''' <summary>Zählerstände erfassen: readings typed for the first meter, saved by OK.</summary>
+    Private Shared Sub Readings(ParamArray dateAndValue() As Object)
+        Answering(Sub() myfrmMain_Start.Zählerstände())
+        Dim f = Open(Of frmZähler_Stände)()
+        f.gridZähler.ClearSelection()
+        f.gridZähler.Rows(0).Selected = True
+        For i = 0 To dateAndValue.Length - 1 Step 2
+            f.DatePicker.Value = CDate(dateAndValue(i))
+            f.btnNewRow.PerformClick()
+            TypeInto(f.gridStände, 3, f.gridStände.RowCount - 1, CStr(dateAndValue(i + 1)))
+        Next
+        Dim shown = Answering(Sub() f.mybtnOK.Button1.PerformClick())
+        Check.AreEqual("", String.Join(";", shown), "messages on OK")
+    End Sub
+
+    Public Sub TestZaehlerVerwalten()
+        InMain(Sub()
+                   NewFileDatabase()
+                   WaterTariff()
+                   NewMeter("W-17")
+                   Check.AreEqual("1|1|W-17", Rows("SELECT MNr, Zählertyp, Zählername FROM Zähler"), "meter stored")
+                   Answering(Sub() myfrmMain_Start.Objekte())
+                   Dim f = Open(Of frmZähler_Mitglieder)()
+                   Check.AreEqual("1|1|Wasser|W-17", Shown(f.DataGridZhl), "shown")
+                   f.DataGridMitgl.Rows(0).Selected = True
+                   Dim shown = Answering(Sub() f.btnNeu.PerformClick())
+                   Check.AreEqual("Neuen Zähler einrichten|Es sind alle Zähler eingerichtet.", String.Join(";", shown), "one meter per type")
+                   f.mybtnCancel.Button1.PerformClick()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    Public Sub TestZaehlerstaendeErfassen()
+        InMain(Sub()
+                   NewFileDatabase()
+                   WaterTariff()
+                   NewMeter("W-17")
+                   Readings(#1/1/2024#, "100", #12/31/2024#, "220,5")
+                   Check.AreEqual("01.01.2024|100|False;31.12.2024|220,5|False",
+                                  String.Join(";", Rows("SELECT Ablesedatum, Zählerstand, abgerechnet FROM Zählerstände ORDER BY Ablesedatum").Split(";"c).Select(Function(r) Split(r, "|")).Select(Function(p) CDate(p(0)).ToShortDateString() & "|" & CDec(p(1)) & "|" & p(2))), "readings")
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>Zähler abrechnen: the open reading of 31.12. chosen, billed against the first one
+    ''' with the tariff ((120,5 × 2,50 + 365 × 0,10) × 1,07 = 361,39), saved, taken over into the
+    ''' member's Wasserkosten with the readings marked billed, and listed again under
+    ''' gespeicherte Abrechnungen.</summary>
+    Public Sub TestZaehlerAbrechnen()
+        InMain(Sub()
+                   NewFileDatabase()
+                   WaterTariff()
+                   NewMeter("W-17")
+                   Readings(#1/1/2024#, "100", #12/31/2024#, "220,5")
+                   Answering(Sub() myfrmMain_Start.Zählerabrechnung())
+                   Dim a = Open(Of frmZähler_Abrechnung)()
+                   Check.AreEqual("1|01.01.2024|Wasser|0|1|1;1|31.12.2024|Wasser|1|0|1", Shown(a.DGridDatum).Replace(" 00:00:00", ""), "dates, open and billed")
+                   a.DGridDatum.CurrentCell = a.DGridDatum(3, 1)
+                   Raise(a.DGridDatum, "OnCellClick", New DataGridViewCellEventArgs(3, 1))
+                   Check.AreEqual(1, a.gridZähler.SelectedRows.Count, "meter chosen")
+                   Answering(Sub() a.btnSTART.PerformClick())
+                   Dim l = Open(Of frmZähler_Abrechnungsliste)()
+                   Dim billed = "1|Mustermann|Max|Wasser|1|W-17|01.01.2024|31.12.2024|100|220,5|120,5|365|2,5|0,1|1,07|361,3925"
+                   Check.AreEqual(billed & "|False", Shown(l.DGridAbrechnungen).Replace(" 00:00:00", ""), "billing")
+
+                   ' Without the member field "Wasserkosten" nothing is taken over.
+                   Dim shown = Answering(Sub() l.btnÜbernehmen.PerformClick())
+                   Check.IsTrue(shown.Single().StartsWith("Verbrauchskosten übernehmen|Die Datenübernahme ist nicht möglich."), String.Join(";", shown))
+                   shown = Answering(Sub() l.btnSavDel.PerformClick())
+                   Check.AreEqual("Abrechnung speichern|Die Abrechnung ist in der Datenbank gespeichert.", String.Join(";", shown), "saved")
+                   Dim saved = Rows("SELECT Datum FROM Zählerabrechnung")
+                   Check.AreEqual("1|Wasser|120,5|365|361,3925", Rows("SELECT ZMNr, Zählertyp, Verbrauch, Tage, Kosten FROM Zählerabrechnung"), "stored")
+                   GloADOConn.Execute("ALTER TABLE Mitglieder ADD COLUMN Wasserkosten CURRENCY")
+                   shown = Answering(Sub() l.btnÜbernehmen.PerformClick())
+                   Check.IsTrue(shown.Single().StartsWith("Abrechnungen übernehmen|Die Abrechnungen wurden übernommen."), String.Join(";", shown))
+                   Check.AreEqual(361.3925D, CDec(Rows("SELECT Wasserkosten FROM Mitglieder WHERE MNr = 1")), "costs taken over")
+                   Check.AreEqual("True;True", Rows("SELECT abgerechnet FROM Zählerstände ORDER BY Ablesedatum"), "readings billed")
+                   l.Close()
+
+                   Answering(Sub() myfrmMain_Start.LetzteAbrechnung())
+                   l = Open(Of frmZähler_Abrechnungsliste)()
+                   Check.AreEqual(saved, String.Join(";", l.CoBox.Items.Cast(Of Object)()), "saved billings")
+                   l.CoBox.SelectedIndex = 0
+                   Check.AreEqual(billed & "|False", Shown(l.DGridAbrechnungen).Replace(" 00:00:00", ""), "listed again")
+                   Check.AreEqual("Tabelle löschen", l.btnSavDel.Text, "offers deleting")
+                   shown = Answering(Sub() l.btnSavDel.PerformClick())
+                   Check.AreEqual("", Rows("SELECT * FROM Zählerabrechnung"), "deleted")
+                   l.Close()
+                   myfrmMain_Start.CloseDBase()
                End Sub)
     End Sub
 End Class
