@@ -18,7 +18,7 @@ Public Class StatJobsTests
     End Function
 
     ''' <summary>The grid's rows as shown, "a|b;c|d".</summary>
-    Private Shared Function Shown(g As DataGridView) As String
+    Private Shared Function GridText(g As DataGridView) As String
         Return String.Join(";", g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
             Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) If(IsDBNull(c.Value), "", CStr(c.Value))))))
     End Function
@@ -53,7 +53,7 @@ Public Class StatJobsTests
             End Sub
         ticker.Start()
         Try
-            Answering(body)
+            body()
         Finally
             ticker.Dispose()
         End Try
@@ -207,14 +207,14 @@ Public Class StatJobsTests
                    Check.AreEqual("3", f.labMZahl.Text, "members")
                    f.radDatenfeld.Checked = True
                    f.coxField.SelectedItem = "Ort"
-                   Check.AreEqual("Bonn|2;Musterstadt|1", Shown(f.dgridStatistic), "by place")
+                   Check.AreEqual("Bonn|2;Musterstadt|1", GridText(f.dgridStatistic), "by place")
                    f.radEntwicklung.Checked = True
                    Check.AreEqual(11, f.dgridStatistic.RowCount, "a row per year")
                    Check.AreEqual((Year(Now) - 10) & "|1;" & (Year(Now) - 5) & "|2;" & Year(Now) & "|3",
-                                  String.Join(";", Shown(f.dgridStatistic).Split(";"c).Where(Function(r) {0, 5, 10}.Contains(CInt(Split(r, "|")(0)) - Year(Now) + 10))), "members each year")
+                                  String.Join(";", GridText(f.dgridStatistic).Split(";"c).Where(Function(r) {0, 5, 10}.Contains(CInt(Split(r, "|")(0)) - Year(Now) + 10))), "members each year")
                    f.radZugehörig.Checked = True
                    f.texDistance.Text = "5"
-                   Check.AreEqual("0|1;5|1;10|1", Shown(f.dgridStatistic), "years of membership in steps of 5")
+                   Check.AreEqual("0|1;5|1;10|1", GridText(f.dgridStatistic), "years of membership in steps of 5")
                    f.btnGrafic.PerformClick()
                    Check.AreEqual("0=1;5=1;10=1", String.Join(";", myfrmGrafik.MSChart.Series(0).Points.Select(Function(p) p.AxisLabel & "=" & p.YValues(0))), "chart")
                    f.Close()
@@ -230,10 +230,11 @@ Public Class StatJobsTests
                    AddMember(2, "A", "Bonn", #5/1/1980#, #1/1/2015#, 10)
                    AddMember(3, "B", "Bonn", #5/1/1990#, #1/1/2020#, -50)
                    GloADOConn.Execute("UPDATE Mitglieder SET BeitragBTG = 30")
+                   GloADOConn.Execute("UPDATE Mitglieder SET BeitragKTO = 0 WHERE MNr = 1")
                    Answering(Sub() myfrmMain_Start.Statistik2())
                    Dim f = Open(Of frmStati_Beiträge)()
                    Check.AreEqual("Summe BTG|3|90;Summe KTO|3|-40;größer Null|1|10;gleich Null|1|0;kleiner Null|1|-50;kleiner BTG|1|-50",
-                                  Shown(f.DataGrid).Replace(",00", ""), "sums and counts")
+                                  GridText(f.DataGrid).Replace(",00", ""), "sums and counts")
                    f.Close()
                    myfrmMain_Start.CloseDBase()
                End Sub)
@@ -252,7 +253,7 @@ Public Class StatJobsTests
                    f.coxFieldCol.SelectedItem = "Geburtstag"
                    f.texDistance.Text = "10"
                    Check.AreEqual("Datenfeldinhalt|Gesamt|<>|1980|1990", String.Join("|", f.dgridPivot.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText)), "columns")
-                   Check.AreEqual("Bonn|2||1|1;Köln|1|||1;Musterstadt|1|1||", Shown(f.dgridPivot), "counts")
+                   Check.AreEqual("Bonn|2||1|1;Köln|1|||1;Musterstadt|1|1||", GridText(f.dgridPivot), "counts")
                    f.Close()
                    myfrmMain_Start.CloseDBase()
                End Sub)
@@ -271,10 +272,13 @@ Public Class StatJobsTests
                    Next
                    Answering(Sub() myfrmMain_Start.Statistik4())
                    Dim f = Open(Of frmKB_Statistik)()
-                   f.coxMitglieder.SelectedItem = "Ort"
-                   f.coxKBuch.SelectedItem = "Spenden"
-                   f.btnStart.PerformClick()
-                   Check.AreEqual("Bonn|2|15,5;Köln|1|20;Summe:|3|35,5", Shown(f.dgridStati).Replace(",0000", "").Replace("0000", ""), "per place")
+                   Dim shown = Answering(Sub()
+                                             f.coxMitglieder.SelectedItem = "Ort"
+                                             f.coxKBuch.SelectedItem = "Spenden"
+                                             f.btnStart.PerformClick()
+                                         End Sub)
+                   Check.AreEqual("", String.Join(";", shown), "messages")
+                   Check.AreEqual("Bonn|2|15,5;Köln|1|20;Summe:|3|35,5", GridText(f.dgridStati).Replace(",0000", "").Replace("0000", ""), "per place")
                    f.Close()
                    myfrmMain_Start.CloseDBase()
                End Sub)
@@ -320,7 +324,7 @@ Public Class StatJobsTests
                    Check.AreEqual("1|1|W-17", Rows("SELECT MNr, Zählertyp, Zählername FROM Zähler"), "meter stored")
                    Answering(Sub() myfrmMain_Start.Objekte())
                    Dim f = Open(Of frmZähler_Mitglieder)()
-                   Check.AreEqual("1|1|Wasser|W-17", Shown(f.DataGridZhl), "shown")
+                   Check.AreEqual("1|1|Wasser|W-17", GridText(f.DataGridZhl), "shown")
                    f.DataGridMitgl.Rows(0).Selected = True
                    Dim shown = Answering(Sub() f.btnNeu.PerformClick())
                    Check.AreEqual("Neuen Zähler einrichten|Es sind alle Zähler eingerichtet.", String.Join(";", shown), "one meter per type")
@@ -353,14 +357,14 @@ Public Class StatJobsTests
                    Readings(#1/1/2024#, "100", #12/31/2024#, "220,5")
                    Answering(Sub() myfrmMain_Start.Zählerabrechnung())
                    Dim a = Open(Of frmZähler_Abrechnung)()
-                   Check.AreEqual("1|01.01.2024|Wasser|0|1|1;1|31.12.2024|Wasser|1|0|1", Shown(a.DGridDatum).Replace(" 00:00:00", ""), "dates, open and billed")
+                   Check.AreEqual("1|01.01.2024|Wasser|0|1|1;1|31.12.2024|Wasser|1|0|1", GridText(a.DGridDatum).Replace(" 00:00:00", ""), "dates, open and billed")
                    a.DGridDatum.CurrentCell = a.DGridDatum(3, 1)
                    Raise(a.DGridDatum, "OnCellClick", New DataGridViewCellEventArgs(3, 1))
                    Check.AreEqual(1, a.gridZähler.SelectedRows.Count, "meter chosen")
                    Answering(Sub() a.btnSTART.PerformClick())
                    Dim l = Open(Of frmZähler_Abrechnungsliste)()
                    Dim billed = "1|Mustermann|Max|Wasser|1|W-17|01.01.2024|31.12.2024|100|220,5|120,5|365|2,5|0,1|1,07|361,3925"
-                   Check.AreEqual(billed & "|False", Shown(l.DGridAbrechnungen).Replace(" 00:00:00", ""), "billing")
+                   Check.AreEqual(billed & "|False", GridText(l.DGridAbrechnungen).Replace(" 00:00:00", ""), "billing")
 
                    ' Without the member field "Wasserkosten" nothing is taken over.
                    Dim shown = Answering(Sub() l.btnÜbernehmen.PerformClick())
@@ -380,12 +384,40 @@ Public Class StatJobsTests
                    l = Open(Of frmZähler_Abrechnungsliste)()
                    Check.AreEqual(saved, String.Join(";", l.CoBox.Items.Cast(Of Object)()), "saved billings")
                    l.CoBox.SelectedIndex = 0
-                   Check.AreEqual(billed & "|False", Shown(l.DGridAbrechnungen).Replace(" 00:00:00", ""), "listed again")
+                   Check.AreEqual(billed & "|False", GridText(l.DGridAbrechnungen).Replace(" 00:00:00", ""), "listed again")
                    Check.AreEqual("Tabelle löschen", l.btnSavDel.Text, "offers deleting")
                    shown = Answering(Sub() l.btnSavDel.PerformClick())
                    Check.AreEqual("", Rows("SELECT * FROM Zählerabrechnung"), "deleted")
                    l.Close()
                    myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+End Class
+Public Class RoScratchTests
+    Public Sub TestRo()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   FileSystem.SetAttr(db, FileAttribute.ReadOnly)
+                   myfrmMain_Start.CloseDBase()
+                   GloDBLocalOrServer = db
+                   DBOpenMyADODBConn(GloADOConn, GloDBLocalOrServer)
+                   Console.WriteLine("state " & GloADOConn.State)
+                   Dim rs As New ADODB.Recordset
+                   Try
+                       DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Optionen", False)
+                       Console.WriteLine("read ok " & rs.RecordCount)
+                       rs.Close()
+                   Catch ex As Exception
+                       Console.WriteLine("read " & ex.ToString())
+                   End Try
+                   Try
+                       DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Optionen", False)
+                       Console.WriteLine("read2 ok " & rs.RecordCount)
+                       rs.AddNew() : rs.Fields(0).Value = "x" : rs.Fields(1).Value = "y" : rs.Update()
+                       Console.WriteLine("write ok")
+                   Catch ex As Exception
+                       Console.WriteLine("write " & ex.ToString())
+                   End Try
                End Sub)
     End Sub
 End Class
