@@ -89,7 +89,7 @@ Public Class StatJobsTests
                    Dim tables = f.TreeView1.Nodes(2).Nodes.Cast(Of TreeNode)()
                    Check.AreEqual(37, tables.Count(), "tables")
                    Dim zaehler = tables.Single(Function(n) n.Text = "Zähler")
-                   Check.AreEqual("INDIZES:ID|KEYS (Relationen zu...):Mitglieder,Zählertypen|FIELDS:ID; Typ:Ganzzahl 32 Bit,MNr; Typ:Ganzzahl 32 Bit,Zählertyp; Typ:Ganzzahl 32 Bit,Zählername; Typ:Text; Länge:10",
+                   Check.AreEqual("INDIZES:ID|KEYS (Relationen zu...):Mitglieder,Zählertypen|FIELDS:ID; Typ:Ganzzahl 32 Bit,MNr; Typ:Ganzzahl 32 Bit,Zählername; Typ:Text; Länge:10,Zählertyp; Typ:Ganzzahl 32 Bit",
                                   String.Join("|", zaehler.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text & ":" & String.Join(",", n.Nodes.Cast(Of TreeNode)().Select(Function(x) x.Text).OrderBy(Function(x) x)))), "Zähler")
                    f.TreeView1.SelectedNode = tables.Single(Function(n) n.Text = "Mitglieder")
                    Raise(f.TreeView1, "OnDoubleClick", EventArgs.Empty)
@@ -107,6 +107,9 @@ Public Class StatJobsTests
     Public Sub TestSchreibschutzOnAndOff()
         InMain(Sub()
                    Dim db = NewFileDatabase()
+                   ' The reopening's write of ACLRights finds the file read-only; within the same second
+                   ' the stand-in would skip it as unchanged.
+                   OptionPut("ACLRights", "")
                    Dim shown = Answering(Sub() CallMain("DBFileRO"))
                    Check.AreEqual("Dateiattribut ""Schreibschutz"" setzen.|" & db, String.Join("|", shown.Select(Function(s) Split(s, "|")(0))), "asked, then read-only noted")
                    Check.IsTrue((File.GetAttributes(db) And FileAttributes.ReadOnly) <> 0, "attribute set")
@@ -267,9 +270,20 @@ Public Class StatJobsTests
                    AddMember(2, "A", "Bonn", #5/1/1980#, #1/1/2015#, 0)
                    AddMember(3, "B", "Köln", #5/1/1990#, #1/1/2020#, 0)
                    Dim pos = Rows("SELECT ID FROM [Position] WHERE NameI = 'Spenden'")
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Kassenbuch", False)
                    For Each b In {(2, 10D), (2, 5.5D), (3, 20D)}
-                       DBExecuteCommand("INSERT INTO Kassenbuch (Datum, [Position], Konto, Betrag, MNr, Verwendungszweck) VALUES (" & DBDateToDBaseNorm(CStr(Today), False) & ", " & pos & ", 1, " & Str(b.Item2) & ", " & b.Item1 & ", 'Spende')", False, False)
+                       rs.AddNew()
+                       rs.Fields("Abschnitt").Value = GloKBAbschnitt
+                       rs.Fields("Folge").Value = b.Item1
+                       rs.Fields("Datum").Value = Today
+                       rs.Fields("Position").Value = CInt(pos)
+                       rs.Fields("Konto").Value = 1
+                       rs.Fields("Betrag").Value = b.Item2
+                       rs.Fields("MNr").Value = b.Item1
+                       rs.Update()
                    Next
+                   rs.Close()
                    Answering(Sub() myfrmMain_Start.Statistik4())
                    Dim f = Open(Of frmKB_Statistik)()
                    Dim shown = Answering(Sub()
@@ -390,34 +404,6 @@ Public Class StatJobsTests
                    Check.AreEqual("", Rows("SELECT * FROM Zählerabrechnung"), "deleted")
                    l.Close()
                    myfrmMain_Start.CloseDBase()
-               End Sub)
-    End Sub
-End Class
-Public Class RoScratchTests
-    Public Sub TestRo()
-        InMain(Sub()
-                   Dim db = NewFileDatabase()
-                   FileSystem.SetAttr(db, FileAttribute.ReadOnly)
-                   myfrmMain_Start.CloseDBase()
-                   GloDBLocalOrServer = db
-                   DBOpenMyADODBConn(GloADOConn, GloDBLocalOrServer)
-                   Console.WriteLine("state " & GloADOConn.State)
-                   Dim rs As New ADODB.Recordset
-                   Try
-                       DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Optionen", False)
-                       Console.WriteLine("read ok " & rs.RecordCount)
-                       rs.Close()
-                   Catch ex As Exception
-                       Console.WriteLine("read " & ex.ToString())
-                   End Try
-                   Try
-                       DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Optionen", False)
-                       Console.WriteLine("read2 ok " & rs.RecordCount)
-                       rs.AddNew() : rs.Fields(0).Value = "x" : rs.Fields(1).Value = "y" : rs.Update()
-                       Console.WriteLine("write ok")
-                   Catch ex As Exception
-                       Console.WriteLine("write " & ex.ToString())
-                   End Try
                End Sub)
     End Sub
 End Class
