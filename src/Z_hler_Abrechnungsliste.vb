@@ -100,7 +100,7 @@ Public Class frmZähler_Abrechnungsliste
         For n As Short = 1 To UBound(MNrNr)
             If MNrNr(0) = 0 Then
                 strSelect2 = strSelect1 & "WHERE Zählertypen.ID=" & Zählertyp _
-                    & " AND Ablesedatum = " & DBDateToDBaseNorm(Abrechnungsdatum, False) & " AND Mitglieder.MNr = " & MNrNr(n) _
+                    & " AND Ablesedatum = " & If(GloServerSelected, "'" & DBDateToDBaseNorm(Abrechnungsdatum, True) & "'", DBDateToDBaseNorm(Abrechnungsdatum, False)) & " AND Mitglieder.MNr = " & MNrNr(n) _
                     & " ORDER BY Mitglieder.Nachname;"
                 ' Only a freshly computed list counts as unsaved, so closing the form asks for
                 ' confirmation.
@@ -481,8 +481,8 @@ Folgemonat:
 
         For r = 0 To DTable.Rows.Count - 1
             ZID = DTable.Rows(r).Item(4)
-            DatumAlt = DBDateToDBaseNorm(DTable.Rows(r).Item(6), False)
-            DatumNeu = DBDateToDBaseNorm(DTable.Rows(r).Item(7), False)
+            DatumAlt = If(GloServerSelected, "'" & DBDateToDBaseNorm(DTable.Rows(r).Item(6), True) & "'", DBDateToDBaseNorm(DTable.Rows(r).Item(6), False))
+            DatumNeu = If(GloServerSelected, "'" & DBDateToDBaseNorm(DTable.Rows(r).Item(7), True) & "'", DBDateToDBaseNorm(DTable.Rows(r).Item(7), False))
             ' Only readings after DatumAlt and up to DatumNeu are marked, so the old reading keeps
             ' its state. When both dates are equal the range is empty and nothing is marked.
             SQLString = "SELECT * FROM Zählerstände WHERE ZID = " & ZID _

@@ -170,7 +170,7 @@ Public Class frmZähler_Abrechnung
         If e.RowIndex >= 0 Then
 
             AbrDatumDate = DGridDatum.Item(1, e.RowIndex).Value
-            AbrDatumAccess = DBDateToDBaseNorm(CStr(AbrDatumDate), False)
+            AbrDatumAccess = If(GloServerSelected, "'" & DBDateToDBaseNorm(CStr(AbrDatumDate), True) & "'", DBDateToDBaseNorm(CStr(AbrDatumDate), False)) ' the server's date form on a server
 
             ZTyp = DGridDatum.Item(2, e.RowIndex).Value
 

@@ -6,15 +6,7 @@
 Public Class AdodbTests
     ''' <summary>A member as the program adds one: DBOpenADODBRecordSet, AddNew, the fields, Update.</summary>
     Private Shared Sub AddMember(mnr As Integer, name As String)
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Mitglieder")
-        rs.AddNew()
-        rs.Fields("MNr").Value = mnr
-        rs.Fields(KEYFIELDNAMES(KF_EIN)).Value = Today
-        rs.Fields(KEYFIELDNAMES(KF_NAC)).Value = name
-        rs.Fields("Merker").Value = False
-        rs.Update()
-        rs.Close()
+        AddRow("Mitglieder", "MNr", mnr, KEYFIELDNAMES(KF_EIN), Today, KEYFIELDNAMES(KF_NAC), name, "Merker", False)
     End Sub
 
     Private Shared Function MemberName(mnr As Integer) As String

@@ -6,45 +6,6 @@
 ''' (GetFieldType) and the hidden strings (cls3Des).
 ''' </summary>
 Public Class CoreTests
-    ''' <summary>Runs body; when a window of type T shows, hands it to onShown and closes it.
-    ''' Message boxes are answered with OK/Yes. Returns "caption|text" of each message box.</summary>
-    Private Shared Function WhileShown(Of T As Form)(body As Action, onShown As Action(Of T)) As List(Of String)
-        Dim shown As New List(Of String)
-        Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToList()
-                    If TypeOf f Is T AndAlso f.Tag IsNot "seen" Then
-                        ' Posted, so that message boxes it opens are answered by later ticks.
-                        f.Tag = "seen"
-                        f.BeginInvoke(Sub()
-                                          Try
-                                              onShown(CType(f, T))
-                                          Catch ex As Exception
-                                              shown.Add("FEHLER|" & ex.ToString())
-                                          End Try
-                                          f.Close()
-                                      End Sub)
-                    ElseIf f.Modal AndAlso f.DialogResult = DialogResult.None Then
-                        Dim textField = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                        If textField IsNot Nothing Then
-                            shown.Add(f.Text & "|" & CStr(textField.GetValue(f)))
-                            f.DialogResult = DialogResult.OK
-                        End If
-                    End If
-                Next
-            End Sub
-        ticker.Start()
-        Try
-            body()
-        Finally
-            ticker.Dispose()
-        End Try
-        Dim fault = shown.FirstOrDefault(Function(s) s.StartsWith("FEHLER|"))
-        If fault IsNot Nothing Then Throw New Exception(fault)
-        Return shown
-    End Function
-
     Private Shared Function Cell(g As DataGridView, col As Integer, row As Integer) As String
         Return CStr(If(IsDBNull(g.Item(col, row).Value), "", g.Item(col, row).Value))
     End Function

@@ -23,58 +23,38 @@ Public Class DateiJobsTests
                                                            pending = Nothing
                                                        End Sub))
                    End Sub
-        Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
-                Dim fileForm = If(fileDialog Is Nothing, Nothing, GetType(FileDialog).GetField("form", flags).GetValue(fileDialog))
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x IsNot pending AndAlso x.Modal AndAlso x.Visible AndAlso (x.DialogResult = DialogResult.None OrElse x Is fileForm)).ToList()
-                    Dim textField = f.GetType().GetField("msgbox_text", flags)
-                    If f Is fileForm Then
-                        ' Mono's own file dialog: the name typed in, then its Open/Save button.
-                        CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fileDialog), ComboBox).Text = target
-                        post(f, AddressOf CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fileDialog), Button).PerformClick)
-                    ElseIf TypeOf f Is frmDatei_OpenFile Then
-                        With CType(f, frmDatei_OpenFile)
-                            Dim p = Split(target, "/")
-                            If p.Length = 5 Then
-                                .radServer.Checked = True
-                                .texHost.Text = p(0) : .texPort.Text = p(1) : .texDatabase.Text = p(2) : .texUser.Text = p(3) : .texPasswd.Text = p(4)
-                                .checkStore.Checked = True
-                            Else
-                                .radLocal.Checked = True
-                                .texDatabase.Text = target
-                            End If
-                            post(f, AddressOf .MyOK.Button1.PerformClick)
-                        End With
-                    ElseIf textField IsNot Nothing Then
-                        shown.Add(f.Text & "|" & CStr(textField.GetValue(f)))
-                        Dim buttons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
-                        Dim yesNo = buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel
-                        f.DialogResult = If(accept, If(yesNo, DialogResult.Yes, DialogResult.OK), If(yesNo, DialogResult.No, DialogResult.Cancel))
-                    ElseIf handler IsNot Nothing Then
-                        handler(f)
-                    ElseIf accept AndAlso f.AcceptButton IsNot Nothing Then
-                        f.AcceptButton.PerformClick()
-                    Else
-                        f.DialogResult = DialogResult.Cancel
-                    End If
-                Next
-            End Sub
-        ticker.Start()
-        Try
-            body()
-        Finally
-            ticker.Dispose()
-        End Try
+        Ticking(Sub()
+                    Dim fileForm = If(fileDialog Is Nothing, Nothing, GetType(FileDialog).GetField("form", flags).GetValue(fileDialog))
+                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x IsNot pending AndAlso x.Modal AndAlso x.Visible AndAlso (x.DialogResult = DialogResult.None OrElse x Is fileForm)).ToList()
+                        If f Is fileForm Then
+                            ' Mono's own file dialog: the name typed in, then its Open/Save button.
+                            CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fileDialog), ComboBox).Text = target
+                            post(f, AddressOf CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fileDialog), Button).PerformClick)
+                        ElseIf TypeOf f Is frmDatei_OpenFile Then
+                            With CType(f, frmDatei_OpenFile)
+                                Dim p = Split(target, "/")
+                                If p.Length = 5 Then
+                                    .radServer.Checked = True
+                                    .texHost.Text = p(0) : .texPort.Text = p(1) : .texDatabase.Text = p(2) : .texUser.Text = p(3) : .texPasswd.Text = p(4)
+                                    .checkStore.Checked = True
+                                Else
+                                    .radLocal.Checked = True
+                                    .texDatabase.Text = target
+                                End If
+                                post(f, AddressOf .MyOK.Button1.PerformClick)
+                            End With
+                        ElseIf AnswerBox(f, shown, accept) Then
+                            ' a message box, answered
+                        ElseIf handler IsNot Nothing Then
+                            handler(f)
+                        ElseIf accept AndAlso f.AcceptButton IsNot Nothing Then
+                            f.AcceptButton.PerformClick()
+                        Else
+                            f.DialogResult = DialogResult.Cancel
+                        End If
+                    Next
+                End Sub, body)
         Return shown
-    End Function
-
-    ''' <summary>The first column of the first row of sql on connection conn.</summary>
-    Private Shared Function Scalar(sql As String, Optional conn As ADODB.Connection = Nothing) As Object
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(True, If(conn, GloADOConn), rs, sql, False)
-        Scalar = If(rs.EOF, Nothing, rs.Fields(0).Value)
-        rs.Close()
     End Function
 
     ''' <summary>The second column of the row of sql whose first column is key (looked up here, so
@@ -89,16 +69,6 @@ Public Class DateiJobsTests
         Loop
         rs.Close()
     End Function
-
-    ''' <summary>The captions of the message boxes shown, "a;b".</summary>
-    Private Shared Function Captions(shown As List(Of String)) As String
-        Return String.Join(";", shown.Select(Function(s) Split(s, "|")(0)))
-    End Function
-
-    ''' <summary>What DBaseOpen does after its check and the status bar: the menus enabled.</summary>
-    Private Shared Sub AsAfterOpen()
-        CallMain("SetMenueEnabled", True)
-    End Sub
 
     ''' <summary>A menu item of Datei clicked while the menus are as after an open database.</summary>
     Private Shared Function Menu(item As ToolStripItem, Optional target As String = "", Optional accept As Boolean = True) As List(Of String)
@@ -115,7 +85,7 @@ Public Class DateiJobsTests
                    other = Path.Combine(TempDir(), "Zweite.accdb")
                    File.Copy(first, other)
                    NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Dim shown = Menu(myfrmMain_Start.FileOpenMenu, other)
                    Check.AreEqual("Datenbank schließen", Captions(shown), "close question")
                    Check.AreEqual(other, GloDBLocalOrServer, "chosen file")
@@ -146,7 +116,7 @@ Public Class DateiJobsTests
     Public Sub TestCloseClearsStatusAndMenus()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Menu(myfrmMain_Start.FileCloseMenu)
                    Check.AreEqual("", GloDBLocalOrServer, "no database")
                    Check.AreEqual(0, CInt(GloADOConn.State), "connection closed")
@@ -159,7 +129,7 @@ Public Class DateiJobsTests
     Public Sub TestCopyFileOpensTheCopy()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Dim copy = Path.Combine(TempDir(), "Kopie.accdb")
                    Menu(myfrmMain_Start.FileCopyMenu, copy)
                    Check.AreEqual(copy, GloDBLocalOrServer, "copy opened")
@@ -174,7 +144,7 @@ Public Class DateiJobsTests
     Public Sub TestCopyServerClonesDatabase()
         InMain(Sub()
                    Dim d = NewServerDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Dim clone = ServerDescriptor(Split(d, "/")(2) & "_k")
                    Try
                        Menu(myfrmMain_Start.FileCopyMenu, clone)
@@ -191,14 +161,14 @@ Public Class DateiJobsTests
     Public Sub TestCopyFileToServerAndBack()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Dim d = ServerDescriptor("cyvivan_test_" & Guid.NewGuid().ToString("N").Substring(0, 8))
                    Try
                        Check.AreEqual("Datenbank kopieren", Captions(Menu(myfrmMain_Start.FileCopyMenu, d)), "only the question")
                        Check.IsTrue(GloDBLocalOrServer = d AndAlso GloServerSelected, "server copy opened")
                        Check.AreEqual("Mustermann", Lookup("SELECT MNr, Nachname FROM Mitglieder", 1), "members on the server")
                        OpenBehindCheck()
-                       AsAfterOpen()
+                       CallMain("SetMenueEnabled", True)
                        Dim back = Path.Combine(TempDir(), "Zurück.accdb")
                        Check.AreEqual("Datenbank kopieren", Captions(Menu(myfrmMain_Start.FileCopyMenu, back)), "only the question")
                        Check.IsTrue(GloDBLocalOrServer = back AndAlso Not GloServerSelected, "file copy opened")
@@ -214,7 +184,7 @@ Public Class DateiJobsTests
     Public Sub TestNewFromOpenDatabaseIsEmptyCopy()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Dim neu = Path.Combine(TempDir(), "Neu.accdb")
                    Check.AreEqual("Datenbank kopieren", Captions(Menu(myfrmMain_Start.FileNewMenu, neu)), "only the question")
                    Check.AreEqual(neu, GloDBLocalOrServer, "new one opened")
@@ -232,7 +202,7 @@ Public Class DateiJobsTests
     Public Sub TestBackupCopyOpenedAndPromotedOnClose()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Dim backup = Path.Combine(Path.GetDirectoryName(db), "Verein#2026-0101-1200.accdb")
                    File.Copy(db, backup)
                    Dim conn As New ADODB.Connection
@@ -247,7 +217,7 @@ Public Class DateiJobsTests
                    Try
                        Check.AreEqual("Datenbank öffnen;Datenbank schließen", Captions(Menu(myfrmMain_Start.FileOpenMenu, backup)), "questions")
                        Check.AreEqual(backup, GloDBLocalOrServer, "backup opened")
-                       AsAfterOpen()
+                       CallMain("SetMenueEnabled", True)
                        Check.AreEqual("Datensicherung;Datensicherung", Captions(Menu(myfrmMain_Start.FileCloseMenu)), "question and report")
                    Finally
                        ' Leaving the program would ask the question once more.
@@ -266,7 +236,7 @@ Public Class DateiJobsTests
     Public Sub TestCopyToOtherFormatRefused()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Dim target = Path.Combine(TempDir(), "Kopie.mdb")
                    Menu(myfrmMain_Start.FileCopyMenu, target)
                    Check.IsTrue(Not File.Exists(target) AndAlso GloDBLocalOrServer = db AndAlso GloADOConn.State = 1, "refused")
@@ -288,13 +258,13 @@ Public Class DateiJobsTests
     Public Sub TestDeleteFileAndServerDatabase()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Menu(myfrmMain_Start.FileDeleteMenu, accept:=False)
                    Check.IsTrue(File.Exists(db) AndAlso GloDBLocalOrServer = db, "kept on No")
                    Menu(myfrmMain_Start.FileDeleteMenu)
                    Check.IsTrue(Not File.Exists(db) AndAlso GloDBLocalOrServer = "", "file deleted")
                    Dim d = NewServerDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Menu(myfrmMain_Start.FileDeleteMenu)
                    Check.AreEqual("", GloDBLocalOrServer, "closed")
                    Dim other As New ADODB.Connection
@@ -314,7 +284,7 @@ Public Class DateiJobsTests
     Public Sub TestTextImportAddsMembers()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    Dim csv = Path.Combine(TempDir(), "Mitglieder.csv")
                    File.WriteAllText(csv, "Nachname;Vorname;Straße;Postleitzahl;Ort;Geburtstag;Hobby" & vbCrLf &
                                           "Müller;Anna;Hauptstr. 1;12345;Berlin;01.02.1970;Schach" & vbCrLf &
@@ -353,7 +323,7 @@ Public Class DateiJobsTests
     Public Sub TestExportMembersToTextAndNewDatabase()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    myfrmMain_Start.ExportMenu.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmDatei_DatenExport)().Single()
                    f.radDB.Checked = True
@@ -376,19 +346,6 @@ Public Class DateiJobsTests
                    other.Close()
                    f.Close()
                End Sub)
-    End Sub
-
-    ''' <summary>Every control of c and of its children.</summary>
-    Private Shared Function Controls(c As Control) As List(Of Control)
-        Dim all As New List(Of Control) From {c}
-        For Each k As Control In c.Controls
-            all.AddRange(Controls(k))
-        Next
-        Return all
-    End Function
-
-    Private Shared Sub Raise(c As Control, method As String, e As EventArgs)
-        GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
     End Sub
 
     Private Shared Sub RightClick(c As Control)
@@ -420,13 +377,13 @@ Public Class DateiJobsTests
     Public Sub TestDruckListeDesignStorePrint()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   CallMain("SetMenueEnabled", True)
                    myfrmMain_Start.DruckLMenu.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmDruck)().Single()
                    Dialogs(Sub() f.btnNeu.PerformClick(), handler:=Sub(d) CType(d, frmDruck_Neu).myOK.Button1.PerformClick())
                    Check.IsTrue(f.picListe.ObjektExist(), "list designed")
                    ' The first field in larger bold type (right mouse button: frmDruck_FieldProps).
-                   Dim feld = Controls(f.picListe).OfType(Of Label)().First(Function(l) l.Name = "La 1")
+                   Dim feld = AllControls(f.picListe).OfType(Of Label)().First(Function(l) l.Name = "La 1")
                    Dialogs(Sub() RightClick(feld), handler:=Sub(d)
                                                                With CType(d, frmDruck_FieldProps)
                                                                    .texFeld.Font = New Font(.texFeld.Font.FontFamily, 14, FontStyle.Bold)
@@ -439,7 +396,7 @@ Public Class DateiJobsTests
                    f.picBlatt.ObjType = "LinH"
                    Raise(f.picBlatt.picCont, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 100, 300, 0))
                    f.picBlatt.ObjType = ""
-                   Dim linie = Controls(f.picBlatt).OfType(Of PictureBox)().First(Function(b) ("" & b.Tag).StartsWith("LinH"))
+                   Dim linie = AllControls(f.picBlatt).OfType(Of PictureBox)().First(Function(b) ("" & b.Tag).StartsWith("LinH"))
                    Dialogs(Sub() RightClick(linie), handler:=Sub(d)
                                                                 With CType(d, frmDruck_LineProps)
                                                                     .updownPen.Value = 3
@@ -447,7 +404,7 @@ Public Class DateiJobsTests
                                                                 End With
                                                             End Sub)
                    Check.IsTrue(CStr(linie.Tag).Contains(";PWidt=3;"), CStr(linie.Tag))
-                   Dim rahmen = Controls(f.picBlatt).OfType(Of PictureBox)().First(Function(b) ("" & b.Tag).StartsWith("RaRe"))
+                   Dim rahmen = AllControls(f.picBlatt).OfType(Of PictureBox)().First(Function(b) ("" & b.Tag).StartsWith("RaRe"))
                    Dialogs(Sub() RightClick(rahmen), handler:=Sub(d)
                                                                  With CType(d, frmDruck_GrafProps)
                                                                      .radEllipse.Checked = True

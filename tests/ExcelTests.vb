@@ -135,26 +135,17 @@ Public Class ExcelTests
     ' each message box with OK; returns the message boxes' texts.
     Private Shared Function ChooseFile(Dialog As FileDialog, File As String, body As Action) As List(Of String)
         Dim Shown As New List(Of String), Chosen As Boolean
-        Dim Ticker As New Timer With {.Interval = 50}
-        AddHandler Ticker.Tick,
-            Sub()
-                Dim Form As Form = GetType(CommonDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog)
-                If Not Chosen AndAlso Form IsNot Nothing AndAlso Form.Visible Then
-                    Chosen = True
-                    CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog), ComboBox).Text = File
-                    GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Dialog, {Dialog, EventArgs.Empty})
-                End If
-                For Each Box In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.GetType().Name = "MessageBoxForm" AndAlso F.DialogResult = DialogResult.None).ToList()
-                    Shown.Add(Box.Text & "|" & CStr(Box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box)))
-                    Box.DialogResult = DialogResult.OK
-                Next
-            End Sub
-        Ticker.Start()
-        Try
-            body()
-        Finally
-            Ticker.Dispose()
-        End Try
+        Ticking(Sub()
+                    Dim Form As Form = GetType(CommonDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog)
+                    If Not Chosen AndAlso Form IsNot Nothing AndAlso Form.Visible Then
+                        Chosen = True
+                        ChooseInFileDialog(Dialog, File)
+                    End If
+                    For Each Box In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.GetType().Name = "MessageBoxForm" AndAlso F.DialogResult = DialogResult.None).ToList()
+                        Shown.Add(Box.Text & "|" & CStr(Box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box)))
+                        Box.DialogResult = DialogResult.OK
+                    Next
+                End Sub, body)
         Return Shown
     End Function
 End Class

@@ -4,16 +4,6 @@
 ''' (Hilfe > Datenschutzhinweise).
 ''' </summary>
 Public Class FormsTests
-    ''' <summary>What DBaseOpen does after its check and after the status bar: the account fields,
-    ''' the "#" tables of Externe Tabellen and the menus.</summary>
-    Private Shared Sub AsAfterOpen()
-        SollIstFillBoth(True)
-        Dim cat As New ADOX.Catalog
-        cat.ActiveConnection = GloADOConn
-        myfrmMain_Start.Menu_ExterneTabellen(cat)
-        CallMain("SetMenueEnabled", True)
-    End Sub
-
     ''' <summary>The cells of the grid's rows, one "a|b|c" per row.</summary>
     Private Shared Function GridRows(f As frm_RecordsGrid) As List(Of String)
         Return f.MyGridRecord.DataGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
@@ -24,24 +14,16 @@ Public Class FormsTests
     ''' message box with No. Returns the captions of the modal windows in order.</summary>
     Private Shared Function WithEditor(body As Action, onEditor As Action(Of frmTextEditor)) As List(Of String)
         Dim shown As New List(Of String)
-        Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
-                    shown.Add(f.Text)
-                    If TypeOf f Is frmTextEditor Then
-                        onEditor(CType(f, frmTextEditor))
-                    Else
-                        f.DialogResult = DialogResult.No
-                    End If
-                Next
-            End Sub
-        ticker.Start()
-        Try
-            body()
-        Finally
-            ticker.Dispose()
-        End Try
+        Ticking(Sub()
+                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                        shown.Add(f.Text)
+                        If TypeOf f Is frmTextEditor Then
+                            onEditor(CType(f, frmTextEditor))
+                        Else
+                            f.DialogResult = DialogResult.No
+                        End If
+                    Next
+                End Sub, body)
         Return shown
     End Function
 

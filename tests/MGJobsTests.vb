@@ -3,21 +3,6 @@
 ''' as a user runs them: the menu item, the form, its fields and buttons, the database read back.
 ''' </summary>
 Public Class MGJobsTests
-    ''' <summary>What DBaseOpen does after its check and the status bar: account fields and menus.</summary>
-    Private Shared Sub AsAfterOpen()
-        SollIstFillBoth(True)
-        CallMain("SetMenueEnabled", True)
-    End Sub
-
-    ''' <summary>Every control of c and of its children.</summary>
-    Private Shared Function AllControls(c As Control) As List(Of Control)
-        Dim all As New List(Of Control) From {c}
-        For Each k As Control In c.Controls
-            all.AddRange(AllControls(k))
-        Next
-        Return all
-    End Function
-
     ''' <summary>A mask's text box of field number i (named "Te" & Str(i)).</summary>
     Private Shared Function Box(f As Form, i As Integer) As MyTextbox
         Return AllControls(f).OfType(Of MyTextbox)().Single(Function(t) t.Name = "Te" & Str(i))
@@ -30,33 +15,10 @@ Public Class MGJobsTests
         Raise(b, "OnLeave", EventArgs.Empty)
     End Sub
 
-    Private Shared Sub Raise(c As Control, method As String, e As EventArgs)
-        GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
-    End Sub
-
-    ''' <summary>The first column of the first row of sql.</summary>
-    Private Shared Function Scalar(sql As String) As Object
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(True, GloADOConn, rs, sql, False)
-        Scalar = If(rs.EOF, Nothing, rs.Fields(0).Value)
-        rs.Close()
-    End Function
-
     ''' <summary>Adds a member with the given fields (name, value, ...) and returns its MNr.</summary>
     Private Shared Function AddMember(nachname As String, vorname As String, ParamArray more() As Object) As Integer
         Dim mnr = GetNextGMNr(GloADOConn)
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Mitglieder", False)
-        rs.AddNew()
-        rs.Fields("MNr").Value = mnr
-        rs.Fields("Eintritt").Value = New Date(2020, 1, 1)
-        rs.Fields("Nachname").Value = nachname
-        rs.Fields("Vorname").Value = vorname
-        For i = 0 To more.Length - 1 Step 2
-            rs.Fields(CStr(more(i))).Value = more(i + 1)
-        Next
-        rs.Update()
-        rs.Close()
+        AddRow("Mitglieder", New Object() {"MNr", mnr, "Eintritt", New Date(2020, 1, 1), "Nachname", nachname, "Vorname", vorname}.Concat(more).ToArray())
         Return mnr
     End Function
 
@@ -66,34 +28,26 @@ Public Class MGJobsTests
         Dim shown As New List(Of String)
         Dim failure As Exception = Nothing
         Dim handed As New HashSet(Of Form)
-        Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
-                    If TypeOf f Is T Then
-                        If Not handed.Add(f) Then Continue For
-                        Try
-                            onDialog(CType(f, T))
-                        Catch ex As Exception
-                            failure = ex
-                            f.DialogResult = DialogResult.Cancel
-                        End Try
-                    ElseIf f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm" Then
-                        Continue For
-                    Else
-                        Dim buttons = f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                        Dim yesNo = buttons IsNot Nothing AndAlso {MessageBoxButtons.YesNo, MessageBoxButtons.YesNoCancel}.Contains(CType(buttons.GetValue(f), MessageBoxButtons))
-                        shown.Add(f.Text)
-                        f.DialogResult = If(yesNo, DialogResult.Yes, DialogResult.OK)
-                    End If
-                Next
-            End Sub
-        ticker.Start()
-        Try
-            body()
-        Finally
-            ticker.Dispose()
-        End Try
+        Ticking(Sub()
+                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                        If TypeOf f Is T Then
+                            If Not handed.Add(f) Then Continue For
+                            Try
+                                onDialog(CType(f, T))
+                            Catch ex As Exception
+                                failure = ex
+                                f.DialogResult = DialogResult.Cancel
+                            End Try
+                        ElseIf f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm" Then
+                            Continue For
+                        Else
+                            Dim buttons = f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                            Dim yesNo = buttons IsNot Nothing AndAlso {MessageBoxButtons.YesNo, MessageBoxButtons.YesNoCancel}.Contains(CType(buttons.GetValue(f), MessageBoxButtons))
+                            shown.Add(f.Text)
+                            f.DialogResult = If(yesNo, DialogResult.Yes, DialogResult.OK)
+                        End If
+                    Next
+                End Sub, body)
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
         Return shown
     End Function
@@ -102,24 +56,17 @@ Public Class MGJobsTests
     ''' button, answers message boxes with OK/Yes. Returns the captions of the message boxes.</summary>
     Private Shared Function WithFile(file As String, body As Action) As List(Of String)
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
-                For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToList()
-                    Dim owner = GetType(Form).Assembly.GetType("System.Windows.Forms.CommonDialog+DialogForm").GetField("owner", flags)
-                    Dim dialog = TryCast(If(owner.DeclaringType.IsInstanceOfType(form), owner.GetValue(form), Nothing), FileDialog)
-                    If dialog Is Nothing Then Continue For
-                    ticker.Stop()
-                    CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = file
-                    GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(dialog, {dialog, EventArgs.Empty})
-                Next
-            End Sub
-        ticker.Start()
-        Try
-            Return WithDialog(Of frmMG_Maske)(body, Nothing)
-        Finally
-            ticker.Dispose()
-        End Try
+        Dim chosen = False, shown As List(Of String) = Nothing
+        Ticking(Sub()
+                    For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso Not chosen).ToList()
+                        Dim owner = GetType(Form).Assembly.GetType("System.Windows.Forms.CommonDialog+DialogForm").GetField("owner", flags)
+                        Dim dialog = TryCast(If(owner.DeclaringType.IsInstanceOfType(form), owner.GetValue(form), Nothing), FileDialog)
+                        If dialog Is Nothing Then Continue For
+                        chosen = True
+                        ChooseInFileDialog(dialog, file)
+                    Next
+                End Sub, Sub() shown = WithDialog(Of frmMG_Maske)(body, Nothing))
+        Return shown
     End Function
 
     ''' <summary>Sends a key to a form as the keyboard does (its KeyPress).</summary>
@@ -132,7 +79,7 @@ Public Class MGJobsTests
     ''' <summary>Eingabemaske: a new member gets its name, an existing one a changed first name; both
     ''' are in the database and the change is in the Logbuch.</summary>
     Private Shared Sub MaskeAddEditSave()
-        AsAfterOpen()
+        AsAfterOpen(externalTables:=False)
         myfrmMain_Start.DBMaskeMenu.PerformClick()
         Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
         f.chUpdate.Checked = True
@@ -170,7 +117,7 @@ Public Class MGJobsTests
     Public Sub TestGroupMaskAddsGroupAndMemberMaskDeletes()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   AsAfterOpen(externalTables:=False)
                    Dim berta = AddMember("Beispiel", "Berta")
                    GloDatenbankart &= "G" ' with groups, as Stammdaten > Art der Datenbank sets it
                    SetDatenbankart()
@@ -204,7 +151,7 @@ Public Class MGJobsTests
     Public Sub TestNamenSuchenOpensMaskOnChosenMembers()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   AsAfterOpen(externalTables:=False)
                    Dim berta = AddMember("Beispiel", "Berta")
                    Dim karl = AddMember("Zander", "Karl")
                    WithDialog(Of frm_NamenWahl)(Sub() myfrmMain_Start.DBNamSuchMenu.PerformClick(),
@@ -229,7 +176,7 @@ Public Class MGJobsTests
     ''' <summary>Auswählen: a condition built from field, operator and value counts its members; OK
     ''' makes it the members' selection, which the mask then shows.</summary>
     Private Shared Sub QueryChoosesMembers()
-        AsAfterOpen()
+        AsAfterOpen(externalTables:=False)
         AddMember("Beispiel", "Berta", "Ort", "Köln")
         AddMember("Zander", "Karl", "Ort", "Bonn")
         Dim title = ""
@@ -298,7 +245,7 @@ Public Class MGJobsTests
     ''' <summary>Beiträge einziehen (SEPA): the debit lists the members with IBAN and BIC, writes the
     ''' pain.008 file and books the debits to the members' accounts (Einzugsparameter/Einzugsdaten).</summary>
     Private Shared Sub SepaDebit(db As String)
-        AsAfterOpen()
+        AsAfterOpen(externalTables:=False)
         Dim sepa = ""
         Dim f = DebitAndWrite(db, sepa)
         Check.AreEqual("X", Scalar("SELECT Zahlungsart FROM Mitglieder WHERE Nachname='Ohnekonto'"), "member without IBAN taken out")
@@ -327,7 +274,7 @@ Public Class MGJobsTests
     Public Sub TestSepaFileReadBackAndPrinted()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   AsAfterOpen()
+                   AsAfterOpen(externalTables:=False)
                    Dim sepa = ""
                    DebitAndWrite(db, sepa).Close()
                    myfrmMain_Start.SEPAEditMenu.PerformClick()
@@ -365,7 +312,7 @@ Public Class MGJobsTests
     Public Sub TestEinzuegeShowDebitsOfSelectedRun()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   AsAfterOpen(externalTables:=False)
                    Dim berta = AddMember("Beispiel", "Berta")
                    GloADOConn.Execute("INSERT INTO Einzugsparameter (ID, Datum, Konto, VerwendungszweckA) VALUES (1, #03/01/2026#, 'BeitragBTG/KTO', 'Beitrag 2026')")
                    GloADOConn.Execute("INSERT INTO Einzugsparameter (ID, Datum, Konto, VerwendungszweckA) VALUES (2, #09/01/2026#, 'BeitragBTG/KTO', 'Umlage')")
@@ -389,7 +336,7 @@ Public Class MGJobsTests
     Public Sub TestSerienbriefWritesControlFileOfSampleSet()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   AsAfterOpen()
+                   AsAfterOpen(externalTables:=False)
                    AddMember("Beispiel", "Berta", "Ort", "Köln")
                    myfrmMain_Start.SerienbriefMenu.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmMG_Serienbrief)().Single()
@@ -418,7 +365,7 @@ Public Class MGJobsTests
     ''' <summary>Konten minus Beiträge: each active member's account (KTO) is charged its fee (BTG);
     ''' with "zurück" checked, the fee is added back.</summary>
     Private Shared Sub KontenMinusBeitraege()
-        AsAfterOpen()
+        AsAfterOpen(externalTables:=False)
         Dim berta = AddMember("Beispiel", "Berta", "BeitragBTG", 60D, "BeitragKTO", 10D)
         Dim run = Sub(back As Boolean)
                       WithDialog(Of frmMG_SOLLmIST)(Sub() myfrmMain_Start.KTOminBTGMenu.PerformClick(),
@@ -459,7 +406,7 @@ Public Class MGJobsTests
     Public Sub TestCompareCopiesDifferingFieldsFromOtherDatabase()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   AsAfterOpen()
+                   AsAfterOpen(externalTables:=False)
                    Dim other = Path.Combine(TempDir(), "Kopie.accdb")
                    File.Copy(db, other)
                    Dim conn As New ADODB.Connection
@@ -484,7 +431,7 @@ Public Class MGJobsTests
     Public Sub TestAustauschSumsMemberFeesIntoGroups()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   AsAfterOpen(externalTables:=False)
                    GloADOConn.Execute("ALTER TABLE Mitglieder ADD COLUMN GNr_Bezirk INTEGER")
                    GloADOConn.Execute("INSERT INTO Gruppen (GNr, Eintritt, Nachname, Gruppe) VALUES (11, #01/01/2020#, 'Nord', 'Bezirk Nord')")
                    GloADOConn.Execute("INSERT INTO Gruppen (GNr, Eintritt, Nachname, Gruppe) VALUES (12, #01/01/2020#, 'Süd', 'Bezirk Süd')")
@@ -557,7 +504,7 @@ Public Class MGJobsTests
     Public Sub TestNotizenSavesEditedNoteAndAnlagenAreListed()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen()
+                   AsAfterOpen(externalTables:=False)
                    GloADOConn.Execute("INSERT INTO Notizen (MNr, Datum, Notiz) VALUES (1, #03/01/2026#, 'Anruf')")
                    GloADOConn.Execute("INSERT INTO AnlMitglieder (RelaID, Anlage) VALUES (1, 'Vertrag.pdf')")
                    myfrmMain_Start.NotizenMenu.PerformClick()

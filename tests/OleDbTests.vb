@@ -10,19 +10,6 @@ Public Class OleDbTests
         item.PerformClick()
     End Sub
 
-    ''' <summary>The rows of a query through GloADOConn, "a|b;c|d".</summary>
-    Private Shared Function Rows(conn As ADODB.Connection, sql As String) As String
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(True, conn, rs, sql, False)
-        Dim lines As New List(Of String)
-        Do While Not rs.EOF
-            lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) "" & rs.Fields(i).Value)))
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        Return String.Join(";", lines)
-    End Function
-
     ''' <summary>The grid's rows as shown, columns from first on, "a|b;c|d".</summary>
     Private Shared Function Shown(g As DataGridView, first As Integer, count As Integer) As String
         Return String.Join(";", g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
@@ -42,7 +29,7 @@ Public Class OleDbTests
     ''' row is added and saved with OK (the first proposed as "Wasser", later ones as "??????").</summary>
     Private Shared Sub TarifeShowsAndSavesNewRows()
         For Each proposed In {"Wasser", "??????"}
-            Dim before = Rows(GloADOConn, "SELECT Typ, PreisProEinheit, PreisProTag, Steuer FROM Zählertypen ORDER BY ID")
+            Dim before = Rows("SELECT Typ, PreisProEinheit, PreisProTag, Steuer FROM Zählertypen ORDER BY ID")
             Click(myfrmMain_Start.ZählerTarifMenu)
             Dim f = Application.OpenForms.OfType(Of frmZähler_Tarife)().Single()
             Check.AreEqual(before, Shown(f.dgridZählertypen, 1, 4), "rows shown")
@@ -50,7 +37,7 @@ Public Class OleDbTests
             Dim messages = Answering(Sub() f.mybtnOK.Button1.PerformClick())
             Check.AreEqual("", String.Join(",", messages), "messages on OK")
             Check.IsTrue(f.IsDisposed, "closed by OK")
-            Dim stored = Rows(GloADOConn, "SELECT Typ, PreisProEinheit, Steuer FROM Zählertypen ORDER BY ID").Split(";"c)
+            Dim stored = Rows("SELECT Typ, PreisProEinheit, Steuer FROM Zählertypen ORDER BY ID").Split(";"c)
             Check.AreEqual(before.Split(";"c).Where(Function(r) r <> "").Count() + 1, stored.Length, "row count")
             Dim added = stored.Last().Split("|"c)
             Check.AreEqual(proposed & "|0,2|1", added(0) & "|" & CDbl(added(1)) & "|" & added(2), "stored")
@@ -81,15 +68,7 @@ Public Class OleDbTests
     ''' member mask adds one), shown by Mitglieder > Mitgliedertabelle.</summary>
     Private Shared Function OpenMemberTable() As frmDB_DataGrid
         NewFileDatabase()
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Mitglieder")
-        rs.AddNew()
-        rs.Fields("MNr").Value = 2
-        rs.Fields(KEYFIELDNAMES(KF_EIN)).Value = Today
-        rs.Fields(KEYFIELDNAMES(KF_NAC)).Value = "Zöllner"
-        rs.Fields("Merker").Value = False
-        rs.Update()
-        rs.Close()
+        AddRow("Mitglieder", "MNr", 2, KEYFIELDNAMES(KF_EIN), Today, KEYFIELDNAMES(KF_NAC), "Zöllner", "Merker", False)
         Click(myfrmMain_Start.DBTabelleMenu)
         Return Application.OpenForms.OfType(Of frmDB_DataGrid)().Single()
     End Function
@@ -104,7 +83,7 @@ Public Class OleDbTests
                    TypeInto(g, col, 0, "Musterfrau")
                    Dim messages = Answering(Sub() f.myOK.Button1.PerformClick())
                    Check.AreEqual("Update der Datenbank|Die Tabellenänderungen wurden in die Datenbank übernommen.", String.Join(",", messages), "message")
-                   Check.AreEqual("Musterfrau", Rows(GloADOConn, "SELECT " & KEYFIELDNAMES(KF_NAC) & " FROM Mitglieder WHERE MNr = 1"), "stored")
+                   Check.AreEqual("Musterfrau", Rows("SELECT " & KEYFIELDNAMES(KF_NAC) & " FROM Mitglieder WHERE MNr = 1"), "stored")
                    f.Close()
                    myfrmMain_Start.CloseDBase()
                End Sub)
@@ -122,7 +101,7 @@ Public Class OleDbTests
                    File.Copy(shipped, GloKENNZFile)
                    Dim kennz As New ADODB.Connection
                    DBOpenMyADODBConn(kennz, GloKENNZFile)
-                   Dim before = Rows(kennz, "SELECT BLZ, Bank FROM BankDE ORDER BY ID")
+                   Dim before = Rows("SELECT BLZ, Bank FROM BankDE ORDER BY ID", kennz)
                    Check.IsTrue(before.Contains(";"), "at least two banks: " & before)
 
                    Click(myfrmMain_Start.KennzahlenMenu)
@@ -152,7 +131,7 @@ Public Class OleDbTests
                    Check.IsTrue(messages.Contains("Update der Datenbank|Änderungen sind übernommen."), "message: " & String.Join(",", messages))
                    Check.AreEqual(DialogResult.Yes, result, "dialog result")
                    Dim first = before.Split(";"c)(0).Split("|"c)(0)
-                   Check.AreEqual(first & "|Geänderte Bank", Rows(kennz, "SELECT BLZ, Bank FROM BankDE ORDER BY ID").Split(";"c)(0), "stored")
+                   Check.AreEqual(first & "|Geänderte Bank", Rows("SELECT BLZ, Bank FROM BankDE ORDER BY ID", kennz).Split(";"c)(0), "stored")
                    kennz.Close()
                    lz.Close()
                End Sub)

@@ -4,94 +4,10 @@
 ''' database or settings read back.
 ''' </summary>
 Public Class StammdatenJobsTests
-    ''' <summary>What DBaseOpen does after its check and the status bar: account fields, the "#"
-    ''' tables of Externe Tabellen and the menus.</summary>
-    Private Shared Sub AsAfterOpen()
-        SollIstFillBoth(True)
-        Dim cat As New ADOX.Catalog
-        cat.ActiveConnection = GloADOConn
-        myfrmMain_Start.Menu_ExterneTabellen(cat)
-        CallMain("SetMenueEnabled", True)
-    End Sub
-
-    ''' <summary>Runs body; each window of type T that shows is handed to onShown (posted, so that
-    ''' the message boxes it opens are answered) and closed after it. Message boxes are answered with
-    ''' OK/Yes. Returns "caption|text" of each message box.</summary>
-    Private Shared Function Shown(Of T As Form)(body As Action, onShown As Action(Of T)) As List(Of String)
-        Dim msgs As New List(Of String)
-        Dim failure As Exception = Nothing
-        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
-                Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToList()
-                ' A window is visible already while its Load shows a message box: that goes first.
-                Dim boxOpen = open.Any(Function(x) x.GetType().GetField("msgbox_text", flags) IsNot Nothing)
-                For Each f In open
-                    Dim textField = f.GetType().GetField("msgbox_text", flags)
-                    If TypeOf f Is T AndAlso f.Tag IsNot "seen" AndAlso Not boxOpen Then
-                        f.Tag = "seen"
-                        f.BeginInvoke(Sub()
-                                          Try
-                                              onShown(CType(f, T))
-                                          Catch ex As Exception
-                                              failure = ex
-                                          End Try
-                                          If Not f.IsDisposed Then f.Close()
-                                      End Sub)
-                    ElseIf textField IsNot Nothing AndAlso f.DialogResult = DialogResult.None Then
-                        msgs.Add(f.Text & "|" & CStr(textField.GetValue(f)))
-                        Dim buttons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
-                        Dim yesNo = buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel
-                        f.DialogResult = If(yesNo, DialogResult.Yes, DialogResult.OK)
-                    End If
-                Next
-            End Sub
-        ticker.Start()
-        Try
-            body()
-            ' A window shown without waiting is handed over by the next ticks.
-            Dim until = Date.Now.AddSeconds(5)
-            While Application.OpenForms.OfType(Of T)().Any(Function(x) Not x.IsDisposed) AndAlso Date.Now < until
-                Application.DoEvents()
-                Threading.Thread.Sleep(10)
-            End While
-        Finally
-            ticker.Dispose()
-        End Try
-        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
-        Return msgs
-    End Function
-
-    ''' <summary>The first column of the first row of sql.</summary>
-    Private Shared Function Scalar(sql As String) As Object
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(True, GloADOConn, rs, sql, False)
-        Scalar = If(rs.EOF, Nothing, rs.Fields(0).Value)
-        rs.Close()
-    End Function
-
-    ''' <summary>The captions of the message boxes Shown answered.</summary>
-    Private Shared Function Captions(msgs As List(Of String)) As String
-        Return String.Join(",", msgs.Select(Function(m) m.Split("|"c)(0)))
-    End Function
-
     ''' <summary>A new file or server database, opened as DBaseOpen opens it.</summary>
     Private Shared Sub Open(server As Boolean)
         If server Then NewServerDatabase() Else NewFileDatabase()
         AsAfterOpen()
-    End Sub
-
-    ''' <summary>Adds a row with the given fields (name, value, ...) to table.</summary>
-    Private Shared Sub AddRow(table As String, ParamArray fields() As Object)
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM " & table, False)
-        rs.AddNew()
-        For i = 0 To fields.Length - 1 Step 2
-            rs.Fields(CStr(fields(i))).Value = fields(i + 1)
-        Next
-        rs.Update()
-        rs.Close()
     End Sub
 
     Private Shared Sub Click(item As ToolStripItem)
@@ -103,7 +19,7 @@ Public Class StammdatenJobsTests
     Public Sub TestDatenbankartStoresTheChosenKind()
         InMain(Sub()
                    Open(False)
-                   Shown(Of frmST_Datenbankart)(Sub() Click(myfrmMain_Start.DatenbankartMenu),
+                   WhileShown(Of frmST_Datenbankart)(Sub() Click(myfrmMain_Start.DatenbankartMenu),
                        Sub(f)
                            f.radKassenbuch.Checked = True
                            f.checkHaushaltsbuch.Checked = True
@@ -118,14 +34,14 @@ Public Class StammdatenJobsTests
     Public Sub TestLandescodeStoresTheChosenCountry()
         InMain(Sub()
                    Open(False)
-                   Shown(Of frmST_LCode)(Sub() Click(myfrmMain_Start.LandescodeMenu),
+                   WhileShown(Of frmST_LCode)(Sub() Click(myfrmMain_Start.LandescodeMenu),
                        Sub(f)
                            f.radCH.Checked = True
                            f.myOK.Button1.PerformClick()
                        End Sub)
                    Check.AreEqual("CH", OptionGet("Landescode"), "stored")
                    Dim shownAgain = False
-                   Shown(Of frmST_LCode)(Sub() Click(myfrmMain_Start.LandescodeMenu), Sub(f) shownAgain = f.radCH.Checked)
+                   WhileShown(Of frmST_LCode)(Sub() Click(myfrmMain_Start.LandescodeMenu), Sub(f) shownAgain = f.radCH.Checked)
                    Check.IsTrue(shownAgain, "shown again")
                End Sub)
     End Sub
@@ -134,7 +50,7 @@ Public Class StammdatenJobsTests
     ''' shown in the member table, and the members keep their data.</summary>
     Private Shared Sub DatenfelderAddsAFieldShownInTheTable(server As Boolean)
         Open(server)
-        Dim msgs = Shown(Of frmST_DBFields)(Sub() Click(myfrmMain_Start.DatenfelderMenu),
+        Dim msgs = WhileShown(Of frmST_DBFields)(Sub() Click(myfrmMain_Start.DatenfelderMenu),
             Sub(f)
                 Dim last = f.dgridFields.Rows.Count - 1
                 f.dgridFields.ClearSelection()
@@ -142,7 +58,7 @@ Public Class StammdatenJobsTests
                 f.btnInsert.PerformClick()
                 f.dgridFields.Item(1, last).Value = "Hobby"
                 ' Schlüsselfeld: the bank's country code, a key field of fixed length.
-                Shown(Of frmST_Keyfields)(Sub() f.btnKeyfield.PerformClick(),
+                WhileShown(Of frmST_Keyfields)(Sub() f.btnKeyfield.PerformClick(),
                     Sub(k)
                         k.dgridKeyfields.Rows(16).Selected = True
                         k.myOK.Button1.PerformClick()
@@ -172,12 +88,12 @@ Public Class StammdatenJobsTests
     Private Shared Sub FeldberechnungRunsOnAllMembers(server As Boolean)
         Open(server)
         AddRow("Mitglieder", "MNr", 2, "Eintritt", New Date(2020, 1, 1), "Nachname", "Beispiel", "Vorname", "Berta")
-        Dim msgs = Shown(Of frmST_Feldberechng)(Sub() Click(myfrmMain_Start.FunktionenMenu),
+        Dim msgs = WhileShown(Of frmST_Feldberechng)(Sub() Click(myfrmMain_Start.FunktionenMenu),
             Sub(f)
                 f.dgridFktn.ClearSelection()
                 f.dgridFktn.Rows(0).Selected = True
                 f.btnAdd.PerformClick()
-                Shown(Of frmST_Feldeingabe)(Sub() f.btnEingabe.PerformClick(),
+                WhileShown(Of frmST_Feldeingabe)(Sub() f.btnEingabe.PerformClick(),
                     Sub(e)
                         e.texFunktion.Text = ""
                         e.liFNames.SelectedItem = "Ort"
@@ -203,10 +119,6 @@ Public Class StammdatenJobsTests
 
     Public Sub TestFeldberechnungRunsOnAllMembersOnServer()
         InMain(Sub() FeldberechnungRunsOnAllMembers(True))
-    End Sub
-
-    Private Shared Sub Raise(c As Control, method As String)
-        GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
     End Sub
 
     ''' <summary>Ordner: the documents folder lists its files that no member's Anlagen name;
@@ -272,14 +184,14 @@ Public Class StammdatenJobsTests
         InMain(Sub()
                    Dim db = NewFileDatabase()
                    AsAfterOpen()
-                   Dim msgs = Shown(Of frmST_Schutz)(Sub() Click(myfrmMain_Start.DatenschutzMenu),
+                   Dim msgs = WhileShown(Of frmST_Schutz)(Sub() Click(myfrmMain_Start.DatenschutzMenu),
                        Sub(f)
                            f.teNeuPW.Text = "geheim"
                            f.teKonPW.Text = "geheim"
                            Check.IsTrue(f.myOK.Enabled, "OK enabled")
                            f.myOK.Button1.PerformClick()
                        End Sub)
-                   Check.AreEqual("Sicherheitskopie,Stammdaten Schutz|Ist eingetragen.", Captions(msgs) & "|" & msgs.Last().Split("|"c)(1), String.Join(vbLf, msgs))
+                   Check.AreEqual("Sicherheitskopie;Stammdaten Schutz|Ist eingetragen.", Captions(msgs) & "|" & msgs.Last().Split("|"c)(1), String.Join(vbLf, msgs))
                    Check.AreEqual("", GloDBLocalOrServer & "", "closed")
                    GloAccessPwd = ""
                    Dim conn As New ADODB.Connection
@@ -448,7 +360,7 @@ Public Class StammdatenJobsTests
     Public Sub TestBezirkAddsGNrToMembers()
         InMain(Sub()
                    Open(False)
-                   Dim msgs = Shown(Of frmST_Datenbankart)(Sub() Click(myfrmMain_Start.DatenbankartMenu), Sub(f) f.checkBezirk.Checked = True)
+                   Dim msgs = WhileShown(Of frmST_Datenbankart)(Sub() Click(myfrmMain_Start.DatenbankartMenu), Sub(f) f.checkBezirk.Checked = True)
                    Check.AreEqual("|Dem Mitgliederdatensatz wurde das Feld 'GNr' hinzugefügt.", msgs.Single(), "told")
                    Check.AreEqual("MKG", OptionGet("Datenbankart"), "stored")
                    Check.IsTrue(Scalar("SELECT GNr FROM Mitglieder WHERE MNr = 1") Is DBNull.Value, "field added")
@@ -461,7 +373,7 @@ Public Class StammdatenJobsTests
         InMain(Sub()
                    Open(False)
                    Dim name = ""
-                   Dim msgs = Shown(Of frmST_DBFields)(Sub() Click(myfrmMain_Start.DatenfelderMenu),
+                   Dim msgs = WhileShown(Of frmST_DBFields)(Sub() Click(myfrmMain_Start.DatenfelderMenu),
                        Sub(f)
                            Dim last = f.dgridFields.Rows.Count - 1
                            f.dgridFields.ClearSelection()
@@ -485,7 +397,7 @@ Public Class StammdatenJobsTests
                    Open(False)
                    GloAccessPwd = "alt"
                    Dim enabled As New List(Of Boolean)
-                   Shown(Of frmST_Schutz)(Sub() Click(myfrmMain_Start.DatenschutzMenu),
+                   WhileShown(Of frmST_Schutz)(Sub() Click(myfrmMain_Start.DatenschutzMenu),
                        Sub(f)
                            f.teNeuPW.Text = "neu" : f.teKonPW.Text = "neu"
                            enabled.Add(f.myOK.Enabled)

@@ -23,6 +23,11 @@ Public Class StatJobsTests
             Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) If(IsDBNull(c.Value), "", CStr(c.Value))))))
     End Function
 
+    ''' <summary>Numbers without trailing decimal zeros (the server keeps the column's scale).</summary>
+    Private Shared Function Plain(s As String) As String
+        Return Text.RegularExpressions.Regex.Replace(Text.RegularExpressions.Regex.Replace(s, "(\d),(\d*?)0+(?=[|;]|$)", "$1,$2"), ",(?=[|;]|$)", "")
+    End Function
+
     ''' <summary>Types text into a grid cell and ends the edit, as a user does.</summary>
     Private Shared Sub TypeInto(g As DataGridView, col As Integer, row As Integer, text As String)
         g.CurrentCell = g(col, row)
@@ -363,9 +368,7 @@ Public Class StatJobsTests
     ''' with the tariff ((120,5 × 2,50 + 365 × 0,10) × 1,07 = 361,39), saved, taken over into the
     ''' member's Wasserkosten with the readings marked billed, and listed again under
     ''' gespeicherte Abrechnungen.</summary>
-    Public Sub TestZaehlerAbrechnen()
-        InMain(Sub()
-                   NewFileDatabase()
+    Private Shared Sub Abrechnen()
                    WaterTariff()
                    NewMeter("W-17")
                    Readings(#1/1/2024#, "100", #12/31/2024#, "220,5")
@@ -378,7 +381,7 @@ Public Class StatJobsTests
                    Answering(Sub() a.btnSTART.PerformClick())
                    Dim l = Open(Of frmZähler_Abrechnungsliste)()
                    Dim billed = "1|Mustermann|Max|Wasser|1|W-17|01.01.2024|31.12.2024|100|220,5|120,5|365|2,5|0,1|1,07|361,3925"
-                   Check.AreEqual(billed & "|False", GridText(l.DGridAbrechnungen).Replace(" 00:00:00", ""), "billing")
+                   Check.AreEqual(billed & "|False", Plain(GridText(l.DGridAbrechnungen).Replace(" 00:00:00", "")), "billing")
 
                    ' Without the member field "Wasserkosten" nothing is taken over.
                    Dim shown = Answering(Sub() l.btnÜbernehmen.PerformClick())
@@ -386,24 +389,44 @@ Public Class StatJobsTests
                    shown = Answering(Sub() l.btnSavDel.PerformClick())
                    Check.AreEqual("Abrechnung speichern|Die Abrechnung ist in der Datenbank gespeichert.", String.Join(";", shown), "saved")
                    Dim saved = Rows("SELECT Datum FROM Zählerabrechnung")
-                   Check.AreEqual("1|Wasser|120,5|365|361,3925", Rows("SELECT ZMNr, Zählertyp, Verbrauch, Tage, Kosten FROM Zählerabrechnung"), "stored")
-                   GloADOConn.Execute("ALTER TABLE Mitglieder ADD COLUMN Wasserkosten CURRENCY")
+                   ' The server's currency columns keep two decimals, Access's four.
+                   Check.AreEqual("1|Wasser|120,5|365|361,39", Plain(Rows("SELECT ZMNr, Zählertyp, Verbrauch, Tage, ROUND(Kosten, 2) FROM Zählerabrechnung")), "stored")
+                   Dim cat As New ADOX.Catalog With {.ActiveConnection = GloADOConn}
+                   DBAddFieldToTable(cat, cat.Tables("Mitglieder"), "Wasserkosten", ADOX.DataTypeEnum.adCurrency, 0, True, False)
                    shown = Answering(Sub() l.btnÜbernehmen.PerformClick())
                    Check.IsTrue(shown.Single().StartsWith("Abrechnungen übernehmen|Die Abrechnungen wurden übernommen."), String.Join(";", shown))
-                   Check.AreEqual(361.3925D, CDec(Rows("SELECT Wasserkosten FROM Mitglieder WHERE MNr = 1")), "costs taken over")
-                   Check.AreEqual("True;True", Rows("SELECT abgerechnet FROM Zählerstände ORDER BY Ablesedatum"), "readings billed")
+                   Check.AreEqual(361.39D, Math.Round(CDec(Rows("SELECT Wasserkosten FROM Mitglieder WHERE MNr = 1")), 2), "costs taken over")
+                   Check.AreEqual("True;True", String.Join(";", Rows("SELECT abgerechnet FROM Zählerstände ORDER BY Ablesedatum").Split(";"c).Select(Function(v) CBool(v))), "readings billed")
                    l.Close()
 
                    Answering(Sub() myfrmMain_Start.LetzteAbrechnung())
                    l = Open(Of frmZähler_Abrechnungsliste)()
                    Check.AreEqual(saved, String.Join(";", l.CoBox.Items.Cast(Of Object)()), "saved billings")
                    l.CoBox.SelectedIndex = 0
-                   Check.AreEqual(billed & "|False", GridText(l.DGridAbrechnungen).Replace(" 00:00:00", ""), "listed again")
+                   Check.AreEqual(billed.Replace("3925", "39") & "|False", Plain(GridText(l.DGridAbrechnungen).Replace(" 00:00:00", "").Replace("3925", "39")), "listed again")
                    Check.AreEqual("Tabelle löschen", l.btnSavDel.Text, "offers deleting")
                    shown = Answering(Sub() l.btnSavDel.PerformClick())
                    Check.AreEqual("", Rows("SELECT * FROM Zählerabrechnung"), "deleted")
                    l.Close()
+    End Sub
+
+    Public Sub TestZaehlerAbrechnenOnFile()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Abrechnen()
                    myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    Public Sub TestZaehlerAbrechnenOnServer()
+        InMain(Sub()
+                   Dim d = NewServerDatabase()
+                   Try
+                       Abrechnen()
+                   Finally
+                       DBExecuteCommand("DROP DATABASE `" & Split(d, "/")(2) & "`")
+                       myfrmMain_Start.CloseDBase()
+                   End Try
                End Sub)
     End Sub
 End Class

@@ -54,30 +54,153 @@ Public Module TestEnv
     ''' </summary>
     Public Function Answering(body As Action, Optional accept As Boolean = True) As List(Of String)
         Dim shown As New List(Of String)
+        Ticking(Sub()
+                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                        If Not AnswerBox(f, shown, accept) Then
+                            shown.Add(f.Text & "|" & f.GetType().Name)
+                            If accept AndAlso f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.DialogResult = DialogResult.Cancel
+                        End If
+                    Next
+                End Sub, body)
+        Return shown
+    End Function
+
+    ''' <summary>Runs body while onTick runs every 50 ms on the same thread (it answers the modal
+    ''' windows body opens).</summary>
+    Public Sub Ticking(onTick As Action, body As Action)
         Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
-                    Dim textField = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                    If textField IsNot Nothing Then
-                        shown.Add(f.Text & "|" & CStr(textField.GetValue(f)))
-                        Dim buttons = CType(f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), MessageBoxButtons)
-                        Dim yesNo = buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel
-                        f.DialogResult = If(accept, If(yesNo, DialogResult.Yes, DialogResult.OK), If(yesNo, DialogResult.No, DialogResult.Cancel))
-                    Else
-                        shown.Add(f.Text & "|" & f.GetType().Name)
-                        If accept AndAlso f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.DialogResult = DialogResult.Cancel
-                    End If
-                Next
-            End Sub
+        AddHandler ticker.Tick, Sub() onTick()
         ticker.Start()
         Try
             body()
         Finally
             ticker.Dispose()
         End Try
-        Return shown
+    End Sub
+
+    ''' <summary>If f is a message box, answers it with OK/Yes (accept) or No/Cancel, adds
+    ''' "caption|text" to shown and returns True.</summary>
+    Public Function AnswerBox(f As Form, shown As List(Of String), Optional accept As Boolean = True) As Boolean
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim textField = f.GetType().GetField("msgbox_text", flags)
+        If textField Is Nothing Then Return False
+        shown.Add(f.Text & "|" & CStr(textField.GetValue(f)))
+        Dim buttons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
+        Dim yesNo = buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel
+        f.DialogResult = If(accept, If(yesNo, DialogResult.Yes, DialogResult.OK), If(yesNo, DialogResult.No, DialogResult.Cancel))
+        Return True
     End Function
+
+    ''' <summary>The captions of the message boxes answered, "a;b".</summary>
+    Public Function Captions(shown As List(Of String)) As String
+        Return String.Join(";", shown.Select(Function(s) Split(s, "|")(0)))
+    End Function
+
+    ''' <summary>Runs body; each window of type T that shows is handed to onShown (posted, so that
+    ''' the message boxes it opens are answered) and closed after it. Message boxes are answered with
+    ''' OK/Yes. Returns "caption|text" of each message box.</summary>
+    Public Function WhileShown(Of T As Form)(body As Action, onShown As Action(Of T)) As List(Of String)
+        Dim msgs As New List(Of String)
+        Dim failure As Exception = Nothing
+        Ticking(Sub()
+                    Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).ToList()
+                    ' A window is visible already while its Load shows a message box: that goes first.
+                    Dim boxOpen = open.Any(Function(x) x.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) IsNot Nothing)
+                    For Each f In open
+                        If TypeOf f Is T AndAlso f.Tag IsNot "seen" AndAlso Not boxOpen Then
+                            f.Tag = "seen"
+                            f.BeginInvoke(Sub()
+                                              Try
+                                                  onShown(CType(f, T))
+                                              Catch ex As Exception
+                                                  failure = ex
+                                              End Try
+                                              If Not f.IsDisposed Then f.Close()
+                                          End Sub)
+                        ElseIf f.DialogResult = DialogResult.None Then
+                            AnswerBox(f, msgs)
+                        End If
+                    Next
+                End Sub,
+                Sub()
+                    body()
+                    ' A window shown without waiting is handed over by the next ticks.
+                    Dim until = Date.Now.AddSeconds(5)
+                    While Application.OpenForms.OfType(Of T)().Any(Function(x) Not x.IsDisposed) AndAlso Date.Now < until
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(10)
+                    End While
+                End Sub)
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        Return msgs
+    End Function
+
+    ''' <summary>Types file into Mono's own file dialog and presses its Open/Save button.</summary>
+    Public Sub ChooseInFileDialog(dialog As FileDialog, file As String)
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = file
+        GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(dialog, {dialog, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The first column of the first row of sql on conn (GloADOConn if none).</summary>
+    Public Function Scalar(sql As String, Optional conn As ADODB.Connection = Nothing) As Object
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(True, If(conn, GloADOConn), rs, sql, False)
+        Scalar = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+    End Function
+
+    ''' <summary>The rows of a query on conn (GloADOConn if none), "a|b;c|d".</summary>
+    Public Function Rows(sql As String, Optional conn As ADODB.Connection = Nothing) As String
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(True, If(conn, GloADOConn), rs, sql, False)
+        Dim lines As New List(Of String)
+        Do While Not rs.EOF
+            lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) "" & rs.Fields(i).Value)))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Return String.Join(";", lines)
+    End Function
+
+    ''' <summary>Adds a row with the given fields (name, value, ...) to table as the program adds one:
+    ''' DBOpenADODBRecordSet, AddNew, the fields, Update.</summary>
+    Public Sub AddRow(table As String, ParamArray fields() As Object)
+        Dim rs As New ADODB.Recordset
+        DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM " & table, False)
+        rs.AddNew()
+        For i = 0 To fields.Length - 1 Step 2
+            rs.Fields(CStr(fields(i))).Value = fields(i + 1)
+        Next
+        rs.Update()
+        rs.Close()
+    End Sub
+
+    ''' <summary>What DBaseOpen does after its check and the status bar: the account fields
+    ''' (accounts), the "#" tables of Externe Tabellen (externalTables) and the menus.</summary>
+    Public Sub AsAfterOpen(Optional accounts As Boolean = True, Optional externalTables As Boolean = True)
+        If accounts Then SollIstFillBoth(True)
+        If externalTables Then
+            Dim cat As New ADOX.Catalog
+            cat.ActiveConnection = GloADOConn
+            myfrmMain_Start.Menu_ExterneTabellen(cat)
+        End If
+        CallMain("SetMenueEnabled", True)
+    End Sub
+
+    ''' <summary>Every control of c and of its children.</summary>
+    Public Function AllControls(c As Control) As List(Of Control)
+        Dim all As New List(Of Control) From {c}
+        For Each k As Control In c.Controls
+            all.AddRange(AllControls(k))
+        Next
+        Return all
+    End Function
+
+    ''' <summary>Raises a control's event as Windows does, through its protected On... method.</summary>
+    Public Sub Raise(c As Control, method As String, Optional e As EventArgs = Nothing)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {If(e, EventArgs.Empty)})
+    End Sub
 
     ''' <summary>The server descriptor host/port/database/user/password of the MariaDB account
     ''' that .ci/run sets up (host and port from CYVIVAN_DB_HOST / CYVIVAN_DB_PORT).</summary>
