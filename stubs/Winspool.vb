@@ -2,7 +2,6 @@
 ' default one. Here the printers are CUPS destinations (the ones PrinterSettings.InstalledPrinters
 ' lists under Mono), and the printer becomes the default destination through CUPS' own command
 ' "lpoptions -d". Returns False, as the Windows call does, when the printer cannot be set.
-Imports System.Diagnostics
 
 Public Module Winspool
     Public Function SetDefaultPrinter(ByVal pszPrinter As String) As Boolean

@@ -54,13 +54,9 @@ Public Class OleDbTests
 
     Public Sub TestTarifeOnServerDatabase()
         InMain(Sub()
-                   Dim d = NewServerDatabase()
-                   Try
-                       TarifeShowsAndSavesNewRows()
-                   Finally
-                       DBExecuteCommand("DROP DATABASE `" & Split(d, "/")(2) & "`")
-                       myfrmMain_Start.CloseDBase()
-                   End Try
+                   NewServerDatabase() ' InMain drops it at the end
+                   TarifeShowsAndSavesNewRows()
+                   myfrmMain_Start.CloseDBase()
                End Sub)
     End Sub
 

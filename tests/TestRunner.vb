@@ -1,5 +1,6 @@
 Imports System.Reflection
 Imports System.Threading
+Imports System.Runtime.InteropServices
 
 ''' <summary>
 ''' Runs every public parameterless Sub whose name starts with "Test" in the public classes of this
@@ -26,8 +27,16 @@ Public Module TestRunner
             End If
         End While
         Console.WriteLine($"{Passed} passed, {Failed} failed")
-        Return If(Failed = 0 AndAlso Passed > 0, 0, 1)
+        Console.Out.Flush()
+        ' Mono runs the finalizers of the dialogs left undisposed at shutdown, and a Form's finalizer
+        ' can throw there; the run ends here with its own result instead.
+        _exit(If(Failed = 0 AndAlso Passed > 0, 0, 1))
+        Return 1
     End Function
+
+    <DllImport("libc")>
+    Private Sub _exit(code As Integer)
+    End Sub
 
     Private Sub RunAll(args As String())
         For Each t In GetType(TestRunner).Assembly.GetTypes().Where(Function(x) x.IsPublic AndAlso x.Name.EndsWith("Tests")).OrderBy(Function(x) x.Name)
