@@ -979,8 +979,10 @@ Namespace Global.ADOX
             Return New ADODB.Command With {.CommandText = text}
         End Function
 
-        Friend Sub EnsureProcTable(cat As Catalog)
+        ''' <summary>Keeps a query among the procedures, in the system table Jet lists them from.</summary>
+        Friend Sub StoreProcedure(cat As Catalog, name As String, text As String)
             cat.Exec("CREATE TABLE IF NOT EXISTS MSysProcedures (Name VARCHAR(64) COLLATE JET PRIMARY KEY, SQL MEMO)")
+            cat.Exec("INSERT INTO MSysProcedures (Name, SQL) VALUES (@p0, @p1)", name, text)
         End Sub
 
         Friend Function QueryExists(cat As Catalog, name As String) As Boolean
@@ -1007,14 +1009,12 @@ Namespace Global.ADOX
                     If Not ex.Message.Contains("no such column") Then Throw Fail(ex.Message, StubProvider.DB_E_ERRORSINCOMMAND)
                     ' A name that is no field is a parameter to Jet (REFDATE and the like): a
                     ' parameter query, which Jet keeps among the procedures.
-                    EnsureProcTable(cat)
-                    cat.Exec("INSERT INTO MSysProcedures (Name, SQL) VALUES (@p0, @p1)", name, text)
+                    StoreProcedure(cat, name, text)
                 End Try
             ElseIf asView Then
                 Throw Fail("Die Abfrage '" & name & "' ist keine Auswahlabfrage.", StubProvider.DB_E_ERRORSINCOMMAND)
             Else
-                EnsureProcTable(cat)
-                cat.Exec("INSERT INTO MSysProcedures (Name, SQL) VALUES (@p0, @p1)", name, text)
+                StoreProcedure(cat, name, text)
             End If
         End Sub
     End Module

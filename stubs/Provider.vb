@@ -917,6 +917,15 @@ Friend MustInherit Class VbSqlFunction : Inherits SqliteFunction
     End Function
 End Class
 
+''' <summary>A one-argument function that gives NULL for NULL, as Access's do.</summary>
+Friend MustInherit Class NullPassingFunction : Inherits VbSqlFunction
+    Protected MustOverride Function Apply(x As Object) As Object
+    Protected Overrides Function Run(a() As Object) As Object
+        If N(a(0)) Then Return DBNull.Value
+        Return Apply(a(0))
+    End Function
+End Class
+
 <SqliteFunction(Name:="format", Arguments:=2)> Friend Class SqlFormat : Inherits VbSqlFunction
     Protected Overrides Function Run(a() As Object) As Object
         If N(a(0)) Then Return DBNull.Value
@@ -929,10 +938,9 @@ End Class
         Return Format(a(0), f)
     End Function
 End Class
-<SqliteFunction(Name:="format", Arguments:=1)> Friend Class SqlFormat1 : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return Format(a(0))
+<SqliteFunction(Name:="format", Arguments:=1)> Friend Class SqlFormat1 : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return Format(x)
     End Function
 End Class
 <SqliteFunction(Name:="iif", Arguments:=3)> Friend Class SqlIIf : Inherits VbSqlFunction
@@ -974,10 +982,9 @@ End Class
         Return Strings.Right(CStr(a(0)), CInt(a(1)))
     End Function
 End Class
-<SqliteFunction(Name:="len", Arguments:=1)> Friend Class SqlLen : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CLng(Len(CStr(a(0))))
+<SqliteFunction(Name:="len", Arguments:=1)> Friend Class SqlLen : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CLng(Len(CStr(x)))
     End Function
 End Class
 <SqliteFunction(Name:="val", Arguments:=1)> Friend Class SqlVal : Inherits VbSqlFunction
@@ -986,28 +993,24 @@ End Class
         Return Val(CStr(a(0)))
     End Function
 End Class
-<SqliteFunction(Name:="year", Arguments:=1)> Friend Class SqlYear : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CLng(Year(CDate(a(0))))
+<SqliteFunction(Name:="year", Arguments:=1)> Friend Class SqlYear : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CLng(Year(CDate(x)))
     End Function
 End Class
-<SqliteFunction(Name:="month", Arguments:=1)> Friend Class SqlMonth : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CLng(Month(CDate(a(0))))
+<SqliteFunction(Name:="month", Arguments:=1)> Friend Class SqlMonth : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CLng(Month(CDate(x)))
     End Function
 End Class
-<SqliteFunction(Name:="day", Arguments:=1)> Friend Class SqlDay : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CLng(DateAndTime.Day(CDate(a(0))))
+<SqliteFunction(Name:="day", Arguments:=1)> Friend Class SqlDay : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CLng(DateAndTime.Day(CDate(x)))
     End Function
 End Class
-<SqliteFunction(Name:="weekday", Arguments:=1)> Friend Class SqlWeekday : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CLng(Weekday(CDate(a(0))))
+<SqliteFunction(Name:="weekday", Arguments:=1)> Friend Class SqlWeekday : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CLng(Weekday(CDate(x)))
     End Function
 End Class
 <SqliteFunction(Name:="instr", Arguments:=2)> Friend Class SqlInStr2 : Inherits VbSqlFunction
@@ -1022,70 +1025,59 @@ End Class
         Return CLng(InStr(CInt(a(0)), CStr(a(1)), CStr(a(2)), CompareMethod.Text))
     End Function
 End Class
-<SqliteFunction(Name:="ucase", Arguments:=1)> Friend Class SqlUCase : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return UCase(CStr(a(0)))
+<SqliteFunction(Name:="ucase", Arguments:=1)> Friend Class SqlUCase : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return UCase(CStr(x))
     End Function
 End Class
-<SqliteFunction(Name:="lcase", Arguments:=1)> Friend Class SqlLCase : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return LCase(CStr(a(0)))
+<SqliteFunction(Name:="lcase", Arguments:=1)> Friend Class SqlLCase : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return LCase(CStr(x))
     End Function
 End Class
-<SqliteFunction(Name:="str", Arguments:=1)> Friend Class SqlStr : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return Str(a(0))
+<SqliteFunction(Name:="str", Arguments:=1)> Friend Class SqlStr : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return Str(x)
     End Function
 End Class
-<SqliteFunction(Name:="cstr", Arguments:=1)> Friend Class SqlCStr : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CStr(a(0))
+<SqliteFunction(Name:="cstr", Arguments:=1)> Friend Class SqlCStr : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CStr(x)
     End Function
 End Class
-<SqliteFunction(Name:="cint", Arguments:=1)> Friend Class SqlCInt : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CLng(CShort(a(0)))
+<SqliteFunction(Name:="cint", Arguments:=1)> Friend Class SqlCInt : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CLng(CShort(x))
     End Function
 End Class
-<SqliteFunction(Name:="clng", Arguments:=1)> Friend Class SqlCLng : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CLng(CInt(a(0)))
+<SqliteFunction(Name:="clng", Arguments:=1)> Friend Class SqlCLng : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CLng(CInt(x))
     End Function
 End Class
-<SqliteFunction(Name:="cdbl", Arguments:=1)> Friend Class SqlCDbl : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CDbl(a(0))
+<SqliteFunction(Name:="cdbl", Arguments:=1)> Friend Class SqlCDbl : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CDbl(x)
     End Function
 End Class
-<SqliteFunction(Name:="ccur", Arguments:=1)> Friend Class SqlCCur : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return Math.Round(CDec(a(0)), 4)
+<SqliteFunction(Name:="ccur", Arguments:=1)> Friend Class SqlCCur : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return Math.Round(CDec(x), 4)
     End Function
 End Class
-<SqliteFunction(Name:="cdate", Arguments:=1)> Friend Class SqlCDate : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CDate(a(0))
+<SqliteFunction(Name:="cdate", Arguments:=1)> Friend Class SqlCDate : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CDate(x)
     End Function
 End Class
-<SqliteFunction(Name:="int", Arguments:=1)> Friend Class SqlInt : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return Int(CDbl(a(0)))
+<SqliteFunction(Name:="int", Arguments:=1)> Friend Class SqlInt : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return Int(CDbl(x))
     End Function
 End Class
-<SqliteFunction(Name:="fix", Arguments:=1)> Friend Class SqlFix : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return Fix(CDbl(a(0)))
+<SqliteFunction(Name:="fix", Arguments:=1)> Friend Class SqlFix : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return Fix(CDbl(x))
     End Function
 End Class
 <SqliteFunction(Name:="now", Arguments:=0)> Friend Class SqlNow : Inherits VbSqlFunction
@@ -1127,9 +1119,8 @@ End Class
         Return CLng(a(0)) \ CLng(a(1))
     End Function
 End Class
-<SqliteFunction(Name:="vb_oadate", Arguments:=1)> Friend Class SqlOADate : Inherits VbSqlFunction
-    Protected Overrides Function Run(a() As Object) As Object
-        If N(a(0)) Then Return DBNull.Value
-        Return CDate(a(0)).ToOADate()
+<SqliteFunction(Name:="vb_oadate", Arguments:=1)> Friend Class SqlOADate : Inherits NullPassingFunction
+    Protected Overrides Function Apply(x As Object) As Object
+        Return CDate(x).ToOADate()
     End Function
 End Class
