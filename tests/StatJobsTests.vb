@@ -4,19 +4,6 @@
 ''' erfassen, abrechnen, gespeicherte Abrechnungen), run through the main window's routines.
 ''' </summary>
 Public Class StatJobsTests
-    ''' <summary>The rows of a query through GloADOConn, "a|b;c|d".</summary>
-    Private Shared Function Rows(sql As String) As String
-        Dim rs As New ADODB.Recordset
-        DBOpenADODBRecordSet(True, GloADOConn, rs, sql, False)
-        Dim lines As New List(Of String)
-        Do While Not rs.EOF
-            lines.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) "" & rs.Fields(i).Value)))
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        Return String.Join(";", lines)
-    End Function
-
     ''' <summary>The grid's rows as shown, "a|b;c|d".</summary>
     Private Shared Function GridText(g As DataGridView) As String
         Return String.Join(";", g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
