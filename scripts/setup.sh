@@ -24,7 +24,7 @@ mysql -e "CREATE USER IF NOT EXISTS 'cyvivan'@'127.0.0.1' IDENTIFIED BY 'cyvivan
 # The program's server tables have NOT NULL columns without defaults (DBMySQLTableColDef) and its new
 # records leave some of them out: it expects the server's non-strict mode of its time.
 mysql -e "SET GLOBAL sql_mode='ERROR_FOR_DIVISION_BY_ZERO,NO_AUTO_CREATE_USER,NO_ENGINE_SUBSTITUTION'"
-if ! lpstat -r >/dev/null 2>&1; then
+if ! LC_ALL=C lpstat -r 2>/dev/null | grep -q "is running"; then
   service cups start >/dev/null
 fi
 if ! lpstat -p PDF >/dev/null 2>&1; then
