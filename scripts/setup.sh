@@ -16,6 +16,7 @@ if ! locale -a | grep -q de_DE.utf8; then
   sed -i 's/^# *de_DE.UTF-8/de_DE.UTF-8/' /etc/locale.gen && locale-gen >/dev/null
 fi
 if ! mysqladmin ping >/dev/null 2>&1; then
+  rm -f /run/mysqld/mysqld.pid  # left by a server that was killed: mysqld_safe would not start
   service mariadb start >/dev/null
 fi
 mysql -e "CREATE USER IF NOT EXISTS 'cyvivan'@'127.0.0.1' IDENTIFIED BY 'cyvivan';
