@@ -6,7 +6,7 @@
 set -e
 export DEBIAN_FRONTEND=noninteractive
 PKGS="mono-devel libmono-system-windows-forms4.0-cil
-  libmono-sqlite4.0-cil libsqlite3-0 sqlite3 xvfb xauth mariadb-server python3-aiosmtpd x11-apps gucharmap imagemagick
+  libmono-sqlite4.0-cil libsqlite3-0 sqlite3 xvfb xauth mariadb-server python3-aiosmtpd x11-apps gucharmap xdg-utils imagemagick
   cups printer-driver-cups-pdf locales"
 if ! dpkg -s $PKGS >/dev/null 2>&1; then
   apt-get update -qq

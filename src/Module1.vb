@@ -220,14 +220,8 @@ Partial Module Module1
                                                    {"LongVarChar", "Memo", CStr(201), CStr(751), "LONGTEXT", CStr(400)},
                                                    {"Boolean", "Ja/Nein", CStr(11), CStr(1), "TINYINT", CStr(4)}}
 
-    ''' <summary>
-    ''' The ANSI entry points are used, so strings are passed in the system code page. ShellExecute
-    ''' returns a value above 32 on success.
-    ''' </summary>
-    Public Declare Function shellex Lib "Shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal ProgName As String,
-                                                        ByVal Parameter As String, ByVal Verzeichnis As String, ByVal Modus As Integer) As Integer
-
-    ' SetDefaultPrinter (winspool.drv, a Windows call) comes from its stand-in, stubs/Winspool.vb.
+    ' shellex (ShellExecuteA of Shell32.dll) and SetDefaultPrinter (winspool.drv), Windows calls,
+    ' come from their stand-ins, stubs/Shell32.vb and stubs/Winspool.vb.
 
     <STAThread()>
     Public Sub Main()
@@ -323,7 +317,7 @@ Partial Module Module1
             If VersionsInfo > Application.ProductVersion Then
                 Composite += vbCrLf + vbCrLf + "CyviVan für die Installation der neuen Version beenden?"
                 If MessageBox.Show(Composite, strCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-                    Process.Start(Version) 'Homepage aufrufen zum Download
+                    SendLink(Version) 'Homepage aufrufen zum Download
                     ent = True
                 End If
             Else

@@ -168,4 +168,42 @@ Public Class FormsTests
                    Check.IsTrue(f.IsDisposed, "closed")
                End Sub)
     End Sub
+
+    ''' <summary>Links, mail addresses and files go to the desktop's opener: Zum Autor's link and
+    ''' mail address, an attachment opened in Anlagen (through the Explorer stand-in) and a member's
+    ''' web and mail fields in the mask. A recording xdg-open stands first on the PATH.</summary>
+    Public Sub TestLinksAndFilesReachTheDesktopOpener()
+        Dim calls = RecordOpener()
+        Dim expected As New List(Of String)
+        ' Runs click and checks that xdg-open is called with arg.
+        Dim opens = Sub(click As Action, arg As String)
+                        click()
+                        expected.Add(arg)
+                        Check.AreEqual(String.Join(vbLf, expected), OpenerCalls(calls, expected.Count), "xdg-open")
+                    End Sub
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   myfrmMain_Start.AutorMenu.PerformClick()
+                   Dim autor = Application.OpenForms.OfType(Of frmHelp_Autor)().Single()
+                   opens(Sub() Raise(autor.laLink, "OnClick"), autor.laLink.Text)
+                   opens(Sub() Raise(autor.laMail, "OnClick"), "mailto:" & autor.laMail.Text & "?Subject=CyviVan 3.6.2")
+                   autor.Close()
+
+                   ' The receipts' folder is the default one, {DB-Pfad}Belege\.
+                   Dim belege = Path.Combine(Path.GetDirectoryName(db), "Belege") & "/"
+                   Directory.CreateDirectory(belege)
+                   File.WriteAllText(belege & "Beleg 1.pdf", "")
+                   Dim id = Scalar("SELECT MIN(ID) FROM Kassenbuch")
+                   AddRow("AnlKassenbuch", "RelaID", id, "Anlage", "Beleg 1.pdf")
+                   opens(Sub() WhileShown(Of frmAnlagen)(Sub() Call New frmAnlagen().Start(id, "Kassenbuch"), Sub(f) f.btnOpen.PerformClick()), belege & "Beleg 1.pdf")
+
+                   GloADOConn.Execute("UPDATE Mitglieder SET WWW='www.example.org', EMail1='erika@example.org'")
+                   myfrmMain_Start.DBMaskeMenu.PerformClick()
+                   Dim mask = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
+                   Dim field = Function(value As String) AllControls(mask).OfType(Of MyTextbox)().First(Function(t) t.MyText = value).TextBox1
+                   opens(Sub() Raise(field("www.example.org"), "OnClick"), "www.example.org")
+                   opens(Sub() Raise(field("erika@example.org"), "OnClick"), "mailto:erika@example.org?Subject=Mail ohne Vorlage&Body=Bitte wählen Sie eine E-Mail Vorlage aus!")
+               End Sub)
+    End Sub
 End Class

@@ -41,6 +41,26 @@ Public Module TestEnv
         myHelpProvider = New HelpProvider()
     End Sub
 
+    ''' <summary>Puts a recording xdg-open (the desktop's opener) first on the PATH; returns the
+    ''' file to which it writes each argument it gets, one a line.</summary>
+    Public Function RecordOpener() As String
+        Dim dir = TempDir()
+        Dim calls = Path.Combine(dir, "calls")
+        File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> '" & calls & "'" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(dir, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return calls
+    End Function
+
+    ''' <summary>The arguments xdg-open got, once it has been called count times (10 s at most).</summary>
+    Public Function OpenerCalls(calls As String, count As Integer) As String
+        Dim until = Date.Now.AddSeconds(10)
+        While Date.Now < until AndAlso (Not File.Exists(calls) OrElse File.ReadAllLines(calls).Length < count)
+            Threading.Thread.Sleep(50)
+        End While
+        Return If(File.Exists(calls), File.ReadAllText(calls).TrimEnd(vbLf), "")
+    End Function
+
     ''' <summary>A new empty folder for one test's files.</summary>
     Public Function TempDir() As String
         Dim d = Path.Combine(Path.GetTempPath(), "cyvivan-test-" & Guid.NewGuid().ToString("N").Substring(0, 8))

@@ -6,7 +6,7 @@ Public Class UpdateTests
     Private Shared ProxyPort As Integer
 
     ''' <summary>Runs the check with a version file of that version; returns the message boxes shown.</summary>
-    Private Function CheckWith(version As String, serverRuns As Boolean) As List(Of String)
+    Private Function CheckWith(version As String, serverRuns As Boolean, Optional accept As Boolean = False) As List(Of String)
         ' Mono's web client reads http_proxy once, at its first request.
         If ProxyPort = 0 Then
             ProxyPort = Servers.FreePort()
@@ -20,8 +20,8 @@ Public Class UpdateTests
         If serverRuns Then server = Servers.Start(ProxyPort, Servers.Repo("stubs", "updateserver.py"), "--port", ProxyPort, "--file", versionFile)
         Try
             Dim answer As Boolean
-            Dim shown = Answering(Sub() answer = CheckForUpdates(True), False)
-            Check.IsTrue(Not answer, "the check asks to quit only when the user agrees")
+            Dim shown = Answering(Sub() answer = CheckForUpdates(True), accept)
+            Check.AreEqual(accept, answer, "the check asks to quit only when the user agrees")
             Return shown
         Finally
             Servers.Stop(server)
@@ -38,6 +38,12 @@ Public Class UpdateTests
         Dim shown = CheckWith("9.9.9", True)
         Check.AreEqual(1, shown.Count, "boxes")
         Check.IsTrue(shown(0).Contains("Die neue Version ist:  9.9.9") AndAlso shown(0).Contains("für die Installation der neuen Version beenden?"), shown(0))
+    End Sub
+
+    Public Sub TestAcceptedNewVersionOpensHomepage()
+        Dim calls = RecordOpener()
+        CheckWith("9.9.9", True, True)
+        Check.AreEqual("http://updates.example/", OpenerCalls(calls, 1), "xdg-open")
     End Sub
 
     Public Sub TestServerNotRunningWarns()
