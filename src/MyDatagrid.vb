@@ -424,9 +424,10 @@ Public Class MyDatagrid
 
     Private Sub btnNewNote_Click(sender As Object, e As EventArgs) Handles btnNewNote.Click
         Dim SQL1 As String
-        ' The date is written as a quoted string in the current culture's short date format. The
-        ' grid is rebuilt afterwards even when the insert fails.
-        SQL1 = "INSERT INTO " & TableName & " (MNr, Datum) VALUES (" & CStr(Mitgliedsnummer) & ",'" & CStr(Date.Today) & "')"
+        ' The date is written as a quoted string, in the current culture's short date format on a
+        ' database file and as yyyy-mm-dd on a server. The grid is rebuilt afterwards even when the
+        ' insert fails.
+        SQL1 = "INSERT INTO " & TableName & " (MNr, Datum) VALUES (" & CStr(Mitgliedsnummer) & ",'" & If(GloServerSelected, DBDateToDBaseNorm(Date.Today, True), CStr(Date.Today)) & "')"
         Try
             GloADOConn.Execute(SQL1)
         Catch                           'DB maleformed: object not found KEINE EXCEPTION ABFANGBAR !
@@ -501,11 +502,11 @@ Public Class MyDatagrid
             For i = 0 To UBound(TableFields)
                 If i > 0 Then SQL1 = SQL1 & ","
                 SQL1 = SQL1 & " [" & TableFields(i, 0) & "]="
-                ' The first entry of TableFields is taken as the date and written unquoted, as
-                ' DBDateToDBaseNorm returns it, so the Notizen field list must start with the date
-                ' field.
+                ' The first entry of TableFields is taken as the date and written as
+                ' DBDateToDBaseNorm returns it, quoted on a server, so the Notizen field list must
+                ' start with the date field.
                 If i = 0 Then            'Datum (Dateformat y/m/d = keine Konvert. nötig)
-                    S = cDatum & ""
+                    S = If(GloServerSelected, "'" & cDatum & "'", cDatum)
                 Else
                     S = "" & DataGrid.Item(i + 2 + SH, e.RowIndex).Value
                 End If

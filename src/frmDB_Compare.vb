@@ -61,9 +61,11 @@ Public Class frmDB_Compare
                 DBFileCmp = OpenFileDialog1.FileName
                 On Error GoTo L0
                 DBOpenMyADODBConn(ADOConnCmp, DBFileCmp)
-                ' ADOSQL still holds the member query built for the local database, so the chosen
-                ' file is read with the same SELECT.
-                DBOpenADODBRecordSet(False, ADOConnCmp, adoRSetCmp, ADOSQL, False)
+                ' The chosen file is read with the same member query in its Access form: the
+                ' helpers follow GloServerSelected, which is dropped while the file is read.
+                GloServerSelected = False
+                DBOpenADODBRecordSet(False, ADOConnCmp, adoRSetCmp, GetMGSelectedQuery(1, True, "Mitglieder"), False)
+                GloServerSelected = DBDatabaseOnServer(GloDBLocalOrServer)
                 RCountCmp = adoRSetCmp.RecordCount : laRCountCmp.Text = CStr(RCountCmp)
                 FCountCmp = adoRSetCmp.Fields.Count
                 ReDim Cmp2Org(FCountCmp)

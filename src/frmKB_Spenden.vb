@@ -251,13 +251,13 @@ Ende:
 
         If zufügen AndAlso EinzugData.RecordCount > 0 Then
             While Not EinzugData.EOF
-                Datum = Format(dgridPara.Item(1, dgridRInd).Value, "d")
+                Datum = Format(dgridPara.Item(1, dgridRInd).Value, "yyyy-MM-dd")
                 ' Einzugsdaten columns are taken by position, 1 as member and 3 as amount, so its
                 ' column order must stay.
                 SQL = "INSERT INTO Zuwendungen ([ID], [Datum], [Betrag], [Text]) VALUES (" _
                 & EinzugData.Fields(1).Value & ",'" _
                 & Datum & "','" _
-                & EinzugData.Fields(3).Value & "','" _
+                & If(GloServerSelected, Replace(EinzugData.Fields(3).Value, ",", "."), EinzugData.Fields(3).Value) & "','" _
                 & Replace(texHinweis.Text, "'", "''") & "')"
                 DBExecuteCommand(SQL, False, False)
                 EinzugData.MoveNext()
@@ -511,7 +511,7 @@ Nextds:
                             End If
                             DBExecuteCommand("INSERT INTO Zuwendungen ([ID], [Datum], [Betrag], [Text]) VALUES (" _
                             & adoRSet.Fields(0).Value & ",'" _
-                            & DatumString & "','" _
+                            & Format(DatumString, "yyyy-MM-dd") & "','" _
                             & BetragString & "','" _
                             & Replace(texHinweis.Text, "'", "''") & "')", False, False)
                         End If
@@ -652,10 +652,10 @@ Nextds:
                             ' only years 2000 to 2099 come out.
                             DBExecuteCommand("INSERT INTO Zuwendungen ([ID], [Datum], [Betrag], [Text]) VALUES (" _
                             & adoRSet.Fields(0).Value & ",'" _
-                            & CDate(Microsoft.VisualBasic.Left(DTAusgabeInfo.ADate, 2) & "-" _
+                            & Format(CDate(Microsoft.VisualBasic.Left(DTAusgabeInfo.ADate, 2) & "-" _
                                       & Microsoft.VisualBasic.Mid(DTAusgabeInfo.ADate, 3, 2) _
-                                      & "-20" & Microsoft.VisualBasic.Right(DTAusgabeInfo.ADate, 2)) & "','" _
-                            & DTAusgabe.CDM & "','" _
+                                      & "-20" & Microsoft.VisualBasic.Right(DTAusgabeInfo.ADate, 2)), "yyyy-MM-dd") & "','" _
+                            & If(GloServerSelected, Replace(DTAusgabe.CDM, ",", "."), DTAusgabe.CDM) & "','" _
                             & Replace(texHinweis.Text, "'", "''") & "')", False, False)
                         End If
                     Else

@@ -851,12 +851,12 @@ Public Class frmMG_Maske
         ' the next Leave. FirstText, set above, keeps the filling of the boxes from marking the
         ' record as changed.
         LastFNum = -1
-        ' LastMNr feeds the notes, cash book, direct debit and log tabs. It is also the record
-        ' reopened after a new selection or a delete.
+        ' LastMNr feeds the notes, cash book, direct debit and log tabs; the open one is refilled
+        ' for it. It is also the record reopened after a new selection or a delete.
         LastMNr = adoRSet.Fields.Item(0).Value
         FirstText = False
         btnCancel.Grafik = "CL"
-        SetTabText()
+        TabControl1_SelectedIndexChanged(TabControl1, EventArgs.Empty)
 
     End Sub
 

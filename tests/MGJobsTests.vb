@@ -459,13 +459,13 @@ Public Class MGJobsTests
     End Sub
 
     ''' <summary>A DTAUS debit file of two entries (A, C, C, E records) as the banks took it.</summary>
-    Private Shared Function DtausFile() As String
+    Private Shared Function DtausFile(Optional karlCents As Long = 2000) As String
         Dim t = Function(s As String, n As Integer) s.PadRight(n).Substring(0, n)
         Dim z = Function(v As Long, n As Integer) v.ToString().PadLeft(n, "0"c)
         Dim c = Function(name As String, kto As Long, cents As Long) "0187C" & z(0, 8) & "10050000" & z(kto, 10) & z(0, 13) & "05000 " & z(0, 11) & "10050000" & z(999, 10) &
                                                                   z(cents, 11) & Space(3) & t(name, 27) & Space(8) & t("TURNVEREIN", 27) & t("BEITRAG 2026", 27) & "1" & Space(2) & "00" & Space(69)
         Dim text = "0128ALK10050000" & z(0, 8) & t("TURNVEREIN", 27) & "141226" & Space(4) & z(999, 10) & z(0, 10) & Space(47) & "1" &
-                   c("BEISPIEL, BERTA", 123456789, 6000) & c("ZANDER, KARL", 987654321, 2000) &
+                   c("BEISPIEL, BERTA", 123456789, 6000) & c("ZANDER, KARL", 987654321, karlCents) &
                    "0128E" & Space(5) & z(2, 7) & z(0, 13) & z(1111111110, 17) & z(20100000, 17) & z(8000, 13) & Space(51)
         Dim file = Path.Combine(TempDir(), "DTAUS0.TXT")
         IO.File.WriteAllText(file, text, System.Text.Encoding.GetEncoding(852))
@@ -523,6 +523,89 @@ Public Class MGJobsTests
                    f = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
                    Check.AreEqual("AnlMitglieder", f.Text, "caption")
                    Check.AreEqual("Mustermann|Max|Vertrag.pdf", Shown(f.MyGridRecord.DataGrid), "attachments")
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ' ---- Server databases: dates and amounts of notes and payments, the compare, the mask's tabs
+
+    ''' <summary>Notizen on a server: "Neue Notiz" in the mask files today's note under the member
+    ''' the mask shows, also when the hidden mask is opened again on another member with its Notizen
+    ''' tab still open; a note's text changed in Mitglieder > Notizen keeps its date.</summary>
+    Public Sub TestNotesKeepDateAndFollowShownMemberOnServer()
+        InMain(Sub()
+                   NewServerDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   Dim berta = AddMember("Beispiel", "Berta")
+                   DBMaskeStart(False, 0, False, 1)
+                   Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
+                   f.TabControl1.SelectedTab = f.TabControl1.TabPages("TabNotizen")
+                   f.MyDatagridNotizen.btnNewNote.PerformClick()
+                   Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+                   DBMaskeStart(False, 0, False, berta)
+                   Check.AreEqual("", Shown(f.MyDatagridNotizen.DataGrid), "notes of the member shown")
+                   f.MyDatagridNotizen.btnNewNote.PerformClick()
+                   Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+                   Dim today = Date.Today.ToShortDateString()
+                   Check.AreEqual("1|" & today & ";" & berta & "|" & today, Rows("SELECT MNr, Datum FROM Notizen ORDER BY ID"), "notes filed")
+                   myfrmMain_Start.NotizenMenu.PerformClick()
+                   Dim g = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single().MyGridRecord.DataGrid
+                   g.CurrentCell = g.Rows(0).Cells(g.ColumnCount - 1)
+                   g.BeginEdit(False)
+                   g.EditingControl.Text = "Anruf"
+                   g.EndEdit()
+                   Check.AreEqual("Anruf|" & today, Rows("SELECT Notiz, Datum FROM Notizen WHERE Notiz IS NOT NULL"), "text saved, date kept")
+               End Sub)
+    End Sub
+
+    ''' <summary>Datenbanken vergleichen with a server database open: a database file is chosen, the
+    ''' window opens with the file's member beside the server's, a differing field marked.</summary>
+    Public Sub TestCompareReadsChosenFileOnServer()
+        InMain(Sub()
+                   Dim other = NewFileDatabase()
+                   GloADOConn.Execute("UPDATE Mitglieder SET Ort='Bonn' WHERE MNr=1")
+                   NewServerDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   Dim shown = WithFile(other, Sub() myfrmMain_Start.DBCompareMenu.PerformClick())
+                   Check.AreEqual("", String.Join(";", shown), "no message")
+                   Dim f = Application.OpenForms.OfType(Of frmDB_Compare)().Single()
+                   Dim row = Function(g As DataGridView) g.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = "Ort")
+                   Check.AreEqual("Musterstadt|Bonn|True", row(f.datgridOrg).Cells(3).Value & "|" & row(f.datgridCmp).Cells(3).Value & "|" & (row(f.datgridOrg).Cells(3).Style.ForeColor = Color.Red), "the file's member beside the server's, Ort marked")
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Detaillierte Rechnungen on a server: the payments taken from a debit run, a SEPA
+    ''' file and a DTAUS file keep their dates and cents.</summary>
+    Public Sub TestDetailRechnungenSourcesKeepDatesAndAmountsOnServer()
+        InMain(Sub()
+                   Dim db = NewServerDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   Dim sepa = ""
+                   DebitAndWrite(db, sepa).Close()
+                   AddRow("Einzugsparameter", "ID", 1, "Datum", New Date(2026, 3, 1), "Konto", "BeitragBTG/KTO", "VerwendungszweckA", "Beitrag")
+                   AddRow("Einzugsdaten", "Einzug", 1, "MNr", 2, "VerwendungszweckB", "Beitrag", "Betrag", 12.5D)
+                   GloADOConn.Execute("ALTER TABLE Mitglieder ADD COLUMN Kontonummer VARCHAR(10), ADD COLUMN Bankleitzahl VARCHAR(8)")
+                   KeyFieldsSet()
+                   Answering(Sub() myfrmMain_Start.DetailRechnungenMenu.PerformClick())
+                   Dim f = Application.OpenForms.OfType(Of frmKB_Spenden)().Single()
+                   Dim add = Sub(tab As Integer, source As String)
+                                 f.tabctrSpenden.SelectedIndex = tab
+                                 f.texHinweis.Text = source
+                                 Answering(Sub()
+                                               f.btnTest.PerformClick()
+                                               f.btnAdd.PerformClick()
+                                           End Sub)
+                             End Sub
+                   f.dgridPara.Rows(0).Selected = True
+                   add(0, "Einzug")
+                   f.texDTAUS.Text = sepa
+                   add(2, "SEPA")
+                   f.texDTAUS.Text = DtausFile(1250)
+                   add(2, "DTAUS")
+                   Dim due = CDate(XDocument.Load(sepa).Descendants().First(Function(x) x.Name.LocalName = "ReqdColltnDt").Value).ToShortDateString()
+                   Check.AreEqual("DTAUS|2|14.12.2026|60,00;DTAUS|3|14.12.2026|12,50;Einzug|2|01.03.2026|12,50;SEPA|2|" & due & "|60,00;SEPA|3|" & due & "|20,00",
+                                  Rows("SELECT Text, ID, Datum, Betrag FROM Zuwendungen ORDER BY Text, ID"), "payments")
                    f.Close()
                End Sub)
     End Sub
