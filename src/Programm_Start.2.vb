@@ -195,6 +195,7 @@ Partial Public Class Programm_Start
         GaudeamMenu.Visible = False
 
         GloDravidor = (InStr(laRegi.Text, "Dravidorsbundes") <> 0)
+        GloWingolf = GloDravidor
         If GloDravidor Then
             Me.BackgroundImage = My.Resources.DravidorBack
             GaudeamMenu.Visible = True

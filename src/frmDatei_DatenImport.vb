@@ -356,9 +356,13 @@ Public Class frmDatei_DatenImport
         Dim lAnzKBRecords As Short
         Dim cnImportDB As New Connection
         Dim rstData As New Recordset
+        Dim rstAbschn As New Recordset, rstPos As New Recordset, rstKto As New Recordset
 
         DBOpenMyADODBConn(cnImportDB, ImportFile)
         DBOpenADODBRecordSet(True, cnImportDB, rstData, "SELECT * FROM Kassenbuch", False)
+        DBOpenADODBRecordSet(True, cnImportDB, rstAbschn, "SELECT * FROM Abschnitt", False)
+        DBOpenADODBRecordSet(True, cnImportDB, rstPos, "SELECT * FROM [Position]", False)
+        DBOpenADODBRecordSet(True, cnImportDB, rstKto, "SELECT * FROM Konto", False)
 
         lAnzKBRecords = rstData.RecordCount
 
@@ -368,17 +372,17 @@ Public Class frmDatei_DatenImport
 
         For iTarget = 1 To lAnzKBRecords
             With KBRecords(iTarget)
-                .Abschnitt = rstData.Fields("Abschnitt").Value
+                .Abschnitt = ID_to_Name(rstAbschn, rstData.Fields("Abschnitt").Value)
                 .Folge = rstData.Fields("Folge").Value
                 .Datum = rstData.Fields("Datum").Value
-                .Position = "" & rstData.Fields("Position").Value
+                .Position = ID_to_Name(rstPos, Val("" & rstData.Fields("Position").Value))
                 .Verwendungszweck = "" & rstData.Fields("Verwendungszweck").Value
                 .Mitglied = "" & rstData.Fields("MNr").Value
                 .Gruppe = "" & rstData.Fields("GNr").Value
-                .Steuersatz = rstData.Fields("Steuersatz").Value
+                .Steuersatz = Val("" & rstData.Fields("Steuersatz").Value)
                 .Betrag = rstData.Fields("Betrag").Value
-                .Konto = "" & rstData.Fields("Konto").Value
-                .Auszug = rstData.Fields("Auszugsnummer").Value
+                .Konto = ID_to_Name(rstKto, Val("" & rstData.Fields("Konto").Value))
+                .Auszug = Val("" & rstData.Fields("Auszugsnummer").Value)
             End With
             rstData.MoveNext()
         Next
@@ -450,6 +454,7 @@ Public Class frmDatei_DatenImport
                 End If
 
                 rstKB.Fields("Betrag").Value = KBRec(i).Betrag
+                rstKB.Fields("Steuersatz").Value = KBRec(i).Steuersatz
 
                 lPosNr = Name_to_ID(rstKonten, KBRec(i).Konto, True)
                 rstKB.Fields("Konto").Value = lPosNr

@@ -682,7 +682,6 @@ Public Class frmDatei_Gaudeam
 
         DBOpenADODBRecordSet(False, GloADOConn, rstDBMit, "SELECT * FROM Mitglieder", False)
         NumDBMit = rstDBMit.Fields.Count
-        rstDBMit.Close()
         ' Assumes UpdateCheck is the last column of Mitglieder. This holds when it was just added
         ' above.
         LastCol = NumDBMit - 1
@@ -718,6 +717,7 @@ Public Class frmDatei_Gaudeam
             End If
 
         Next
+        rstDBMit.Close()
 
         If HinweiseFelder <> "" Then
             'Fragen

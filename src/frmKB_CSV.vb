@@ -9,7 +9,7 @@ Public Class frmKB_CSV
     ''' Grid column indexes of date, purpose and amount, in that order, taken from display positions
     ''' 0 to 2 and saved when the form closes.
     ''' </summary>
-    Dim ColumnMapping(2) As Short
+    Dim ColumnMapping() As Short = {0, 1, 2}
 
     Private Sub btnRead_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnRead.Click
         Dim Datei As String

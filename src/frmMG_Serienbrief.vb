@@ -386,7 +386,7 @@ Public Class frmMG_Serienbrief
                             SerienbriefDaten &= "_" & Trim(Str(subPos))
                         End If
                         If subPos < MAnzahlMax Or Vorwahl < mLen Then
-                            SerienbriefDaten &= ";"
+                            SerienbriefDaten &= GloCSVChar
                         End If
                     End If
                 Next
@@ -443,7 +443,7 @@ Public Class frmMG_Serienbrief
                             If anzahl(Vorwahl) >= subPos Then
                                 SerienbriefDaten &= Daten(Vorwahl, subPos)
                                 If subPos < MAnzahlMax Or Vorwahl < mLen Then
-                                    SerienbriefDaten &= ";"
+                                    SerienbriefDaten &= GloCSVChar
                                 End If
                             End If
                         Next
@@ -488,7 +488,7 @@ Public Class frmMG_Serienbrief
         For Vorwahl = 1 To liAusgeben.Items.Count
             SerienbriefDaten &= liAusgeben.Items(Vorwahl - 1)
             If Vorwahl < liAusgeben.Items.Count Then
-                SerienbriefDaten &= ";"
+                SerienbriefDaten &= GloCSVChar
             End If
         Next
 

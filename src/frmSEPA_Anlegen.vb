@@ -899,8 +899,8 @@ MyError1:
                                 Meldung = Meldung & "ist eingetragen: " & .BIC
                             End If
                             Meldung = Meldung & vbCrLf & vbCrLf &
-                                      "Aus der BLZ der IBAN: " & Mid(.IBAN, 3, 3) & " " & Mid(.IBAN, 6, 3) &
-                                       " " & Mid(.IBAN, 9, 2) & vbCrLf
+                                      "Aus der BLZ der IBAN: " & Mid(.IBAN, 5, 3) & " " & Mid(.IBAN, 8, 3) &
+                                       " " & Mid(.IBAN, 11, 2) & vbCrLf
                             If SBIC = "" Then
                                 Meldung = Meldung & "lässt sich keine BIC ableiten."
                                 MessageBox.Show(Meldung, "Prüfung der BIC zur IBAN", MessageBoxButtons.OK,

@@ -115,9 +115,9 @@ Public Class frmStati_Beiträge
                 DataGrid(DataGrid.Columns.Count - 1, I + 1).Value = KontenZahl(I, J)
             Next
 
-            ' The balance field name minus its last four characters becomes the header. A name
-            ' shorter than four characters makes Left throw.
-            DataGrid.Columns.Add(Str(J), Strings.Left(GloSollIstFields(2, J), Len(GloSollIstFields(2, J)) - 4))
+            ' The balance field name minus its last three characters becomes the header. A name
+            ' shorter than three characters makes Left throw.
+            DataGrid.Columns.Add(Str(J), Strings.Left(GloSollIstFields(2, J), Len(GloSollIstFields(2, J)) - 3))
             DataGrid.Columns(DataGrid.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             DataGrid.Columns(DataGrid.Columns.Count - 1).DefaultCellStyle.Format = "c"
             DataGrid(DataGrid.Columns.Count - 1, 0).Value = KontenStand(0, J)
