@@ -449,4 +449,69 @@ Public Class DateiJobsTests
                    Check.AreEqual("", GloDBLocalOrServer, "database closed")
                End Sub)
     End Sub
+
+    ''' <summary>Datei > Daten importieren, Kassenbuch from another database file: the bookings
+    ''' keep their section, position and account by name, and their VAT rate and statement number;
+    ''' the sample booking without these two is imported too.</summary>
+    Public Sub TestImportKassenbuchFromDatabaseFile()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   CallMain("SetMenueEnabled", True)
+                   Dim source = Path.Combine(TempDir(), "Alt.accdb")
+                   File.Copy(db, source)
+                   Dim conn As New ADODB.Connection
+                   DBOpenMyADODBConn(conn, source)
+                   conn.Execute("UPDATE Abschnitt SET NameI = 'Alt'")
+                   conn.Execute("INSERT INTO Kassenbuch (Abschnitt, Folge, Datum, [Position], Verwendungszweck, Steuersatz, Betrag, Konto, Auszugsnummer) VALUES (1, 2, #03/01/2026#, 3, 'Spende Müller', 19, 25, 2, 7)")
+                   conn.Close()
+                   myfrmMain_Start.ImportMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDatei_DatenImport)().Single()
+                   f.radAccess.Checked = True
+                   f.radKB.Checked = True
+                   Dialogs(Sub() f.btnOK.Button1.PerformClick(), source, fileDialog:=f.OpenFileDialog1)
+                   Dim shown = Dialogs(Sub() f.btnOK.Button1.PerformClick())
+                   Check.AreEqual("Datenimport|FERTIG!", String.Join(vbLf, shown), "messages")
+                   Check.AreEqual("Alt|Anfangskassenstand|Girokonto|0|0|Übertrag vom Vorjahr;Alt|Spenden|Sparkasse|19|7|Spende Müller",
+                                  Rows("SELECT Abschnitt.NameI, [Position].NameI, Konto.NameI, Kassenbuch.Steuersatz, Kassenbuch.Auszugsnummer, Kassenbuch.Verwendungszweck FROM ((Kassenbuch INNER JOIN Abschnitt ON Kassenbuch.Abschnitt = Abschnitt.ID) INNER JOIN [Position] ON Kassenbuch.[Position] = [Position].ID) INNER JOIN Konto ON Kassenbuch.Konto = Konto.ID WHERE Abschnitt.NameI = 'Alt' ORDER BY Kassenbuch.Folge"), "imported")
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Exceldatei von GAUDEAM importieren, for the club kind that the registration
+    ''' line names (Start_Load sets GloDravidor and GloWingolf from it after its check): a new
+    ''' database gets the member table the form needs, file A is read and "kopieren" adds its
+    ''' members.</summary>
+    Public Sub TestGaudeamCopyAddsMembers()
+        Dim xlsx = Path.Combine(TempDir(), "Alles.xlsx")
+        Using book As New ClosedXML.Excel.XLWorkbook()
+            Dim sheets = {book.Worksheets.Add("Persönliche Daten"), book.Worksheets.Add("Bundesdaten"), book.Worksheets.Add("Adressen")}
+            For Each cell In {"A1=ID", "B1=MNr", "C1=Nachname", "D1=Vorname", "E1=Verstorben?", "A2=101", "B2=5", "C2=Müller", "D2=Hans"}
+                sheets(0).Cell(Split(cell, "=")(0)).SetValue(Split(cell, "=")(1))
+            Next
+            For Each cell In {"A1=ID", "F1=Status", "L1=Mitglied seit", "A2=101", "B2=Bonn", "F2=Philister"}
+                sheets(1).Cell(Split(cell, "=")(0)).SetValue(Split(cell, "=")(1))
+            Next
+            sheets(2).Cell("A1").SetValue("ID")
+            book.SaveAs(xlsx)
+        End Using
+        Try
+            InMain(Sub()
+                       GloDravidor = True
+                       GloWingolf = GloDravidor
+                       NewFileDatabase()
+                       CallMain("SetMenueEnabled", True)
+                       CallMain("GaudeamImport")
+                       Dim f = Application.OpenForms.OfType(Of frmDatei_Gaudeam)().Single()
+                       Check.IsTrue(Not f.laNoWingolf.Visible, "member table fits")
+                       f.CheckPhilisterverein.Checked = False
+                       Dialogs(Sub() f.btnReadFileA.PerformClick(), xlsx, fileDialog:=f.OpenFileDialogExcel)
+                       Dialogs(Sub() f.btnCopy.PerformClick())
+                       Check.AreEqual("5|Müller|Hans", Rows("SELECT MNr, Nachname, Vorname FROM Mitglieder"), "member copied")
+                       f.Close()
+                   End Sub)
+        Finally
+            GloDravidor = False
+            GloWingolf = False
+        End Try
+    End Sub
 End Class

@@ -477,4 +477,19 @@ Public Class KassenbuchJobsTests
                    UebertragenJob()
                End Sub)
     End Sub
+
+    ''' <summary>CSV import without a saved column order: a line's date, purpose and amount go to the
+    ''' mask in the file's own order.</summary>
+    Public Sub TestCSVLineInFileOrderWithoutSavedOrder()
+        InMain(Sub()
+                   Start(False)
+                   Dialogs(Sub() myfrmMain_Start.KBMaske())
+                   myfrmKB_Maske.btnCSV.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmKB_CSV)().Single()
+                   Dialogs(Sub() f.btnRead.PerformClick(), file:=Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "kontoauszug.csv"))
+                   f.dgridMT940.Rows(2).Selected = True
+                   Check.AreEqual("02.03.2026|Mitgliedsbeitrag Muster|60,00 €", myfrmKB_Maske.dtpDatum.Value.ToShortDateString() & "|" & myfrmKB_Maske.MyTexZweck.MyText & "|" & myfrmKB_Maske.MyTexBetrag.MyText, "mask")
+                   f.Close()
+               End Sub)
+    End Sub
 End Class

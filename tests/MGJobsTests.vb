@@ -526,4 +526,52 @@ Public Class MGJobsTests
                    f.Close()
                End Sub)
     End Sub
+
+    ''' <summary>Beiträge einziehen: a BIC that does not fit the IBAN is reported with the bank code
+    ''' taken from the IBAN.</summary>
+    Public Sub TestSepaBicWarningShowsBankCodeOfIban()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   GloKENNZFile = Application.StartupPath & "\TaltaNoKENNZ.accdb"
+                   GloADOConn.Execute("UPDATE Mitglieder SET Zahlungsart=NULL")
+                   AddMember("Beispiel", "Berta", "Zahlungsart", "1", "BeitragBTG", 60D, "BeitragKTO", -60D, "IBAN", "DE02120300000000202051",
+                             "BIC", "PBNKDEFFXXX", "DtOfSgntr", New Date(2021, 3, 1))
+                   myfrmMain_Start.SEPALastschriftMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmSEPA_Anlegen)().Single()
+                   f.coxKonto.SelectedItem = "BeitragBTG/KTO"
+                   Dim shown = Answering(Sub() f.btnBeitrEinziehen.PerformClick())
+                   Dim warning = shown.First(Function(s) s.StartsWith("Prüfung der BIC zur IBAN|"))
+                   Check.IsTrue(warning.Contains("Aus der BLZ der IBAN: 120 300 00" & vbCrLf), warning)
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Serienbrief with Tab as separator: the header takes the Tab as the data lines do,
+    ''' with and without "reverse".</summary>
+    Public Sub TestSerienbriefTabSeparatorInHeaderAndData()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   GloCSVChar = vbTab
+                   myfrmMain_Start.SerienbriefMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmMG_Serienbrief)().Single()
+                   f.btnBeispiele.PerformClick()
+                   f.lisStoredSerien.SelectedItem = "Bsp: Anschrift"
+                   f.texFName.Text = Path.Combine(Path.GetDirectoryName(db), "Anschrift.txt")
+                   For Each reverse In {False, True}
+                       f.checkReverse.Checked = reverse
+                       Dim seen = ""
+                       WithDialog(Of frmTextEditor)(Sub() f.btnEditor.PerformClick(),
+                                                    Sub(ed)
+                                                        seen = ed.teText.Text
+                                                        ed.myCL.Button1.PerformClick()
+                                                    End Sub)
+                       Dim lines = seen.Split({vbCrLf}, StringSplitOptions.None)
+                       Check.AreEqual("MNr.MNr|MNr.Anrede|MNr.Titel|MNr.Vorname|MNr.Nachname|MNr.Straße|MNr.Postleitzahl|MNr.Ort|MNr.Zusatzadresse", lines(0).Replace(vbTab, "|"), "header, reverse " & reverse)
+                       Check.AreEqual(9, lines(1).Split(vbTab).Length, "data line, reverse " & reverse)
+                   Next
+                   f.Close()
+               End Sub)
+    End Sub
 End Class

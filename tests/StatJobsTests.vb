@@ -416,4 +416,22 @@ Public Class StatJobsTests
                    End Try
                End Sub)
     End Sub
+
+    ''' <summary>Statistik 2: the amount column and the chart are named after the account field
+    ''' without its suffix KTO.</summary>
+    Public Sub TestStatistik2HeaderAndChartTitle()
+        InMain(Sub()
+                   NewFileDatabase()
+                   SollIstFillBoth(True)
+                   Answering(Sub() myfrmMain_Start.Statistik2())
+                   Dim f = Open(Of frmStati_Beiträge)()
+                   Check.AreEqual("Anzahl|Beitrag", f.DataGrid.Columns(1).HeaderText & "|" & f.DataGrid.Columns(2).HeaderText, "headers")
+                   f.DataGrid.Columns(2).Selected = True
+                   f.btnGrafic.PerformClick()
+                   Check.IsTrue(myfrmGrafik.MSChart.Titles(0).Text.StartsWith("Konto: Beitrag;"), myfrmGrafik.MSChart.Titles(0).Text)
+                   myfrmGrafik.Close()
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
 End Class
