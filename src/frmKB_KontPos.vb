@@ -170,7 +170,7 @@ Public Class frmKB_KontPos
         DestinID = Name_to_ID(adoNameID, DestinName, False)
         ' Moves only the bookings of the current Abschnitt. IDs come from adoNameID by name. Str
         ' puts a leading space before positive numbers, which SQL ignores.
-        GloADOConn.Execute("UPDATE Kassenbuch SET [" & KontoKPositionK & "]=" & Str(DestinID) & _
+        DBExecuteCommand("UPDATE Kassenbuch SET [" & KontoKPositionK & "]=" & Str(DestinID) & _
         " WHERE ((Abschnitt=" & GloKBAbschnitt & " AND [" & KontoKPositionK & "]=" & Str(SourceID) & "));")
         RecordToDataGrid()
     End Sub

@@ -117,13 +117,13 @@ Public Class frmKB_Statistik
             End If
             If radEinzug.Checked Then
                 Query = Query & "Count(Einzugsdaten.[Betrag]),Sum(Einzugsdaten.[Betrag]) FROM Mitglieder INNER JOIN (Einzugsparameter INNER JOIN Einzugsdaten ON Einzugsparameter.[ID]=Einzugsdaten.[Einzug]) ON Mitglieder.[MNr] = Einzugsdaten.[MNr] WHERE "
-                Query = Query & "(Einzugsparameter.[Datum] BETWEEN " & DBDateToDBaseNorm(dtpVon.Text, GloServerSelected) & " AND " & DBDateToDBaseNorm(dtpBis.Text, GloServerSelected) & ") AND "
+                Query = Query & "(Einzugsparameter.[Datum] BETWEEN " & If(GloServerSelected, "'" & DBDateToDBaseNorm(dtpVon.Text, True) & "'", DBDateToDBaseNorm(dtpVon.Text, False)) & " AND " & If(GloServerSelected, "'" & DBDateToDBaseNorm(dtpBis.Text, True) & "'", DBDateToDBaseNorm(dtpBis.Text, False)) & ") AND "
                 ' Single quotes are doubled so an account name with an apostrophe stays one SQL
                 ' string.
                 Query = Query & "Einzugsparameter.[Konto]='" & Replace(coxEinzug.Text, "'", "''") & "'"
             Else
                 Query = Query & "Count(Kassenbuch.[Betrag]),Sum(Kassenbuch.[Betrag]) FROM Mitglieder INNER JOIN Kassenbuch ON Mitglieder.[MNr] = Kassenbuch.[MNr] WHERE "
-                Query = Query & "(Kassenbuch.[Datum] BETWEEN " & DBDateToDBaseNorm(dtpVon.Text, GloServerSelected) & " AND " & DBDateToDBaseNorm(dtpBis.Text, GloServerSelected) & ") AND "
+                Query = Query & "(Kassenbuch.[Datum] BETWEEN " & If(GloServerSelected, "'" & DBDateToDBaseNorm(dtpVon.Text, True) & "'", DBDateToDBaseNorm(dtpVon.Text, False)) & " AND " & If(GloServerSelected, "'" & DBDateToDBaseNorm(dtpBis.Text, True) & "'", DBDateToDBaseNorm(dtpBis.Text, False)) & ") AND "
                 Dim PosRec As Recordset = New Recordset
                 DBOpenADODBRecordSet(True, GloADOConn, PosRec, "SELECT * FROM [Position]", False)
                 ' Kassenbuch stores the position by ID, so the chosen name is first looked up in

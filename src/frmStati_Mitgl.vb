@@ -303,6 +303,7 @@ Public Class frmStati_Mitgl
             For ZT = 0 To MaxZeit
                 ' Zeitraum jeweils bis zum 31. Dezember des Jahres XXXX
                 DataField = "SELECT COUNT(*) FROM Mitglieder WHERE(Eintritt <= #12/31/XXXX# And (Austritt > #12/31/XXXX# Or Austritt Is NULL))"
+                If GloServerSelected Then DataField = DataField.Replace("#12/31/XXXX#", "'XXXX-12-31'")
                 If SelectQueryPart <> "" Then
                     DataField = DataField & " AND " & SelectQueryPart
                 End If
@@ -350,6 +351,7 @@ Public Class frmStati_Mitgl
             Dist = CShort(texDistance.Text)
             ' Datumsfunktionen garantieren in Dist-Jahres-Perioden Zuordnung
             TD = "((INT((NOW-" & DFeld & ")/365.25)+" & Dist & "-1)\" & Dist & ")*" & Dist
+            If GloServerSelected Then TD = "((FLOOR(DATEDIFF(NOW," & DFeld & ")/365.25)+" & Dist & "-1) DIV " & Dist & ")*" & Dist
 
             ' TD rounds the full years up to the next multiple of Dist, so each group is labelled
             ' by its upper bound. With Dist 5: 7 years gives (7+4)\5*5 = 10, exactly 5 years gives

@@ -477,4 +477,25 @@ Public Class KassenbuchJobsTests
                    UebertragenJob()
                End Sub)
     End Sub
+
+    ''' <summary>Haushaltspositionen, Umbuchen on the server: the bookings of the second selected
+    ''' position go to the first.</summary>
+    Public Sub TestUmbuchenMovesBookingsOnServer()
+        InMain(Sub()
+                   Start(True)
+                   Book("Spenden", "Spende", "50")
+                   Dim pos = Open(Of frmKB_KontPos)(Sub() myfrmMain_Start.PositionenShow())
+                   Dim g = pos.datgridKoPo
+                   g.ClearSelection()
+                   For Each r As DataGridViewRow In g.Rows
+                       If {"Spenden", "Porto"}.Contains(CStr(r.Cells(1).Value)) Then r.Selected = True
+                   Next
+                   Dim source = CStr(g.SelectedRows(1).Cells(1).Value), destin = CStr(g.SelectedRows(0).Cells(1).Value)
+                   Dim shown = Dialogs(Sub() pos.btnUmbuchen.PerformClick())
+                   Check.AreEqual("Umbuchen", Captions(shown), String.Join(vbLf, shown))
+                   Dim booked = "SELECT Verwendungszweck FROM Kassenbuch INNER JOIN [Position] ON Kassenbuch.[Position] = [Position].ID WHERE [Position].NameI = '"
+                   Check.AreEqual("", Rows(booked & source & "'"), "source emptied")
+                   Check.AreEqual("Spende", Rows(booked & destin & "'"), "moved")
+               End Sub)
+    End Sub
 End Class

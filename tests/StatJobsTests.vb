@@ -416,4 +416,53 @@ Public Class StatJobsTests
                    End Try
                End Sub)
     End Sub
+
+    ''' <summary>Statistik 1 on the server: members by year (Entwicklung), by years of membership
+    ''' and by age, as on a file.</summary>
+    Public Sub TestStatistik1MitgliederOnServer()
+        InMain(Sub()
+                   NewServerDatabase()
+                   AddMember(2, "A", "Bonn", #5/1/1980#, New Date(Year(Now) - 10, 1, 1), 0)
+                   AddMember(3, "B", "Bonn", #5/1/1990#, New Date(Year(Now) - 5, 1, 1), 0)
+                   Answering(Sub() myfrmMain_Start.Statistik1())
+                   Dim f = Open(Of frmStati_Mitgl)()
+                   Dim shown = Answering(Sub()
+                                             f.radEntwicklung.Checked = True
+                                             Check.AreEqual((Year(Now) - 10) & "|1;" & (Year(Now) - 5) & "|2;" & Year(Now) & "|3",
+                                                            String.Join(";", GridText(f.dgridStatistic).Split(";"c).Where(Function(r) {0, 5, 10}.Contains(CInt(Split(r, "|")(0)) - Year(Now) + 10))), "members each year")
+                                             f.radZugehörig.Checked = True
+                                             f.texDistance.Text = "5"
+                                             Check.AreEqual("0|1;5|1;10|1", GridText(f.dgridStatistic), "years of membership in steps of 5")
+                                             f.radAlter.Checked = True
+                                             f.texDistance.Text = "10"
+                                         End Sub)
+                   Dim decade = Function(born As Date) ((Int((Now - born).TotalDays / 365.25) + 9) \ 10) * 10
+                   Check.AreEqual("|1;" & decade(#5/1/1990#) & "|1;" & decade(#5/1/1980#) & "|1", GridText(f.dgridStatistic), "age in steps of 10")
+                   Check.AreEqual("", String.Join(vbLf, shown), "messages")
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>Statistik 4 on the server: this year's bookings of a position per member field
+    ''' value, as on a file.</summary>
+    Public Sub TestStatistik4KassenbuchOnServer()
+        InMain(Sub()
+                   NewServerDatabase()
+                   AddMember(2, "A", "Bonn", #5/1/1980#, #1/1/2015#, 0)
+                   Dim pos = Rows("SELECT ID FROM [Position] WHERE NameI = 'Spenden'")
+                   AddRow("Kassenbuch", "Abschnitt", GloKBAbschnitt, "Folge", 2, "Datum", Today, "Position", CInt(pos), "Konto", 1, "Betrag", 10D, "MNr", 2)
+                   Answering(Sub() myfrmMain_Start.Statistik4())
+                   Dim f = Open(Of frmKB_Statistik)()
+                   Dim shown = Answering(Sub()
+                                             f.coxMitglieder.SelectedItem = "Ort"
+                                             f.coxKBuch.SelectedItem = "Spenden"
+                                             f.btnStart.PerformClick()
+                                         End Sub)
+                   Check.AreEqual("", String.Join(";", shown), "messages")
+                   Check.AreEqual("Bonn|1|10;Summe:|1|10", Plain(GridText(f.dgridStati)), "per place")
+                   f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
 End Class
