@@ -1003,13 +1003,13 @@ Handles Me.Closed
 
                             Select Case adoZielRecSet.Fields(K).Type
 
-                                Case DataTypeEnum.adBoolean
+                                Case DataTypeEnum.adBoolean, DataTypeEnum.adTinyInt
                                     ' Any value other than WAHR or JA, in any case, imports as
                                     ' False.
                                     If UCase(R) = "WAHR" Or UCase(R) = "JA" Then R = "TRUE" Else R = "FALSE"
                                     adoZielRecSet.Fields(K).Value = CBool(R)
 
-                                Case DataTypeEnum.adCurrency
+                                Case DataTypeEnum.adCurrency, DataTypeEnum.adNumeric
                                     ' CDec, CInt, CSng, CDbl and CDate use the current culture.
                                     ' They throw on text they cannot convert, and no handler in
                                     ' this method catches that.
@@ -1026,7 +1026,7 @@ Handles Me.Closed
                                 Case DataTypeEnum.adDouble
                                     adoZielRecSet.Fields(K).Value = CDbl(R)
 
-                                Case DataTypeEnum.adDate
+                                Case DataTypeEnum.adDate, DataTypeEnum.adDBDate, DataTypeEnum.adDBTimeStamp
                                     ' Each pattern is rearranged into TT.MM.JJJJ before CDate. A ?
                                     ' position may hold any single separator, which is skipped.
                                     ' "entfällt" passes the text to CDate unchanged.

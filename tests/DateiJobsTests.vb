@@ -449,4 +449,42 @@ Public Class DateiJobsTests
                    Check.AreEqual("", GloDBLocalOrServer, "database closed")
                End Sub)
     End Sub
+
+    ''' <summary>Datei > Daten importieren, text file of members into a server database: dates,
+    ''' amounts and yes/no go into the server's columns as into a file's.</summary>
+    Public Sub TestTextImportAddsMembersOnServer()
+        InMain(Sub()
+                   NewServerDatabase()
+                   CallMain("SetMenueEnabled", True)
+                   Dim csv = Path.Combine(TempDir(), "Mitglieder.csv")
+                   File.WriteAllText(csv, "Nachname;Eintritt;Geburtstag;BeitragBTG;Merker" & vbCrLf &
+                                          "Müller;01.03.2020;01.02.1970;12,50;WAHR" & vbCrLf &
+                                          "Schulz;15.06.2021;;7;nein" & vbCrLf, New Text.UTF8Encoding(False))
+                   myfrmMain_Start.ImportMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDatei_DatenImport)().Single()
+                   f.radText.Checked = True
+                   f.radDB.Checked = True
+                   Dialogs(Sub() f.btnOK.Button1.PerformClick(), csv, fileDialog:=f.OpenFileDialog1)
+                   Dim t = Application.OpenForms.OfType(Of frmDatei_TextImport)().Single()
+                   t.radUTF8.Checked = True
+                   CallForm(t, "radCodierung_Click", t.radUTF8, EventArgs.Empty)
+                   For i = 1 To 3
+                       t.tabSteps.SelectedIndex = i
+                       CallForm(t, "tabSteps_Click", t.tabSteps, EventArgs.Empty)
+                   Next
+                   t.chFirstRecord.Checked = True
+                   Dim shown = Dialogs(Sub() t.btnStart.PerformClick())
+                   Check.AreEqual("", String.Join(vbLf, shown), "messages")
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Mitglieder WHERE MNr > 1 ORDER BY MNr")
+                   Dim rows As New List(Of String)
+                   Do While Not rs.EOF
+                       rows.Add(rs("Nachname").Value & "|" & CDate(rs("Eintritt").Value).ToShortDateString() & "|" & rs("Geburtstag").Value & "|" & Format(CDec(rs("BeitragBTG").Value), "0.00") & "|" & CBool(rs("Merker").Value))
+                       rs.MoveNext()
+                   Loop
+                   rs.Close()
+                   Check.AreEqual("Müller|01.03.2020|" & CDate("01.02.1970") & "|12,50|True;Schulz|15.06.2021||7,00|False", String.Join(";", rows), "members imported")
+                   t.Close()
+               End Sub)
+    End Sub
 End Class
