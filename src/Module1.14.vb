@@ -98,15 +98,19 @@ Partial Module Module1
             Loop
             ReadData.Close()
 
+            ' The views found are checked one by one into FoundNames anew, from slot 0 on; when none
+            ' is taken, the single slot holds Nothing.
+            Dim ServerViews(,) As String = FoundNames
+            ReDim FoundNames(1, -1)
             ' When no view exists, the single slot holds Nothing. VB treats that as equal to "",
             ' so the slot is skipped.
-            For ZZ2 = 0 To UBound(FoundNames, 2)
+            For ZZ2 = 0 To UBound(ServerViews, 2)
                 ' This second pass runs only after the reader is closed, because Connector/NET
                 ' allows just one open reader per connection and MySQLQueryShow uses the same
                 ' connection.
-                If FoundNames(0, ZZ2) <> "" Then FoundNames(1, ZZ2) = MySQLQueryShow(FoundNames(0, ZZ2))
+                If ServerViews(0, ZZ2) <> "" Then Call ViewAndQueryCheck(FoundNames, TableName, ServerViews(0, ZZ2), MySQLQueryShow(ServerViews(0, ZZ2)))
             Next
-            Call ViewAndQueryCheck(FoundNames, TableName, QName, QuText)
+            If UBound(FoundNames, 2) < 0 Then ReDim FoundNames(1, 0)
 
         Else
             'Wenn Access-Datei ausgewählt ist

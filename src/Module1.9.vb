@@ -212,7 +212,7 @@ Partial Module Module1
     Friend Function GloDBLocalOrServerOhnePW() As String
         Dim StrArr As String()
         StrArr = Split(GloDBLocalOrServer, "/")
-        Return GloDBLocalOrServer.Replace("/" & StrArr(4), "")
+        Return String.Join("/", StrArr.Where(Function(Segment, i) i <> 4))
     End Function
     Friend Sub DBMySQLCreate(ByVal NewDBase As String)
         ' Dies existiert, um mySQL mit aufnehmen zu können
@@ -294,6 +294,8 @@ MessageBoxButtons.OK)
         ' The views are read while GloDBLocalOrServer still names the source database.
         StoredQueries = ViewsAndQueries("")
         GloDBLocalOrServer = DBFileNew
+        ' GloMySQLConn is still open on the source; closed, MySQLCreateFunct opens it on the clone.
+        GloMySQLConn.Close()
         MySQLCreateFunct(False)
         Dim TestCat As Catalog = Nothing
         RelationsADD(TestCat)

@@ -487,4 +487,25 @@ Public Class DateiJobsTests
                    t.Close()
                End Sub)
     End Sub
+
+    ''' <summary>A server database in the status bar without its password; Datei > Datenbank
+    ''' kopieren on the server: every view of the source is in the clone, none is reported as
+    ''' faulty.</summary>
+    Public Sub TestCopyServerClonesViewsAndShowsNoPassword()
+        InMain(Sub()
+                   Dim d = NewServerDatabase()
+                   Check.AreEqual(Left(d, InStrRev(d, "/") - 1), myfrmMain_Start.StatusZeile.Items("StatusDatenbank").Text, "status bar")
+                   CallMain("SetMenueEnabled", True)
+                   Dim clone = ServerDescriptor(Split(d, "/")(2) & "_k")
+                   Dim views = "SELECT TABLE_NAME FROM information_schema.VIEWS WHERE TABLE_SCHEMA = '"
+                   Try
+                       Dim sourceViews = Rows(views & Split(d, "/")(2) & "' ORDER BY TABLE_NAME")
+                       Dim shown = Menu(myfrmMain_Start.FileCopyMenu, clone)
+                       Check.AreEqual("Datenbank kopieren", Captions(shown), String.Join(vbLf, shown))
+                       Check.AreEqual(sourceViews, Rows(views & Split(clone, "/")(2) & "' ORDER BY TABLE_NAME"), "views cloned")
+                   Finally
+                       Drop(d, clone)
+                   End Try
+               End Sub)
+    End Sub
 End Class
