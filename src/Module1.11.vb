@@ -118,10 +118,10 @@ Partial Module Module1
                 ' The first column is the field number from GloKeyF. The second numbers the
                 ' entries from 1, and entry 1 is blank.
                 Dim Feld As Short = GloKeyF(0)
-                Inhalt = {{Feld, 1, ""}, {Feld, 2, "Herrn"}, {Feld, 3, "Frau"}, {Feld, 4, "Firma"}}
-                Feld = GloKeyF(15)
-                Inhalt = {{Feld, 1, ""}, {Feld, 2, "DE"}, {Feld, 3, "FR"}, {Feld, 4, "DK"}, {Feld, 5, "BE"}, {Feld, 6, "NL"},
-                          {Feld, 7, "SE"}, {Feld, 8, "CH"}, {Feld, 9, "AT"}}
+                Dim Land As Short = GloKeyF(15)
+                Inhalt = {{Feld, 1, ""}, {Feld, 2, "Herrn"}, {Feld, 3, "Frau"}, {Feld, 4, "Firma"},
+                          {Land, 1, ""}, {Land, 2, "DE"}, {Land, 3, "FR"}, {Land, 4, "DK"}, {Land, 5, "BE"}, {Land, 6, "NL"},
+                          {Land, 7, "SE"}, {Land, 8, "CH"}, {Land, 9, "AT"}}
         End Select
         Return Inhalt
     End Function

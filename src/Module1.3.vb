@@ -204,15 +204,23 @@ Partial Module Module1
         PSD.Document = Doc
 
         M = Doc.DefaultPageSettings.Margins
-        If Ri.IsMetric Then
+        ' Mono's dialog converts between hundredths of an inch and millimetres itself.
+        If Ri.IsMetric And Type.GetType("Mono.Runtime") Is Nothing Then
             M.Bottom = M.Bottom * 2.54
             M.Top = M.Top * 2.54
             M.Left = M.Left * 2.54
             M.Right = M.Right * 2.54
         End If
         If PSD.ShowDialog() = DialogResult.OK Then
+            ' It shows whole millimetres: a margin returned in the same millimetre keeps its value.
+            With Doc.DefaultPageSettings.Margins
+                If Math.Round(.Bottom * 0.254) = Math.Round(M.Bottom * 0.254) Then .Bottom = M.Bottom
+                If Math.Round(.Top * 0.254) = Math.Round(M.Top * 0.254) Then .Top = M.Top
+                If Math.Round(.Left * 0.254) = Math.Round(M.Left * 0.254) Then .Left = M.Left
+                If Math.Round(.Right * 0.254) = Math.Round(M.Right * 0.254) Then .Right = M.Right
+            End With
         Else
-            If Ri.IsMetric Then
+            If Ri.IsMetric And Type.GetType("Mono.Runtime") Is Nothing Then
                 M.Bottom = M.Bottom / 2.54
                 M.Top = M.Top / 2.54
                 M.Left = M.Left / 2.54

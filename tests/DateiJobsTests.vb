@@ -449,4 +449,67 @@ Public Class DateiJobsTests
                    Check.AreEqual("", GloDBLocalOrServer, "database closed")
                End Sub)
     End Sub
+
+    ''' <summary>Datei > Drucken (eigene Liste): text and a frame placed on the sheet with their
+    ''' toolbar tools, the frame made "Bild aus Datei" without a file (frmDruck_GrafProps and the
+    ''' sheet draw the placeholder), the text deleted with the Löschen tool; Seite einrichten with
+    ''' OK and no change keeps the margins.</summary>
+    Public Sub TestDruckToolsPlaceDeleteAndPageSetup()
+        InMain(Sub()
+                   NewFileDatabase()
+                   CallMain("SetMenueEnabled", True)
+                   myfrmMain_Start.DruckLMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDruck)().Single()
+                   Dim tool = Sub(b As ToolBarButton)
+                                  Raise(f.Tools, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+                                  GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.Tools, {New ToolBarButtonClickEventArgs(b)})
+                              End Sub
+                   tool(f.ToolBarButton2)
+                   Raise(f.picBlatt.picCont, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 40, 40, 0))
+                   tool(f.ToolBarButton4)
+                   Raise(f.picBlatt.picCont, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 100, 200, 0))
+                   Dim text = AllControls(f.picBlatt).OfType(Of Label)().FirstOrDefault(Function(l) ("" & l.Tag).StartsWith("Text"))
+                   Dim rahmen = AllControls(f.picBlatt).OfType(Of PictureBox)().FirstOrDefault(Function(b) ("" & b.Tag).StartsWith("RaRe"))
+                   Check.IsTrue(text IsNot Nothing AndAlso rahmen IsNot Nothing, "text and frame placed")
+                   Dim drawn = False
+                   Dim paint = New PaintEventArgs(Graphics.FromImage(New Bitmap(100, 100)), New Rectangle(0, 0, 100, 100))
+                   Dialogs(Sub() RightClick(rahmen), handler:=Sub(d)
+                                                                 With CType(d, frmDruck_GrafProps)
+                                                                     .radBildDatei.Checked = True
+                                                                     Try : Raise(.picGrafik, "OnPaint", paint) : drawn = True : Catch : End Try
+                                                                     .mybOK.Button1.PerformClick()
+                                                                 End With
+                                                             End Sub)
+                   Check.IsTrue(drawn, "placeholder drawn in the properties")
+                   Check.IsTrue(CStr(rahmen.Tag).StartsWith("BiRe;"), CStr(rahmen.Tag))
+                   Raise(rahmen, "OnPaint", paint)
+                   tool(f.ToolBarButton8)
+                   Dim shown = Dialogs(Sub() Raise(text, "OnClick"))
+                   Check.AreEqual("Objekt löschen|Wirklich?", String.Join(vbLf, shown), "asked")
+                   Check.IsTrue(Not text.Visible, "text deleted")
+
+                   Dim before = f.PrintDocument1.DefaultPageSettings.Margins.ToString()
+                   Dialogs(Sub() f.btnPageSetUp.PerformClick())
+                   Check.AreEqual(before, f.PrintDocument1.DefaultPageSettings.Margins.ToString(), "margins")
+                   f.MyCL.Button1.PerformClick()
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Datenbank neu anlegen after the open database is closed: the new database's
+    ''' member mask offers the Anrede list Herrn, Frau, Firma.</summary>
+    Public Sub TestNewDatabaseMaskOffersAnrede()
+        InMain(Sub()
+                   NewFileDatabase()
+                   CallMain("SetMenueEnabled", True)
+                   Menu(myfrmMain_Start.FileCloseMenu)
+                   Menu(myfrmMain_Start.FileNewMenu, Path.Combine(TempDir(), "Neu.accdb"))
+                   OpenBehindCheck()
+                   AsAfterOpen(externalTables:=False)
+                   myfrmMain_Start.DBMaskeMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
+                   Dim anrede = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) Val(c.Tag) = GloKeyF(0))
+                   Check.AreEqual("|Herrn|Frau|Firma", If(anrede Is Nothing, "", String.Join("|", anrede.Items.Cast(Of Object)())), "Anrede")
+                   Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+               End Sub)
+    End Sub
 End Class
