@@ -451,7 +451,7 @@ Public Class DateiJobsTests
     End Sub
 
     ''' <summary>Datei > Drucken (eigene Liste): text and a frame placed on the sheet with their
-    ''' toolbar tools, the frame made "Bild aus Datei" without a file (frmDruck_GrafProps and the
+    ''' toolbar tools on the drawing area, the frame made "Bild aus Datei" without a file (frmDruck_GrafProps and the
     ''' sheet draw the placeholder), the text deleted with the Löschen tool; Seite einrichten with
     ''' OK and no change keeps the margins.</summary>
     Public Sub TestDruckToolsPlaceDeleteAndPageSetup()
@@ -471,6 +471,7 @@ Public Class DateiJobsTests
                    Dim text = AllControls(f.picBlatt).OfType(Of Label)().FirstOrDefault(Function(l) ("" & l.Tag).StartsWith("Text"))
                    Dim rahmen = AllControls(f.picBlatt).OfType(Of PictureBox)().FirstOrDefault(Function(b) ("" & b.Tag).StartsWith("RaRe"))
                    Check.IsTrue(text IsNot Nothing AndAlso rahmen IsNot Nothing, "text and frame placed")
+                   Check.AreEqual(f.picBlatt.ClientSize, f.picBlatt.picCont.Size, "the drawing area fills the sheet")
                    Dim drawn = False
                    Dim paint = New PaintEventArgs(Graphics.FromImage(New Bitmap(100, 100)), New Rectangle(0, 0, 100, 100))
                    Dialogs(Sub() RightClick(rahmen), handler:=Sub(d)
