@@ -380,7 +380,15 @@ Public Class DateiJobsTests
                    CallMain("SetMenueEnabled", True)
                    myfrmMain_Start.DruckLMenu.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmDruck)().Single()
-                   Dialogs(Sub() f.btnNeu.PerformClick(), handler:=Sub(d) CType(d, frmDruck_Neu).myOK.Button1.PerformClick())
+                   ' The shown choices and OK/Cancel lie inside the height that Load gives the window.
+                   Dim inView = False
+                   Dialogs(Sub() f.btnNeu.PerformClick(), handler:=Sub(d)
+                                                                       With CType(d, frmDruck_Neu)
+                                                                           inView = .Panel1.Bottom <= .ClientSize.Height AndAlso .Controls.OfType(Of Panel)().All(Function(p) p Is .Panel1 OrElse Not p.Visible OrElse p.Bottom <= .Panel1.Top)
+                                                                           .myOK.Button1.PerformClick()
+                                                                       End With
+                                                                   End Sub)
+                   Check.IsTrue(inView, "choices and buttons in view")
                    Check.IsTrue(f.picListe.ObjektExist(), "list designed")
                    ' The first field in larger bold type (right mouse button: frmDruck_FieldProps).
                    Dim feld = AllControls(f.picListe).OfType(Of Label)().First(Function(l) l.Name = "La 1")
