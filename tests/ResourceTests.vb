@@ -38,6 +38,28 @@ Public Class ResourceTests
         Check.AreEqual("", String.Join(Environment.NewLine, problems), "resource problems")
     End Sub
 
+    ''' <summary>Forms whose code sizes the window (Daten importieren/exportieren: the narrow first
+    ''' view; Zählertypen und Tarife: the height from the row count), opened from their menu
+    ''' routines: every control a user can reach with Tab lies inside the client area.</summary>
+    Public Sub TestCodeSizedFormsShowTheirControls()
+        Dim outside As New List(Of String)
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   For Each routine In {"ImportDBase", "ExportDBase", "ZählerArtTarif"}
+                       CallMain(routine)
+                       Dim f = Application.OpenForms.Cast(Of Form)().Last(Function(x) x IsNot myfrmMain_Start AndAlso x.Visible)
+                       Application.DoEvents()
+                       For Each c In AllControls(f).Where(Function(x) x IsNot f AndAlso x.TabStop AndAlso x.Visible AndAlso TypeOf x.Parent IsNot UserControl AndAlso TypeOf x.Parent IsNot DataGridView)
+                           Dim r = f.RectangleToClient(c.RectangleToScreen(c.ClientRectangle))
+                           If Not f.ClientRectangle.Contains(r) Then outside.Add(routine & ": " & c.Name & " " & r.ToString() & " outside " & f.ClientSize.ToString())
+                       Next
+                       f.Close()
+                   Next
+               End Sub)
+        Check.AreEqual("", String.Join(Environment.NewLine, outside), "controls outside the window")
+    End Sub
+
     ' Controls where the resx placed them (code moves some): inside their parent, with a size,
     ' not overlapping a sibling so placed, and captioned where a caption is shown.
     Private Sub CheckLayout(parent As Control, res As ComponentResourceManager, path As String, problems As List(Of String))
