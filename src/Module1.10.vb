@@ -329,7 +329,7 @@ Partial Module Module1
 			SQLCom &= "`" & FName & "` "
 			SQLCom &= DBFTypeConv("ADOText", "SQLText", Paras(FNum, 1))
 			' Size 50 gives "(50)" after the type; size 0 adds nothing. A type with its size in it
-			' ("Decimal(8,2)", which Datenfelder gives its precision) gets none: "(8,2)(8)" failed.
+			' ("Decimal(8,2)", which Datenfelder gives its precision) gets none.
 			If Paras(FNum, 2) > 0 And Right(SQLCom, 1) <> ")" Then SQLCom &= "(" & Paras(FNum, 2) & ")"
 			' Every column except the primary key is NOT NULL.
 			If Not PrimKey Then SQLCom &= " NOT NULL"

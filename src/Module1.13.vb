@@ -41,8 +41,8 @@ Partial Module Module1
             For i As Short = 0 To UBound(DBStructure_Relations)
                 fNam = DBStructure_Relations(i, 0)
                 tNam = DBStructure_Relations(i, 1)
-                ' The constraint name is the field name followed by the table name. The table keeps
-                ' its case: lower-cased it is not found on a server with case-sensitive names.
+                ' The constraint name is the field name followed by the table name; the table is
+                ' named in its own case, as a server with case-sensitive names needs it.
                 DBExecuteCommand("ALTER TABLE `" & tNam & "` DROP FOREIGN KEY `" & fNam & tNam & "`;", False, False)
             Next i
         Else

@@ -232,7 +232,7 @@ Partial Module Module1
         End With
 
         '################## Format der verschiedenen Spaltentypen
-        ' Sheet column CountCols shows grid column CountCols - 1 (mended: the loop gave each format to the column left of its own).
+        ' Sheet column CountCols shows grid column CountCols - 1.
         For CountCols = 1 To DGridView.Columns.Count
             If DGridView.Columns(CountCols - 1).DefaultCellStyle.Format = "n1" Then WS.Range(WS.Cells(RowOffset + 1, CountCols), WS.Cells(RowOffset + DGridView.Rows.Count, CountCols)).NumberFormat = "###,###,##0.0"
             If DGridView.Columns(CountCols - 1).DefaultCellStyle.Format = "c" Then WS.Range(WS.Cells(RowOffset + 1, CountCols), WS.Cells(RowOffset + DGridView.Rows.Count, CountCols)).NumberFormat = "###,###,##0.00 $"

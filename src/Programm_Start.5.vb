@@ -72,9 +72,8 @@ Partial Public Class Programm_Start
         If strName = "" Then GoTo L_Exit
 
         DBOpenADODBRecordSet(False, GloADOConn, rsAbschnTmp, "SELECT * FROM Abschnitt", False)
-        ' The name must fit the defined size of the Abschnitt column before it is written. The
-        ' section name is in column NameI (this code named columns Abschnitt, BuchNr, Buchungstext,
-        ' SummeBar and gedruckt that the tables do not have).
+        ' The name must fit the defined size of column NameI, which holds the section name, before
+        ' it is written.
         If Len(strName) > rsAbschnTmp.Fields("NameI").DefinedSize Then
             MessageBox.Show("Der Name darf nur max " & rsAbschnTmp.Fields("NameI").DefinedSize & " Zeichen lang sein.", "Kassenabschluss", MessageBoxButtons.OK, MessageBoxIcon.Information)
             GoTo L_Exit

@@ -45,11 +45,11 @@ Partial Public Class Programm_Start
                 Dim pos As Short
 
                 tablename = e.ClickedItem.Text
-                ' Everything before the first "(" is passed on as the table name, including the
-                ' leading "#"; text without "(" is passed whole.
+                ' Everything before the space before the first "(" is passed on as the table name,
+                ' including the leading "#"; text without "(" is passed whole.
                 pos = InStr(tablename, "(")
                 If pos > 0 Then
-                    tablename = Strings.Left(tablename, pos - 1)
+                    tablename = Strings.Left(tablename, pos - 2)
                 End If
                 frm_Records.MyGridRecord.MyTableName = tablename
                 frm_Records.Show()

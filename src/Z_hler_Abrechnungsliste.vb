@@ -552,6 +552,7 @@ Folgemonat:
 
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
         If PrintDialog1.ShowDialog() = DialogResult.OK Then
+            PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
             ' Each Print call raises BeginPrint again, so every copy restarts at row 0 and page 1.
             For n = 1 To PrintDialog1.PrinterSettings.Copies
                 PrintDialog1.Document.Print()

@@ -5,6 +5,12 @@ Imports ADODB
 Imports System.Windows.Forms
 
 Public Class frmAllg_Struktur
+    Private OpenDB As String = GloDBLocalOrServer          ' the database open in the program, current again when the window closes
+
+    Private Sub frmAllg_Struktur_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        GloDBLocalOrServer = OpenDB
+        GloServerSelected = DBDatabaseOnServer(OpenDB)
+    End Sub
 
     Private Sub frmAllg_Struktur_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -232,7 +238,6 @@ Public Class frmAllg_Struktur
     Private Sub myCL_MyClick() Handles myCL.MyClick
 
         Me.Close()
-        GloDBLocalOrServer = ""
 
     End Sub
 

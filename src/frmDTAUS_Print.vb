@@ -45,6 +45,7 @@ Public Class frmDTAUS_Print
             PrintToFile()
         Else
             If PrintDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                PrintDocument1.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
                 PrintDocument1.Print()
             End If
         End If

@@ -102,7 +102,7 @@ Public Class frmDatei_EMail
                 adoRSet.MoveNext()
             Loop Until adoRSet.EOF
 
-            myFav = OptionGet("EMail")
+            myFav = OptionGet("EMail_Vorlage")
 
             For I = 0 To lisStoredEMails.Items.Count - 1
                 ' Selecting the saved favourite raises SelectedIndexChanged, which loads that

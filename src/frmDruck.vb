@@ -256,14 +256,11 @@ Public Class frmDruck
 
         Select Case Mode
             Case 1 ' Preview
-                ' Mono's preview leaves its own controller on the document; without the old one
-                ' back, a later Drucken prints into a preview again.
-                Dim PrintCtrl = PrintDocument1.PrintController
                 PrintPreviewDialog1.ShowDialog()
                 PrintPreviewDialog1.Activate()
-                PrintDocument1.PrintController = PrintCtrl
             Case 2 ' Drucken
                 If PrintDialog1.ShowDialog() = DialogResult.OK Then
+                    PrintDocument1.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
                     ' Every Print call raises BeginPrint, which reopens the reader and resets the
                     ' counters, so each copy prints all records.
                     For ListI = 1 To PrintDialog1.PrinterSettings.Copies

@@ -242,8 +242,8 @@ Public Class frmHelp_Testdaten
             RSetPosi(4).Value = PositionStichworte(k Mod (UBound(PositionStichworte) + 1))
             RSetPosi(5).Value = "Verwendungszweck"
             ' Verknüpfung des Betrags mit einer Mitglieder- oder Lieferanten-Nummer
-            ' Betrag, Konto and the last field are 9, 10 and 11 since GNr and Steuersatz came in as 7
-            ' and 8 (as DBaseOpen moves old tables); 7, 8 and 9 wrote GNr, Steuersatz and Betrag.
+            ' Fields 7 and 8 are GNr and Steuersatz (as DBaseOpen moves old tables); Betrag, Konto
+            ' and the last field are 9, 10 and 11.
             If e Mod 3 = 0 Then
                 RSetPosi(6).Value = RSetMNr(0).Value
                 RSetMNr.MoveNext()

@@ -139,6 +139,7 @@ Public Class frmKB_Print
             PrintPreviewDialog1.Document = PrintDocument1
         End If
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
             ' Each copy is a separate print job. Each job raises BeginPrint, which starts the page
             ' counting again.
             For NrCopys As Short = 1 To PrintDialog1.PrinterSettings.Copies
@@ -266,7 +267,7 @@ Public Class frmKB_Print
                     rS.Close()
                     ' If the statement numbers add up to less than 2, no statement number is in
                     ' use, so the Nr. column is left out. Without any number the sum is NULL,
-                    ' which Val("" & ...) turns into 0 (comparing NULL with 2 raised an error).
+                    ' which Val("" & ...) turns into 0.
                     DBOpenADODBRecordSet(True, GloADOConn, rS, "SELECT SUM(Auszugsnummer) FROM Kassenbuch WHERE Abschnitt=" & GloKBAbschnitt & ";", False)
                     If Val("" & rS.Fields(0).Value) < 2 Then BuchungsFolgeNrDruck = True
                     rS.Close()

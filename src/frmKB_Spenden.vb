@@ -374,9 +374,7 @@ Ende:
                 If zufügen Then
                     ' IDBuchung keeps the Kassenbuch ID so DataCollection can fetch its
                     ' Verwendungszweck. The date goes as yyyy-MM-dd, which Access and the server
-                    ' both read (the server stored the local date text as no date at all); the
-                    ' server takes the amount with a point, as frmKB_Maske sends it (it cut 75,50
-                    ' to 75).
+                    ' both read; the server takes the amount with a point, as frmKB_Maske sends it.
                     SQLString = "INSERT INTO Zuwendungen ([ID], [Datum], [Betrag], [Text], [IDBuchung]) VALUES (" & Position & ",'" _
                     & Format(adoRSetBew.Fields(2).Value, "yyyy-MM-dd") & "','" _
                     & If(GloServerSelected, Replace(adoRSetBew.Fields(4).Value, ",", "."), adoRSetBew.Fields(4).Value) & "','" _

@@ -189,6 +189,7 @@ Public Class frmKB_Statistik
         Überschrift = GetInput("Statistik_2", "", "", "")
 
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
 
             'Druckdokument öffnen und drucken
             Dim p As Short

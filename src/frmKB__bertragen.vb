@@ -34,8 +34,8 @@ Public Class frmKB_Übertragen
         GetIDs()
 
         ' MNr>0 leaves out bookings that belong to no member. The range and the position come
-        ' from GetIDs, which must run first. The member column of Kassenbuch is MNr (this query
-        ' named a column Mitglied that the table does not have), read below as Mitglied.
+        ' from GetIDs, which must run first. The member column of Kassenbuch is MNr, read below as
+        ' Mitglied.
         DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT Abschnitt, [Position], MNr AS Mitglied, Betrag " & _
                              "FROM Kassenbuch WHERE (Abschnitt BETWEEN " & IDAbVon & " AND " & IDAbBis & ") " & _
                              "AND [Position]=" & IDPosition & " AND MNr>0 ORDER BY MNr", False)

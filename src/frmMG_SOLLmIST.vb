@@ -77,7 +77,6 @@ Public Class frmMG_SOLLmIST
                 Dim MGNr As String = "MNr"
                 If TableName = "Gruppen" Then MGNr = "GNr"
                 Dim CmdS As String
-                ' (no space inside the brackets: "[MNr ]" names no column on SQLite or MariaDB)
                 CmdS = "UPDATE " & TableName & " SET [" & cKTO & "]=" & Str(cErg) & " WHERE [" & MGNr & "]=" & myRS.Fields(0).Value
                 DBExecuteCommand(CmdS, False, False)
             End If

@@ -113,6 +113,7 @@ Public Class frmST_Feldberechng
             MessageBox.Show("Funktion ist zu lang (>255 Zeichen)", "Feldfunktion testen", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
+        RSetMitgl.MoveFirst()      ' tested on the first member, as Run tests it
         If MyFunctions.FunktionOnRecord(RSetMitgl, Funktion, False) Then
             MessageBox.Show("Funktion i.O.", "Feldfunktion testen", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If

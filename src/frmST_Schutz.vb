@@ -1,5 +1,4 @@
 Imports MySql.Data.MySqlClient
-' "Imports System.Windows" made MessageBox the WPF one, which Mono lacks; the Forms one is meant.
 Imports ADODB
 
 

@@ -176,6 +176,7 @@ Public Class frmStati_Beiträge
 
         Überschrift = GetInput("Statistik_3", "", "", "")
         If Me.PrintDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
             For I = 1 To PrintDialog1.PrinterSettings.Copies
                 Me.PrintDialog1.Document.Print()
             Next

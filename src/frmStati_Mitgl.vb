@@ -95,6 +95,7 @@ Public Class frmStati_Mitgl
         Dim i As Short
         Überschrift = GetInput("Statistik_1", "", "", "")
         If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
             ' Each pass sends a separate print job.
             For i = 1 To PrintDialog1.PrinterSettings.Copies
                 PrintDialog1.Document.Print()

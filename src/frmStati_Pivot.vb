@@ -182,6 +182,7 @@ Public Class frmStati_Pivot
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
         Überschrift = GetInput("Statistik_4", "", "", "")
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
             Dim i, Copies As Int16
             Copies = PrintDialog1.PrinterSettings.Copies
             ' Each copy is sent as a separate print job.

@@ -1122,6 +1122,8 @@ Namespace Global.ADODB
                         vals.Add(r(f.Ordinal))
                     End If
                 Next
+                ' Update writes a row of one table even with every value as stored, as the provider does.
+                If sets.Count = 0 AndAlso Targets().Count = 1 Then sets.Add(Q(target.Value(0).BaseColumn) & " = " & Q(target.Value(0).BaseColumn))
                 If sets.Count = 0 Then Continue For
                 Dim where = WhereOf(r, target.Value, vals)
                 If Run("UPDATE " & Q(target.Key) & " SET " & String.Join(", ", sets) & " WHERE " & where, vals) = 0 Then
