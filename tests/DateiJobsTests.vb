@@ -449,4 +449,38 @@ Public Class DateiJobsTests
                    Check.AreEqual("", GloDBLocalOrServer, "database closed")
                End Sub)
     End Sub
+
+    ''' <summary>Datei > E-Mails versenden preselects the template last used under Stammdaten >
+    ''' E-Mail-Vorlagen.</summary>
+    Public Sub TestEMailsVersendenPreselectsStoredTemplate()
+        InMain(Sub()
+                   NewFileDatabase()
+                   CallMain("SetMenueEnabled", True)
+                   myfrmMain_Start.MailVorlagenMenu.PerformClick()
+                   Dim v = Application.OpenForms.OfType(Of frmST_EMail)().Single()
+                   v.texStoredEMail.Text = "Einladung"
+                   v.texBetreff.Text = "Jahresfest"
+                   Dialogs(Sub() v.btnEMailSave.PerformClick())
+                   v.myOK.Button1.PerformClick()
+                   myfrmMain_Start.MailSendenMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDatei_EMail)().Single()
+                   Check.AreEqual("Einladung", CStr(f.lisStoredEMails.SelectedItem), "preselected")
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Drucken (eigene Liste) prints on the printer after a preview, and a preview
+    ''' after printing shows the pages.</summary>
+    Public Sub TestDruckListePrintAfterAndBeforePreview()
+        InMain(Sub()
+                   NewFileDatabase()
+                   CallMain("SetMenueEnabled", True)
+                   Check.AreEqual("1|1;1|1", PrintsInBothOrders(Function()
+                                                                    myfrmMain_Start.DruckLMenu.PerformClick()
+                                                                    Dim f = Application.OpenForms.OfType(Of frmDruck)().Single()
+                                                                    Dialogs(Sub() f.btnNeu.PerformClick(), handler:=Sub(d) CType(d, frmDruck_Neu).myOK.Button1.PerformClick())
+                                                                    Return f
+                                                                End Function), "Vorschau, Drucken; Drucken, Vorschau")
+               End Sub)
+    End Sub
 End Class

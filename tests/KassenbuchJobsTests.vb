@@ -477,4 +477,17 @@ Public Class KassenbuchJobsTests
                    UebertragenJob()
                End Sub)
     End Sub
+
+    ''' <summary>Datei > Drucken (Kassenbuch) prints on the printer after a preview, and a preview
+    ''' after printing shows the pages.</summary>
+    Public Sub TestDruckKassenbuchPrintAfterAndBeforePreview()
+        InMain(Sub()
+                   Start(False)
+                   Check.AreEqual("1|1;1|1", PrintsInBothOrders(Function()
+                                                                    Dim f = Open(Of frmKB_Print)(Sub() myfrmMain_Start.DruckKassenbuch())
+                                                                    f.radKBuch.Checked = True
+                                                                    Return f
+                                                                End Function), "Vorschau, Drucken; Drucken, Vorschau")
+               End Sub)
+    End Sub
 End Class

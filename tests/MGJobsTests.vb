@@ -526,4 +526,28 @@ Public Class MGJobsTests
                    f.Close()
                End Sub)
     End Sub
+
+    ''' <summary>SEPA drucken and DTAUS drucken print on the printer after a preview, and a preview
+    ''' after printing shows the pages.</summary>
+    Public Sub TestSepaAndDtausPrintAfterAndBeforePreview()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   Dim sepa = ""
+                   DebitAndWrite(db, sepa).Close()
+                   Check.AreEqual("1|1;1|1", PrintsInBothOrders(Function()
+                                                                    myfrmMain_Start.SEPADruckMenu.PerformClick()
+                                                                    Dim p = Application.OpenForms.OfType(Of frmSEPA_Print)().Single()
+                                                                    WithFile(sepa, Sub() p.btnFilename.PerformClick())
+                                                                    Return p
+                                                                End Function), "SEPA drucken")
+                   Dim dtaus = DtausFile()
+                   Check.AreEqual("1|1;1|1", PrintsInBothOrders(Function()
+                                                                    myfrmMain_Start.DTAUSDruckMenu.PerformClick()
+                                                                    Dim d = Application.OpenForms.OfType(Of frmDTAUS_Print)().Single()
+                                                                    WithFile(dtaus, Sub() d.btnFilename.PerformClick())
+                                                                    Return d
+                                                                End Function), "DTAUS drucken")
+               End Sub)
+    End Sub
 End Class

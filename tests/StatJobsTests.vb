@@ -416,4 +416,35 @@ Public Class StatJobsTests
                    End Try
                End Sub)
     End Sub
+
+    ''' <summary>Statistiken 1-4 and the meter billing list print on the printer after a preview,
+    ''' and a preview after printing shows the pages instead of printing them.</summary>
+    Public Sub TestStatistikenPrintAfterAndBeforePreview()
+        InMain(Sub()
+                   NewFileDatabase()
+                   SollIstFillBoth(True)
+                   For Each s In {"Statistik1", "Statistik2", "Statistik3", "Statistik4"}
+                       Dim open = Function() As Form
+                                      Answering(Sub() CallByName(myfrmMain_Start, s, CallType.Method))
+                                      Dim f = Application.OpenForms.Cast(Of Form)().Last()
+                                      If TypeOf f Is frmStati_Pivot Then CType(f, frmStati_Pivot).coxFieldRow.SelectedItem = "Ort" : CType(f, frmStati_Pivot).coxFieldCol.SelectedItem = "Geburtstag"
+                                      Return f
+                                  End Function
+                       Check.AreEqual("1|1;1|1", PrintsInBothOrders(open), s)
+                   Next
+                   WaterTariff()
+                   NewMeter("W-17")
+                   Readings(#1/1/2024#, "100", #12/31/2024#, "220,5")
+                   Check.AreEqual("1|1;1|1", PrintsInBothOrders(Function()
+                                                                    Answering(Sub() myfrmMain_Start.Zählerabrechnung())
+                                                                    Dim a = Open(Of frmZähler_Abrechnung)()
+                                                                    a.DGridDatum.CurrentCell = a.DGridDatum(3, 1)
+                                                                    Raise(a.DGridDatum, "OnCellClick", New DataGridViewCellEventArgs(3, 1))
+                                                                    Answering(Sub() a.btnSTART.PerformClick())
+                                                                    a.Close()
+                                                                    Return Open(Of frmZähler_Abrechnungsliste)()
+                                                                End Function), "Zähler abrechnen")
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
 End Class

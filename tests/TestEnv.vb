@@ -272,4 +272,37 @@ Public Module TestEnv
         rsAbschnitt.Close()
         myfrmMain_Start.SetStatusbar(True)
     End Sub
+
+    ''' <summary>Opens a print window twice (open) and clicks its Vorschau and Drucken buttons, in
+    ''' this order the first time and the other way round the second: each preview is closed once
+    ''' its pages are made; print dialogs, input and message boxes are confirmed. Returns per order how
+    ''' often the window's PrintDocument1 went to the printer and how often into a preview,
+    ''' "printed|previewed;printed|previewed".</summary>
+    Public Function PrintsInBothOrders(open As Func(Of Form)) As String
+        Dim results As New List(Of String)
+        For Each order In {"btnPreview btnPrint", "btnPrint btnPreview"}
+            Dim f = open()
+            Dim doc = CType(f.GetType().GetProperty("PrintDocument1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(f), Printing.PrintDocument)
+            Dim printed = 0, previewed = 0
+            AddHandler doc.EndPrint, Sub() If doc.PrintController.IsPreview Then previewed += 1 Else printed += 1
+            For Each name In order.Split(" "c)
+                Dim before = printed + previewed, ticks = 0
+                Ticking(Sub()
+                            For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
+                                If TypeOf d Is PrintPreviewDialog Then
+                                    ticks += 1
+                                    If printed + previewed > before OrElse ticks > 100 Then d.Close()
+                                ElseIf TypeOf d Is frm_Inputbox Then
+                                    CType(d, frm_Inputbox).myOK.Button1.PerformClick()
+                                ElseIf Not AnswerBox(d, New List(Of String)) AndAlso d.AcceptButton IsNot Nothing Then
+                                    d.AcceptButton.PerformClick()
+                                End If
+                            Next
+                        End Sub, AddressOf AllControls(f).OfType(Of Button)().First(Function(b) b.Name = name).PerformClick)
+            Next
+            results.Add(printed & "|" & previewed)
+            f.Close()
+        Next
+        Return String.Join(";", results)
+    End Function
 End Module
