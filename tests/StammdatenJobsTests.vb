@@ -431,4 +431,44 @@ Public Class StammdatenJobsTests
                    Check.AreEqual(meters * 4, CInt(Scalar("SELECT count(*) FROM Zählerstände")), "readings")
                End Sub)
     End Sub
+
+    ''' <summary>Externe Tabellen: a linked table's menu item "#Name (LINK)" shows the linked rows.</summary>
+    Public Sub TestExterneTabelleLinkOpensFromMenu()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen()
+                   Dim other = Path.Combine(TempDir(), "Andere.accdb")
+                   File.Copy(db, other)
+                   OptionPut("LinkedDBName", other)
+                   myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Externe Tabellen verwalten").PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmEX_Tables)().Single()
+                   f.checkLink.Checked = True
+                   f.listAuswahl.SelectedItem = "Gruppen"
+                   f.texNewName.Text = "Bezirke"
+                   f.btnCopyOrLink.PerformClick()
+                   f.Close()
+                   Dim msgs = Answering(Sub() myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "#Bezirke (LINK)").PerformClick())
+                   Check.AreEqual("", String.Join(";", msgs), "messages")
+                   Dim g = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
+                   Check.AreEqual(CInt(Scalar("SELECT COUNT(*) FROM Gruppen")), g.MyGridRecord.DataGrid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow), "rows")
+                   g.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Feldberechnungen: Test Funktion after Run Funktion tests the formula on the first
+    ''' member again.</summary>
+    Public Sub TestFeldberechnungTestAfterRun()
+        InMain(Sub()
+                   Open(False)
+                   Dim msgs = WhileShown(Of frmST_Feldberechng)(Sub() Click(myfrmMain_Start.FunktionenMenu),
+                       Sub(f)
+                           Dim r = f.dgridFktn.Rows.Add(True, "[Ort] := Nachname")
+                           f.dgridFktn.ClearSelection()
+                           f.dgridFktn.Rows(r).Selected = True
+                           f.btnRunFunktion.PerformClick()
+                           f.btnTestFunktion.PerformClick()
+                       End Sub)
+                   Check.AreEqual("Berechnung ausführen;Feldfunktion testen", Captions(msgs), "run, then tested")
+               End Sub)
+    End Sub
 End Class

@@ -69,15 +69,17 @@ Public Class StatJobsTests
     ' ------------------------------------------------------------------ Allgemein
 
     ''' <summary>Datenbank erforschen: the chosen file's tables with their keys and fields; a
-    ''' double-click on a table shows its rows. Closing the window forgets the name (the program's
-    ''' own rule), so the database is closed here as well.</summary>
+    ''' double-click on a table shows its rows. Closed with its X, the database open before is the
+    ''' current one again and stores the settings.</summary>
     Public Sub TestErforschenShowsTablesFieldsAndRows()
         InMain(Sub()
                    Dim db = NewFileDatabase()
+                   Dim other = Path.Combine(TempDir(), "Andere.accdb")
+                   File.Copy(db, other)
                    Answering(Sub() CallMain("AccessTreeList"))
                    Dim f = Open(Of frmAllg_Struktur)()
-                   ChoosingFile(Sub() f.btnOpen.PerformClick(), db)
-                   Check.AreEqual(db, f.TreeView1.Nodes(0).Text, "database")
+                   ChoosingFile(Sub() f.btnOpen.PerformClick(), other)
+                   Check.AreEqual(other, f.TreeView1.Nodes(0).Text, "database")
                    Dim tables = f.TreeView1.Nodes(2).Nodes.Cast(Of TreeNode)()
                    Check.AreEqual(37, tables.Count(), "tables")
                    Dim zaehler = tables.Single(Function(n) n.Text = "Zähler")
@@ -89,7 +91,9 @@ Public Class StatJobsTests
                    Check.AreEqual("Mitglieder", t.Text, "title")
                    Check.AreEqual("1|Mustermann", t.dgridTable(0, 0).Value & "|" & t.dgridTable("Nachname", 0).Value, "rows")
                    f.myCL.Button1.PerformClick()
-                   Check.AreEqual("", GloDBLocalOrServer, "name forgotten")
+                   Check.AreEqual(db, GloDBLocalOrServer, "open database current again")
+                   OptionPut("Test", "x")
+                   Check.AreEqual("x", OptionGet("Test"), "settings stored")
                    myfrmMain_Start.CloseDBase()
                End Sub)
     End Sub
@@ -99,9 +103,11 @@ Public Class StatJobsTests
     Public Sub TestSchreibschutzOnAndOff()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   ' The reopening's write of ACLRights finds the file read-only; within the same second
-                   ' the stand-in would skip it as unchanged.
-                   OptionPut("ACLRights", "")
+                   ' The reopening writes ACLRights with the value it holds already (the same second).
+                   Do While Now.Millisecond > 200
+                       Threading.Thread.Sleep(5)
+                   Loop
+                   OptionPut("ACLRights", TimeString)
                    Dim shown = Answering(Sub() CallMain("DBFileRO"))
                    Check.AreEqual("Dateiattribut ""Schreibschutz"" setzen.|" & db, String.Join("|", shown.Select(Function(s) Split(s, "|")(0))), "asked, then read-only noted")
                    Check.IsTrue((File.GetAttributes(db) And FileAttributes.ReadOnly) <> 0, "attribute set")
