@@ -96,7 +96,7 @@ Public Class MailTests
             Sub(port) InMain(Sub()
                                  NewFileDatabase()
                                  For Each o In {"EMail_From=verein@example.org", "EMail_Server=127.0.0.1", "EMail_Port=" & port, "EMail_User=verein",
-                                                "EMail_Passwd=geheim", "EMail_Field=EMail1", "EMail=Einladung"}
+                                                "EMail_Passwd=geheim", "EMail_Field=EMail1", "EMail_Vorlage=Einladung"}
                                      OptionPut(Split(o, "=")(0), Split(o, "=")(1))
                                  Next
                                  Dim rs As New ADODB.Recordset
