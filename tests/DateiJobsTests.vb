@@ -485,6 +485,25 @@ Public Class DateiJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Datei > E-Mails versenden preselects the template last used under Stammdaten >
+    ''' E-Mail-Vorlagen.</summary>
+    Public Sub TestEMailsVersendenPreselectsStoredTemplate()
+        InMain(Sub()
+                   NewFileDatabase()
+                   CallMain("SetMenueEnabled", True)
+                   myfrmMain_Start.MailVorlagenMenu.PerformClick()
+                   Dim v = Application.OpenForms.OfType(Of frmST_EMail)().Single()
+                   v.texStoredEMail.Text = "Einladung"
+                   v.texBetreff.Text = "Jahresfest"
+                   Dialogs(Sub() v.btnEMailSave.PerformClick())
+                   v.myOK.Button1.PerformClick()
+                   myfrmMain_Start.MailSendenMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmDatei_EMail)().Single()
+                   Check.AreEqual("Einladung", CStr(f.lisStoredEMails.SelectedItem), "preselected")
+                   f.Close()
+               End Sub)
+    End Sub
+
     ''' <summary>Datei > Exceldatei von GAUDEAM importieren, for the club kind that the registration
     ''' line names (Start_Load sets GloDravidor and GloWingolf from it after its check): a new
     ''' database gets the member table the form needs, file A is read and "kopieren" adds its
@@ -643,6 +662,21 @@ Public Class DateiJobsTests
                    Dim anrede = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) Val(c.Tag) = GloKeyF(0))
                    Check.AreEqual("|Herrn|Frau|Firma", If(anrede Is Nothing, "", String.Join("|", anrede.Items.Cast(Of Object)())), "Anrede")
                    Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Drucken (eigene Liste) prints on the printer after a preview, and a preview
+    ''' after printing shows the pages.</summary>
+    Public Sub TestDruckListePrintAfterAndBeforePreview()
+        InMain(Sub()
+                   NewFileDatabase()
+                   CallMain("SetMenueEnabled", True)
+                   Check.AreEqual("1|1;1|1", PrintsInBothOrders(Function()
+                                                                    myfrmMain_Start.DruckLMenu.PerformClick()
+                                                                    Dim f = Application.OpenForms.OfType(Of frmDruck)().Single()
+                                                                    Dialogs(Sub() f.btnNeu.PerformClick(), handler:=Sub(d) CType(d, frmDruck_Neu).myOK.Button1.PerformClick())
+                                                                    Return f
+                                                                End Function), "Vorschau, Drucken; Drucken, Vorschau")
                End Sub)
     End Sub
 End Class

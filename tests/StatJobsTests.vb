@@ -69,15 +69,17 @@ Public Class StatJobsTests
     ' ------------------------------------------------------------------ Allgemein
 
     ''' <summary>Datenbank erforschen: the chosen file's tables with their keys and fields; a
-    ''' double-click on a table shows its rows. Closing the window forgets the name (the program's
-    ''' own rule), so the database is closed here as well.</summary>
+    ''' double-click on a table shows its rows. Closed with its X, the database open before is the
+    ''' current one again and stores the settings.</summary>
     Public Sub TestErforschenShowsTablesFieldsAndRows()
         InMain(Sub()
                    Dim db = NewFileDatabase()
+                   Dim other = Path.Combine(TempDir(), "Andere.accdb")
+                   File.Copy(db, other)
                    Answering(Sub() CallMain("AccessTreeList"))
                    Dim f = Open(Of frmAllg_Struktur)()
-                   ChoosingFile(Sub() f.btnOpen.PerformClick(), db)
-                   Check.AreEqual(db, f.TreeView1.Nodes(0).Text, "database")
+                   ChoosingFile(Sub() f.btnOpen.PerformClick(), other)
+                   Check.AreEqual(other, f.TreeView1.Nodes(0).Text, "database")
                    Dim tables = f.TreeView1.Nodes(2).Nodes.Cast(Of TreeNode)()
                    Check.AreEqual(37, tables.Count(), "tables")
                    Dim zaehler = tables.Single(Function(n) n.Text = "Zähler")
@@ -89,7 +91,9 @@ Public Class StatJobsTests
                    Check.AreEqual("Mitglieder", t.Text, "title")
                    Check.AreEqual("1|Mustermann", t.dgridTable(0, 0).Value & "|" & t.dgridTable("Nachname", 0).Value, "rows")
                    f.myCL.Button1.PerformClick()
-                   Check.AreEqual("", GloDBLocalOrServer, "name forgotten")
+                   Check.AreEqual(db, GloDBLocalOrServer, "open database current again")
+                   OptionPut("Test", "x")
+                   Check.AreEqual("x", OptionGet("Test"), "settings stored")
                    myfrmMain_Start.CloseDBase()
                End Sub)
     End Sub
@@ -99,9 +103,11 @@ Public Class StatJobsTests
     Public Sub TestSchreibschutzOnAndOff()
         InMain(Sub()
                    Dim db = NewFileDatabase()
-                   ' The reopening's write of ACLRights finds the file read-only; within the same second
-                   ' the stand-in would skip it as unchanged.
-                   OptionPut("ACLRights", "")
+                   ' The reopening writes ACLRights with the value it holds already (the same second).
+                   Do While Now.Millisecond > 200
+                       Threading.Thread.Sleep(5)
+                   Loop
+                   OptionPut("ACLRights", TimeString)
                    Dim shown = Answering(Sub() CallMain("DBFileRO"))
                    Check.AreEqual("Dateiattribut ""Schreibschutz"" setzen.|" & db, String.Join("|", shown.Select(Function(s) Split(s, "|")(0))), "asked, then read-only noted")
                    Check.IsTrue((File.GetAttributes(db) And FileAttributes.ReadOnly) <> 0, "attribute set")
@@ -480,6 +486,37 @@ Public Class StatJobsTests
                    Check.AreEqual("", String.Join(";", shown), "messages")
                    Check.AreEqual("Bonn|1|10;Summe:|1|10", Plain(GridText(f.dgridStati)), "per place")
                    f.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
+    ''' <summary>Statistiken 1-4 and the meter billing list print on the printer after a preview,
+    ''' and a preview after printing shows the pages instead of printing them.</summary>
+    Public Sub TestStatistikenPrintAfterAndBeforePreview()
+        InMain(Sub()
+                   NewFileDatabase()
+                   SollIstFillBoth(True)
+                   For Each s In {"Statistik1", "Statistik2", "Statistik3", "Statistik4"}
+                       Dim open = Function() As Form
+                                      Answering(Sub() CallByName(myfrmMain_Start, s, CallType.Method))
+                                      Dim f = Application.OpenForms.Cast(Of Form)().Last()
+                                      If TypeOf f Is frmStati_Pivot Then CType(f, frmStati_Pivot).coxFieldRow.SelectedItem = "Ort" : CType(f, frmStati_Pivot).coxFieldCol.SelectedItem = "Geburtstag"
+                                      Return f
+                                  End Function
+                       Check.AreEqual("1|1;1|1", PrintsInBothOrders(open), s)
+                   Next
+                   WaterTariff()
+                   NewMeter("W-17")
+                   Readings(#1/1/2024#, "100", #12/31/2024#, "220,5")
+                   Check.AreEqual("1|1;1|1", PrintsInBothOrders(Function()
+                                                                    Answering(Sub() myfrmMain_Start.Zählerabrechnung())
+                                                                    Dim a = Open(Of frmZähler_Abrechnung)()
+                                                                    a.DGridDatum.CurrentCell = a.DGridDatum(3, 1)
+                                                                    Raise(a.DGridDatum, "OnCellClick", New DataGridViewCellEventArgs(3, 1))
+                                                                    Answering(Sub() a.btnSTART.PerformClick())
+                                                                    a.Close()
+                                                                    Return Open(Of frmZähler_Abrechnungsliste)()
+                                                                End Function), "Zähler abrechnen")
                    myfrmMain_Start.CloseDBase()
                End Sub)
     End Sub
