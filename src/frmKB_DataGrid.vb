@@ -755,8 +755,9 @@ L1:
             'neue Colwidth berechnen und Größe vergeben
             ColumnWidth = (dgridKBuch.Width - OldColWidth - 70) / Columns
 
+            ' A column is narrowed to its MinimumWidth at the most, as Windows Forms does (Mono throws).
             For n = 1 To Columns - 1
-                dgridKBuch.Columns(n).Width += ColumnWidth
+                dgridKBuch.Columns(n).Width = Math.Max(dgridKBuch.Columns(n).Width + ColumnWidth, dgridKBuch.Columns(n).MinimumWidth)
             Next
         End If
 
