@@ -191,7 +191,7 @@ Public Class StammdatenJobsTests
                            Check.IsTrue(f.myOK.Enabled, "OK enabled")
                            f.myOK.Button1.PerformClick()
                        End Sub)
-                   Check.AreEqual("Sicherheitskopie;Stammdaten Schutz|Ist eingetragen.", Captions(msgs) & "|" & msgs.Last().Split("|"c)(1), String.Join(vbLf, msgs))
+                   Check.AreEqual("Sicherheitskopie;Datenschutz (Passwort)|Ist eingetragen.", Captions(msgs) & "|" & msgs.Last().Split("|"c)(1), String.Join(vbLf, msgs))
                    Check.AreEqual("", GloDBLocalOrServer & "", "closed")
                    GloAccessPwd = ""
                    Dim conn As New ADODB.Connection
