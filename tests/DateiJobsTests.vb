@@ -279,32 +279,40 @@ Public Class DateiJobsTests
         f.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, args)
     End Sub
 
-    ''' <summary>Datei > Daten importieren, text file of members: the file is chosen, split at its
-    ''' separator, its header names link the fields, and Start adds the members.</summary>
+    ''' <summary>Datei > Daten importieren, text file of members: the file with the given lines is
+    ''' chosen, split at its separator, its header names link the fields, and Start adds the
+    ''' members with no message. Returns the import window.</summary>
+    Private Shared Function ImportText(lines As String) As frmDatei_TextImport
+        Dim csv = Path.Combine(TempDir(), "Mitglieder.csv")
+        File.WriteAllText(csv, lines, New Text.UTF8Encoding(False))
+        myfrmMain_Start.ImportMenu.PerformClick()
+        Dim f = Application.OpenForms.OfType(Of frmDatei_DatenImport)().Single()
+        f.radText.Checked = True
+        f.radDB.Checked = True
+        Dialogs(Sub() f.btnOK.Button1.PerformClick(), csv, fileDialog:=f.OpenFileDialog1)
+        Dim t = Application.OpenForms.OfType(Of frmDatei_TextImport)().Single()
+        Check.AreEqual(CStr(Asc(";")), t.laFldSep.Text, "separator found")
+        t.radUTF8.Checked = True
+        CallForm(t, "radCodierung_Click", t.radUTF8, EventArgs.Empty)
+        For i = 1 To 3
+            t.tabSteps.SelectedIndex = i
+            CallForm(t, "tabSteps_Click", t.tabSteps, EventArgs.Empty)
+        Next
+        t.chFirstRecord.Checked = True
+        Dim shown = Dialogs(Sub() t.btnStart.PerformClick())
+        Check.AreEqual("", String.Join(vbLf, shown), "messages")
+        Return t
+    End Function
+
+    ''' <summary>Datei > Daten importieren, text file of members into a database file: names,
+    ''' addresses and birthdays are imported.</summary>
     Public Sub TestTextImportAddsMembers()
         InMain(Sub()
                    NewFileDatabase()
                    CallMain("SetMenueEnabled", True)
-                   Dim csv = Path.Combine(TempDir(), "Mitglieder.csv")
-                   File.WriteAllText(csv, "Nachname;Vorname;Straße;Postleitzahl;Ort;Geburtstag;Hobby" & vbCrLf &
-                                          "Müller;Anna;Hauptstr. 1;12345;Berlin;01.02.1970;Schach" & vbCrLf &
-                                          "Schulz;Bernd;Ringweg 7;54321;Köln;;Lesen" & vbCrLf, New Text.UTF8Encoding(False))
-                   myfrmMain_Start.ImportMenu.PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmDatei_DatenImport)().Single()
-                   f.radText.Checked = True
-                   f.radDB.Checked = True
-                   Dialogs(Sub() f.btnOK.Button1.PerformClick(), csv, fileDialog:=f.OpenFileDialog1)
-                   Dim t = Application.OpenForms.OfType(Of frmDatei_TextImport)().Single()
-                   Check.AreEqual(CStr(Asc(";")), t.laFldSep.Text, "separator found")
-                   t.radUTF8.Checked = True
-                   CallForm(t, "radCodierung_Click", t.radUTF8, EventArgs.Empty)
-                   For i = 1 To 3
-                       t.tabSteps.SelectedIndex = i
-                       CallForm(t, "tabSteps_Click", t.tabSteps, EventArgs.Empty)
-                   Next
-                   t.chFirstRecord.Checked = True
-                   Dim shown = Dialogs(Sub() t.btnStart.PerformClick())
-                   Check.AreEqual("", String.Join(vbLf, shown), "messages")
+                   Dim t = ImportText("Nachname;Vorname;Straße;Postleitzahl;Ort;Geburtstag;Hobby" & vbCrLf &
+                                      "Müller;Anna;Hauptstr. 1;12345;Berlin;01.02.1970;Schach" & vbCrLf &
+                                      "Schulz;Bernd;Ringweg 7;54321;Köln;;Lesen" & vbCrLf)
                    Dim rs As New ADODB.Recordset
                    DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Mitglieder ORDER BY MNr")
                    Dim rows As New List(Of String)
@@ -548,25 +556,9 @@ Public Class DateiJobsTests
         InMain(Sub()
                    NewServerDatabase()
                    CallMain("SetMenueEnabled", True)
-                   Dim csv = Path.Combine(TempDir(), "Mitglieder.csv")
-                   File.WriteAllText(csv, "Nachname;Eintritt;Geburtstag;BeitragBTG;Merker" & vbCrLf &
-                                          "Müller;01.03.2020;01.02.1970;12,50;WAHR" & vbCrLf &
-                                          "Schulz;15.06.2021;;7;nein" & vbCrLf, New Text.UTF8Encoding(False))
-                   myfrmMain_Start.ImportMenu.PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmDatei_DatenImport)().Single()
-                   f.radText.Checked = True
-                   f.radDB.Checked = True
-                   Dialogs(Sub() f.btnOK.Button1.PerformClick(), csv, fileDialog:=f.OpenFileDialog1)
-                   Dim t = Application.OpenForms.OfType(Of frmDatei_TextImport)().Single()
-                   t.radUTF8.Checked = True
-                   CallForm(t, "radCodierung_Click", t.radUTF8, EventArgs.Empty)
-                   For i = 1 To 3
-                       t.tabSteps.SelectedIndex = i
-                       CallForm(t, "tabSteps_Click", t.tabSteps, EventArgs.Empty)
-                   Next
-                   t.chFirstRecord.Checked = True
-                   Dim shown = Dialogs(Sub() t.btnStart.PerformClick())
-                   Check.AreEqual("", String.Join(vbLf, shown), "messages")
+                   Dim t = ImportText("Nachname;Eintritt;Geburtstag;BeitragBTG;Merker" & vbCrLf &
+                                      "Müller;01.03.2020;01.02.1970;12,50;WAHR" & vbCrLf &
+                                      "Schulz;15.06.2021;;7;nein" & vbCrLf)
                    Dim rs As New ADODB.Recordset
                    DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Mitglieder WHERE MNr > 1 ORDER BY MNr")
                    Dim rows As New List(Of String)

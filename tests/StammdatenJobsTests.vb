@@ -292,7 +292,8 @@ Public Class StammdatenJobsTests
     End Sub
 
     ''' <summary>Externe Tabellen verwalten (the file last used is offered again): a linked table
-    ''' renamed keeps reading the other file, and removed it leaves the list and the menu.</summary>
+    ''' renamed keeps reading the other file, its menu item "#Name (LINK)" shows its rows, and
+    ''' removed it leaves the list and the menu.</summary>
     Public Sub TestExterneTabelleRenamedAndRemoved()
         InMain(Sub()
                    Dim db = NewFileDatabase()
@@ -312,6 +313,11 @@ Public Class StammdatenJobsTests
                    Dim menu = Function() String.Join(",", myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
                    Check.AreEqual("#Kreise (LINK),Externe Tabellen verwalten", menu(), "renamed in the menu")
                    Check.AreEqual(Scalar("SELECT Nachname FROM Gruppen"), Scalar("SELECT Nachname FROM [#Kreise]"), "rows of the other file")
+                   Dim shown = Answering(Sub() myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "#Kreise (LINK)").PerformClick())
+                   Check.AreEqual("", String.Join(";", shown), "messages of the menu item")
+                   Dim g = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
+                   Check.AreEqual(CInt(Scalar("SELECT COUNT(*) FROM Gruppen")), g.MyGridRecord.DataGrid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow), "rows shown by the menu item")
+                   g.Close()
                    f.listLinked.SelectedItem = "#Kreise (LINK)"
                    Dim msgs = Answering(Sub() f.btnDelete.PerformClick())
                    Check.AreEqual("externe Tabelle entfernen", Captions(msgs), "asked")
@@ -429,29 +435,6 @@ Public Class StammdatenJobsTests
                    Dim meters = CInt(Scalar("SELECT count(*) FROM Zähler"))
                    Check.AreEqual(CInt(Scalar("SELECT count(*) FROM Mitglieder")) * 2, meters, "meters")
                    Check.AreEqual(meters * 4, CInt(Scalar("SELECT count(*) FROM Zählerstände")), "readings")
-               End Sub)
-    End Sub
-
-    ''' <summary>Externe Tabellen: a linked table's menu item "#Name (LINK)" shows the linked rows.</summary>
-    Public Sub TestExterneTabelleLinkOpensFromMenu()
-        InMain(Sub()
-                   Dim db = NewFileDatabase()
-                   AsAfterOpen()
-                   Dim other = Path.Combine(TempDir(), "Andere.accdb")
-                   File.Copy(db, other)
-                   OptionPut("LinkedDBName", other)
-                   myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Externe Tabellen verwalten").PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmEX_Tables)().Single()
-                   f.checkLink.Checked = True
-                   f.listAuswahl.SelectedItem = "Gruppen"
-                   f.texNewName.Text = "Bezirke"
-                   f.btnCopyOrLink.PerformClick()
-                   f.Close()
-                   Dim msgs = Answering(Sub() myfrmMain_Start.ExterneTabellenMenu.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "#Bezirke (LINK)").PerformClick())
-                   Check.AreEqual("", String.Join(";", msgs), "messages")
-                   Dim g = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
-                   Check.AreEqual(CInt(Scalar("SELECT COUNT(*) FROM Gruppen")), g.MyGridRecord.DataGrid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow), "rows")
-                   g.Close()
                End Sub)
     End Sub
 
