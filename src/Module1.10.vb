@@ -184,6 +184,9 @@ Partial Module Module1
 
 
 		DBAddNewFieldValues("Funktionen")
+		' The choice lists are filed under the field numbers of the new member table.
+		DBOpenMyADODBConn(GloADOConn, GloDBLocalOrServer)
+		KeyFieldsSet()
 		DBAddNewFieldValues("Combotexte")
 	End Sub
 

@@ -639,21 +639,27 @@ Public Class DateiJobsTests
                End Sub)
     End Sub
 
-    ''' <summary>Datei > Datenbank neu anlegen after the open database is closed: the new database's
-    ''' member mask offers the Anrede list Herrn, Frau, Firma.</summary>
+    ''' <summary>Datei > Datenbank neu anlegen as the first database of a session (no field numbers
+    ''' known yet), a file and a server database: the new member mask offers the Anrede list
+    ''' Herrn, Frau, Firma.</summary>
     Public Sub TestNewDatabaseMaskOffersAnrede()
         InMain(Sub()
-                   NewFileDatabase()
-                   CallMain("SetMenueEnabled", True)
-                   Menu(myfrmMain_Start.FileCloseMenu)
-                   Menu(myfrmMain_Start.FileNewMenu, Path.Combine(TempDir(), "Neu.accdb"))
-                   OpenBehindCheck()
-                   AsAfterOpen(externalTables:=False)
-                   myfrmMain_Start.DBMaskeMenu.PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
-                   Dim anrede = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) Val(c.Tag) = GloKeyF(0))
-                   Check.AreEqual("|Herrn|Frau|Firma", If(anrede Is Nothing, "", String.Join("|", anrede.Items.Cast(Of Object)())), "Anrede")
-                   Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+                   For Each server In {False, True}
+                       Array.Clear(GloKeyF, 0, GloKeyF.Length)
+                       If server Then
+                           myfrmMain_Start.CloseDBase()
+                           NewServerDatabase()
+                       Else
+                           Menu(myfrmMain_Start.FileNewMenu, Path.Combine(TempDir(), "Neu.accdb"))
+                           OpenBehindCheck()
+                       End If
+                       AsAfterOpen(externalTables:=False)
+                       myfrmMain_Start.DBMaskeMenu.PerformClick()
+                       Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
+                       Dim anrede = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) Val(c.Tag) = GloKeyF(0))
+                       Check.AreEqual("|Herrn|Frau|Firma", If(anrede Is Nothing, "", String.Join("|", anrede.Items.Cast(Of Object)())), "Anrede, server " & server)
+                       Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+                   Next
                End Sub)
     End Sub
 
