@@ -34,9 +34,7 @@ Public Class KassenbuchJobsTests
     Private Shared Function Dialogs(body As Action, Optional input As String = "", Optional file As String = "", Optional accept As Boolean = True, Optional ready As Func(Of Boolean) = Nothing) As List(Of String)
         Dim shown As New List(Of String)
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
+        Ticking(Sub()
                 For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot myfrmMain_Start AndAlso x.Modal AndAlso x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
                     Dim textField = f.GetType().GetField("msgbox_text", flags)
                     Dim owner = If(f.GetType().GetField("owner", flags), f.GetType().BaseType.GetField("owner", flags))
@@ -61,13 +59,7 @@ Public Class KassenbuchJobsTests
                         f.DialogResult = DialogResult.Cancel
                     End If
                 Next
-            End Sub
-        ticker.Start()
-        Try
-            body()
-        Finally
-            ticker.Dispose()
-        End Try
+                End Sub, body)
         Return shown
     End Function
 

@@ -34,21 +34,13 @@ Public Class StatJobsTests
 
     ''' <summary>Runs body; frmDatei_OpenFile gets the file name and OK, message boxes OK.</summary>
     Private Shared Sub ChoosingFile(body As Action, file As String)
-        Dim ticker As New Timer With {.Interval = 50}
-        AddHandler ticker.Tick,
-            Sub()
+        Ticking(Sub()
                 For Each f In Application.OpenForms.OfType(Of frmDatei_OpenFile)().Where(Function(x) x.Visible AndAlso x.DialogResult = DialogResult.None).ToList()
                     f.radLocal.Checked = True
                     f.texDatabase.Text = file
                     f.MyOK.Button1.PerformClick()
                 Next
-            End Sub
-        ticker.Start()
-        Try
-            body()
-        Finally
-            ticker.Dispose()
-        End Try
+                End Sub, body)
     End Sub
 
     ''' <summary>Adds a member with place, birthday, entry and account balance.</summary>
