@@ -102,8 +102,8 @@ Partial Module Module1
 			For i = FirstIndex To UBound(Paras)
 				MyInx = New ADOX.Index With {
 					.Name = Paras(i, 0),
-					.PrimaryKey = PrimKey,
-					.Unique = UniqueIndex}
+					.PrimaryKey = Paras(i, 3) = 1,
+					.Unique = Paras(i, 4) = 1}
 				MyInx.Columns.Append(Paras(i, 0), ADOX.DataTypeEnum.adInteger, 0)
 				MyTab.Indexes.Append(MyInx)
 			Next
@@ -157,8 +157,8 @@ Partial Module Module1
 				For i = FirstIndex To UBound(Paras)
 					MyInx = New ADOX.Index With {
 						.Name = Paras(i, 0),
-						.PrimaryKey = PrimKey,
-						.Unique = UniqueIndex}
+						.PrimaryKey = Paras(i, 3) = 1,
+						.Unique = Paras(i, 4) = 1}
 
 					MyInx.Columns.Append(Paras(i, 0), ADOX.DataTypeEnum.adInteger, 0)
 					MyTab.Indexes.Append(MyInx)
