@@ -151,6 +151,7 @@ Partial Module Module1
                 ' When either account part changes, and both parts and the IBAN field exist, the
                 ' IBAN is built from the new value and the other stored part.
                 If (FNum = KeyFuse(9) Or FNum = KeyFuse(8)) And KeyFuse(9) > 0 And KeyFuse(8) > 0 And KeyFuse(19) > 0 Then
+                    BankLeitzahl = ""
                     If FNum = KeyFuse(9) Then
                         If Not IsDBNull(RSet.Fields(KeyFuse(8)).Value) Then BankLeitzahl = IBAN(FValue, RSet.Fields(KeyFuse(8)).Value, LNr)
                     Else
@@ -209,9 +210,9 @@ L1:
             Msg = Msg & vbCrLf & vbCrLf & "Der Text wird gekürzt."
             MessageBox.Show(Msg, "Eingabefehler", _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
-            ' Right keeps the last DefinedSize characters, so the start of the text is lost. For a
-            ' field of size 5, "ABCDEFG" is stored as "CDEFG".
-            RSet.Fields(FNum).Value = Right(FValue, RSet.Fields(FNum).DefinedSize)
+            ' Left keeps the first DefinedSize characters, so the end of the text is lost. For a
+            ' field of size 5, "ABCDEFG" is stored as "ABCDE".
+            RSet.Fields(FNum).Value = Left(FValue, RSet.Fields(FNum).DefinedSize)
 
         Else
             ErrorHandler("Module -> DBSetFieldValue_TypeChecked", "Name des Datenfeldes: " & RSet.Fields(FNum).Name & vbCrLf & Err.Description)
@@ -408,7 +409,7 @@ L0:
             Cat.Tables(AppTable).Keys.Append(Rel, ADOX.KeyTypeEnum.adKeyPrimary)
         Catch e As Exception
             ' Failures on the KEYFIELDNAMES(16) and GNr columns are never reported.
-            If (Col <> KEYFIELDNAMES(16) And Col <> "GNr") Then
+            If (KEYFIELDNAMES Is Nothing OrElse Col <> KEYFIELDNAMES(16)) And Col <> "GNr" Then
                 Dim RelText As String = "Relation " & RelTable & ":" & RelCol & " <> " & AppTable & ":" & Col
                 If e.HResult <> -2147467259 Then 'Dieser Schlüssel existiert bereits.
                     Dim ErrCode As String = ""
