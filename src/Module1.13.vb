@@ -192,8 +192,10 @@ Partial Module Module1
         ' Cuts the name to the column width so that Find matches the value as it is stored after
         ' an insert.
         Name = Left(Name, RecSet.Fields(1).DefinedSize)
-        RecSet.MoveFirst()
-        RecSet.Find("NameI = '" & Name & "'")
+        If Not (RecSet.BOF And RecSet.EOF) Then
+            RecSet.MoveFirst()
+            RecSet.Find("NameI = '" & Name & "'")
+        End If
         If RecSet.EOF Then
             If UDate Then
                 RecSet.AddNew()
@@ -302,7 +304,7 @@ L0:
         ' Only the exact string "True" enables SSL.
         SSL = (ssl_o = "True")
         ' An empty From tells callers that the mail settings are incomplete.
-        If User = "" Or Server = "" Or Port = 0 Then From = ""
+        If User = "" Or Server = "" Or Val(Port) = 0 Then From = ""
     End Sub
     Friend Sub EMail_Read(MName As String, ByRef HTMLFormat As Boolean,
                                            ByRef EMailAdresse As String,
@@ -323,7 +325,7 @@ L0:
         DBOpenADODBRecordSet(False, GloADOConn, adoRSet, "SELECT * FROM [EMails]", False)
 
         ' With no templates, the outputs are left as they were passed in.
-        If adoRSet.RecordCount = 0 Then Exit Sub
+        If adoRSet.RecordCount = 0 Then adoRSet.Close() : Exit Sub
 
         adoRSet.MoveFirst()
 
@@ -401,9 +403,12 @@ L0:
                     ' Outlook-style link.
                     EMailFunktion = EMailFunktion.Replace(vbNewLine, "%0D%0A")
                 End If
+            Else
+                Exit Do
             End If
             FunkAnfang = InStr(EMailFunktion, "{", CompareMethod.Binary)
         Loop
+        If OutlookFormat Then EMailFunktion = EMailFunktion.Replace(vbNewLine, "%0D%0A")
     End Function
     Friend Sub KeyFieldsSet()
         Dim adoRSet As New ADODB.Recordset
