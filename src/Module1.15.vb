@@ -471,6 +471,7 @@ Partial Module Module1
 		Else
 			KBuchCount = Rst1.Fields.Item(0).Value
 		End If
+		Rst1.Close()
 
 	End Function
 	Friend Function KBuchSum(ByVal PosID As Integer, ByVal KtoID As Integer, ByVal Last As Short) As Decimal
@@ -501,6 +502,7 @@ Partial Module Module1
 		Else
 			KBuchSum = Rst1.Fields.Item(0).Value
 		End If
+		Rst1.Close()
 
 	End Function
 
@@ -518,7 +520,7 @@ Partial Module Module1
 		Dim NewInstring As String
 		Dim InVal As Short
 
-		S = ""
+		S = AB
 
 		InVal = InValue(AB)
 		If InVal > 0 Then
@@ -569,7 +571,7 @@ Partial Module Module1
 
 		'Kassenbuch: Kontostand berechnen
 
-		DBOpenADODBRecordSet(True, GloADOConn, Rst, "SELECT SUM(Betrag) FROM Kassenbuch WHERE Abschnitt=" & GloKBAbschnitt & " AND Konto=" & KtoID & " AND Folge<=" & Folge, False)
+		DBOpenADODBRecordSet(True, GloADOConn, Rst, "SELECT SUM(Betrag) FROM Kassenbuch WHERE Abschnitt=" & GloKBAbschnitt & " AND Konto=" & KtoID & If(Folge > 0, " AND Folge<=" & Folge, ""), False)
 
 		' SUM over no matching rows yields NULL, which is read as 0.
 		If Rst.Fields.Item(0).Value Is System.DBNull.Value Then
