@@ -128,7 +128,7 @@ Partial Module Module1
         Next
         MySQLString = MySQLString + ")"
 
-        If GloServerSelected Then QueryConvert(MySQLString, True)
+        If GloServerSelected Then MySQLString = QueryConvert(MySQLString, True)
         BuildInsertString = MySQLString
     End Function
 
