@@ -354,8 +354,8 @@ Ende:
                 If Tausend > 0 Then
                     T = NumToTextHunderter(Tausend)
                     ' Before "tausend" a one is "ein", not "eins": 1000 is "Eintausend".
-                    If T = "eins" Then
-                        NumToText &= "ein"
+                    If Right(T, 4) = "eins" Then
+                        NumToText &= Left(T, Len(T) - 1)
                     Else
                         NumToText &= T
                     End If
