@@ -115,7 +115,8 @@ Partial Module Module1
     ''' line up on the decimal point, e.g. Format(3.5, "#,##0.00") = "3.50" becomes "    3.50".
     ''' </summary>
     Friend Function Dec_Right(ByVal Num As Double, ByVal Form As String) As String  ' format number with decimals right alligned like excel
-        Dec_Right = RSet(Format(Num, Form), Len(Form))
+        Dim F As String = Format(Num, Form)
+        If Len(F) > Len(Form) Then Dec_Right = F Else Dec_Right = RSet(F, Len(Form))
     End Function
 
     ''' <summary>
@@ -181,7 +182,7 @@ Partial Module Module1
                 I = InStr(I, M, "'")
                 If I > 0 Then
                     M = Left(M, I - 1) & "'" & Mid(M, I)
-                    If I + 2 < Len(M) Then
+                    If I + 2 <= Len(M) Then
                         ' Moves past both apostrophes so the doubled one is not found again.
                         I = I + 2
                     Else
@@ -282,6 +283,7 @@ Partial Module Module1
         If rs.Fields(1).DefinedSize < Len(OptVal) Then
             MessageBox.Show(OptVal & vbNewLine & vbNewLine & "Die maximale Länge beträgt " & rs.Fields(1).DefinedSize & " Zeichen.",
                             "Speichern fehlgeschlagen!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            rs.Close()
             Exit Sub
         End If
         Do While Not rs.EOF
@@ -293,6 +295,7 @@ Partial Module Module1
         Loop
         If OptVal = "" Then
             If Found Then rs.Delete(ADODB.AffectEnum.adAffectCurrent)
+            rs.Close()
         Else
             If Not Found Then rs.AddNew()
             rs.Fields(0).Value = OptName
@@ -305,11 +308,16 @@ Partial Module Module1
                 rs.Update()
                 rs.Close()
             Catch ex As Exception
+                rs.CancelUpdate()
+                rs.Close()
                 If OptName = "ACLRights" Then
                     WindowsSecurityMessage(GloDBLocalOrServer)   ' Windows Vista or higher calling ACL
                     ' After a failed write of ACLRights the database counts as read-only, and
                     ' later OptionPut calls return at once.
                     GloDBFileRO = True
+                Else
+                    MessageBox.Show(OptName & vbNewLine & vbNewLine & ex.Message,
+                                    "Speichern fehlgeschlagen!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
             End Try
         End If
@@ -445,7 +453,7 @@ Partial Module Module1
         FLine = (Mid(S(6), 7) = "True")
         FSOut = (Mid(S(7), 7) = "True")
         FColr = CInt(Mid(S(8), 7))
-        PWidt = CSng(Mid(S(9), 7))
+        PWidt = CSng(DecSepCheck(Mid(S(9), 7)))
         PColr = CInt(Mid(S(10), 7))
         Conte = Mid(S(11), 7)
         ' Text content may itself contain ';', so for text objects everything after "Conte=" is
