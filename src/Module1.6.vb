@@ -49,7 +49,7 @@ Partial Module Module1
     Friend Function TestQuery(ByVal Query As String) As Integer
         'Testet die Datenbank-Query(Recordset) auf Ausführbarkeit
         'Die Anzahl der Datensätze wird zurückgesetzt, bei Fehler = -1
-        Dim MyReader As MySqlDataReader
+        Dim MyReader As MySqlDataReader = Nothing
 
         If GloServerSelected Then
             Query = QueryConvert(Query, True)
@@ -63,6 +63,7 @@ Partial Module Module1
                 Loop
                 MyReader.Close()
             Catch ex As Exception
+                If MyReader IsNot Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
                 TestQuery = -1
             End Try
 
@@ -203,7 +204,7 @@ Partial Module Module1
         If IsGroup Then Q = "SELECT GruppeNotizen.ID"
         NMFields = GetNotizenMitglFields(Datei)
         NZFields = GetTableFields("Notizen")
-        If Not IsNothing(NMFields) Then
+        If Not IsNothing(NMFields) And Not IsGroup Then
             For i = 0 To UBound(NMFields, 1)
                 Q = Q & ", Mitglieder.[" & NMFields(i, 0) & "]"
             Next i
