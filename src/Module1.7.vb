@@ -138,7 +138,7 @@ Partial Module Module1
             IDx = Val(Mid(Q, p1 + 10, 6))
             Len_IDx = Len(Trim(Str(IDx)))
             DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Abschnitt", False)
-            Q = Microsoft.VisualBasic.Left(Q, p1 + 9) & ID_to_Name(rs, IDx) & Mid(Q, p1 + 11 + Len_IDx)
+            Q = Microsoft.VisualBasic.Left(Q, p1 + 9) & ID_to_Name(rs, IDx) & Mid(Q, p1 + 10 + Len_IDx)
             rs.Close()
         End If
 
@@ -147,7 +147,7 @@ Partial Module Module1
             IDx = Val(Mid(Q, p1 + 9, 6))
             Len_IDx = Len(Trim(Str(IDx)))
             DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM [Position]", False)
-            Q = Microsoft.VisualBasic.Left(Q, p1 + 8) & ID_to_Name(rs, IDx) & Mid(Q, p1 + 10 + Len_IDx)
+            Q = Microsoft.VisualBasic.Left(Q, p1 + 8) & ID_to_Name(rs, IDx) & Mid(Q, p1 + 9 + Len_IDx)
             rs.Close()
         End If
 
@@ -156,7 +156,7 @@ Partial Module Module1
             IDx = Val(Mid(Q, p1 + 6, 6))
             Len_IDx = Len(Trim(Str(IDx)))
             DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Konto", False)
-            Q = Microsoft.VisualBasic.Left(Q, p1 + 5) & ID_to_Name(rs, IDx) & Mid(Q, p1 + 7 + Len_IDx)
+            Q = Microsoft.VisualBasic.Left(Q, p1 + 5) & ID_to_Name(rs, IDx) & Mid(Q, p1 + 6 + Len_IDx)
             rs.Close()
         End If
 
