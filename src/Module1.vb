@@ -306,15 +306,20 @@ Partial Module Module1
 
         If NetzOK Then
             VersionsFileReader = New StreamReader(VersionsFileString, Encoding.UTF8)
-            ' Only characters 6 to 10 of the first line are read, so the version text must stand
-            ' right after a five-character prefix and be at most five characters long.
-            VersionsInfo = Mid(VersionsFileReader.ReadLine, 6, 5)
+            ' The version text must stand right after a five-character prefix in the first line;
+            ' it ends at the first character that is neither a digit nor a dot.
+            VersionsInfo = Mid(VersionsFileReader.ReadLine, 6)
+            Dim n As Integer = 0
+            Do While n < Len(VersionsInfo) AndAlso (Char.IsDigit(VersionsInfo(n)) OrElse VersionsInfo(n) = "."c)
+                n += 1
+            Loop
+            VersionsInfo = Left(VersionsInfo, n)
             VersionsFileReader.Close()
             Composite = "Die neue Version ist:  " + VersionsInfo + vbCrLf +
                         "Installiert ist Version:  " + Application.ProductVersion
             ' The check returns True only here, when the user agreed to open the download page; a
             ' caller may treat True as a request to quit.
-            If VersionsInfo > Application.ProductVersion Then
+            If VersionIsNewer(VersionsInfo, Application.ProductVersion) Then
                 Composite += vbCrLf + vbCrLf + "CyviVan für die Installation der neuen Version beenden?"
                 If MessageBox.Show(Composite, strCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     SendLink(Version) 'Homepage aufrufen zum Download
@@ -337,6 +342,17 @@ Partial Module Module1
             MessageBox.Show(Composite, strCaption, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If
         Return ent
+    End Function
+
+    Private Function VersionIsNewer(Published As String, Installed As String) As Boolean
+        Dim p() As String = Split(Published, ".")
+        Dim q() As String = Split(Installed, ".")
+        For i As Integer = 0 To Max(UBound(p), UBound(q))
+            Dim a As Double = If(i <= UBound(p), Val(p(i)), 0)
+            Dim b As Double = If(i <= UBound(q), Val(q(i)), 0)
+            If a <> b Then Return a > b
+        Next
+        Return False
     End Function
 
 
