@@ -66,7 +66,7 @@ Public Class MyCommand
     End Property
 
     Private Sub Button1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Button1.KeyPress
-        If Graf = "OK" And Val(e.KeyChar) = 13 Then RaiseEvent MyClick()
-        If Graf = "CL" And Val(e.KeyChar) = 27 Then RaiseEvent MyClick()
+        If Graf = "OK" And AscW(e.KeyChar) = 13 Then RaiseEvent MyClick()
+        If Graf = "CL" And AscW(e.KeyChar) = 27 Then RaiseEvent MyClick()
     End Sub
 End Class
