@@ -261,7 +261,7 @@ Public Class MyDatagrid
 
         DataGrid.ReadOnly = GloDBFileRO
         btnDeleteRecords.Enabled = Not GloDBFileRO
-        DataGrid.ReadOnly = Not InsertAllowed
+        DataGrid.ReadOnly = GloDBFileRO Or Not InsertAllowed
 
         btnDeleteRecords.Visible = DeleteAllowed Or InsertAllowed
         btnNewNote.Visible = InsertAllowed
@@ -271,9 +271,8 @@ Public Class MyDatagrid
 
     ''' <summary>
     ''' Null numbers show as 0 and null text and dates as an empty string; other types stay DBNull.
-    ''' C and R are Short, so a row index above 32767 raises an overflow.
     ''' </summary>
-    Sub ReplaceNullValues(RSet As ADODB.Recordset, ByVal C As Short, ByVal R As Short)
+    Sub ReplaceNullValues(RSet As ADODB.Recordset, ByVal C As Integer, ByVal R As Integer)
         If RSet.Fields(C).Value Is DBNull.Value Then
             Select Case DBFTypeFormat(RSet.Fields(C).Type)
                 Case "Ganzzahl", "Dezimalzahl", "Währung"
@@ -573,7 +572,7 @@ Public Class MyDatagrid
         End If
         ' Column 2 is the date in the per-member notes layout vfID, vfMNr, Datum.
         Const DateCol As Short = 2
-        If e.ColumnIndex = DateCol And e.RowIndex > 0 Then      'Click auf ein Datum --> sonstige Datumsfelder ?
+        If e.ColumnIndex = DateCol And e.RowIndex >= 0 Then      'Click auf ein Datum --> sonstige Datumsfelder ?
             Dim DateForm As frm_Date = New frm_Date
             DateForm.SetMyDate = C.Item(DateCol, e.RowIndex).Value
             If DateForm.ShowDialog() = DialogResult.OK Then
