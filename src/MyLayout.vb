@@ -161,22 +161,22 @@ Public Class MyLayout
     End Function
 
     ''' <summary>
-    ''' The controls are hidden and stay children of picCont; dropping the arrays makes the next
-    ''' object get index 1 again.
+    ''' The controls are disposed, which also removes them from picCont; dropping the arrays makes
+    ''' the next object get index 1 again.
     ''' </summary>
     Public Sub Wipe()
         Dim MaxI, I As Short
         If labFeld IsNot Nothing Then
             MaxI = UBound(labFeld)
             For I = 1 To MaxI
-                labFeld(I).Visible = False
+                labFeld(I).Dispose()
             Next I
             labFeld = Nothing
         End If
         If picBild IsNot Nothing Then
             MaxI = UBound(picBild)
             For I = 1 To MaxI
-                picBild(I).Visible = False
+                picBild(I).Dispose()
             Next I
             picBild = Nothing
         End If
@@ -577,6 +577,8 @@ Public Class MyLayout
                 Next A
             End If
         End If
+        frmFp.Dispose()
+        PF.Dispose()
     End Sub
 
     ''' <summary>
@@ -746,6 +748,7 @@ Public Class MyLayout
                     NewDraw = RX
                 End If
                 e.Graphics.DrawImage(MyImage, NewDraw)
+                If MyImage IsNot PictureBox1.Image Then MyImage.Dispose()
 
             End If
             If Mid(T, 3) = "Re" Or Mid(T, 3, 1) = "Q" Then e.Graphics.DrawRectangle(myPen, R)
@@ -766,6 +769,9 @@ Public Class MyLayout
                 SF.LineAlignment = StringAlignment.Center
                 Dim MyRec As System.Drawing.RectangleF = New System.Drawing.RectangleF(R.X, R.Y, R.Width, R.Height)
                 e.Graphics.DrawString(NaD, MyFont, MyBrush, MyRec, SF)
+                SF.Dispose()
+                MyBrush.Dispose()
+                MyFont.Dispose()
             End If
             ' Lines are drawn on the centre axis that PicRasten snaps to the grid.
             If T = "LinH" Then
@@ -774,6 +780,7 @@ Public Class MyLayout
             If T = "LinV" Then
                 e.Graphics.DrawLine(myPen, MyW \ 2, 0, MyW \ 2, MyH)
             End If
+            myPen.Dispose()
         End If
     End Sub
 
