@@ -461,7 +461,7 @@ Public Class MyTextbox
             If UCase(TextBox1.Text) = "TRUE" Then BackgroundImage = ImageList1.Images(0) Else BackgroundImage = ImageList1.Images(1)
         End If
 
-        ' Setting TextBox1.Text below raises this event again, so the flag set after a completion
+        ' Setting TextBox1.Text below raises this event again, so the flag set before a completion
         ' makes the next TextChanged return here without another lookup and without raising
         ' MyTextChanged. As a Static local it keeps its value between calls.
         If javariable = True Then
@@ -491,6 +491,7 @@ Public Class MyTextbox
                             Value = Microsoft.VisualBasic.Left(TextBox1.Text, 1) & Mid$(MyRecordset.Fields(2).Value, 2)
 
                             If TextBox1.MaxLength >= Len(Value) Then 'Do not exceed fieldlenght
+                                javariable = (TextBox1.Text <> Value)
                                 TextBox1.Text = Microsoft.VisualBasic.Left(TextBox1.Text, 1) & Mid(MyRecordset.Fields(2).Value, 2)
                                 ' Selecting from the typed length to the end lets the next
                                 ' keystroke overwrite the suggestion; a length of 100 is cut back
@@ -498,7 +499,6 @@ Public Class MyTextbox
                                 TextBox1.SelectionStart = BoolVal
                                 TextBox1.SelectionLength = 100
                             End If
-                            javariable = True
                         End If
                         MyRecordset.Close()
                     End If
@@ -556,15 +556,15 @@ Public Class MyTextbox
             Else
                 ' Up and Down step the number by one and then select the last digit.
                 If MyForm = "Integer" Then
-                    If e.KeyCode = System.Windows.Forms.Keys.Up Then TextBox1.Text = Dec_Right(CInt(TextBox1.Text) + 1, "0000") 'Step next number
-                    If e.KeyCode = System.Windows.Forms.Keys.Down Then TextBox1.Text = Dec_Right(CInt(TextBox1.Text) - 1, "0000") 'Step last number
+                    If e.KeyCode = System.Windows.Forms.Keys.Up Then TextBox1.Text = Dec_Right(CInt(Val(TextBox1.Text)) + 1, "0000") 'Step next number
+                    If e.KeyCode = System.Windows.Forms.Keys.Down Then TextBox1.Text = Dec_Right(CInt(Val(TextBox1.Text)) - 1, "0000") 'Step last number
                     TextBox1.SelectionStart = Len(TextBox1.Text) - 1 'Select the
                     TextBox1.SelectionLength = 1 'last digit
                 End If
                 If MyForm = "Currency" Then
                     ' The stepped amount is formatted as currency only when focus leaves.
-                    If e.KeyCode = System.Windows.Forms.Keys.Up Then TextBox1.Text = CDec(TextBox1.Text) + 1
-                    If e.KeyCode = System.Windows.Forms.Keys.Down Then TextBox1.Text = CDec(TextBox1.Text) - 1
+                    If e.KeyCode = System.Windows.Forms.Keys.Up Then TextBox1.Text = CDec(IIf(TextBox1.Text = "", 0, TextBox1.Text)) + 1
+                    If e.KeyCode = System.Windows.Forms.Keys.Down Then TextBox1.Text = CDec(IIf(TextBox1.Text = "", 0, TextBox1.Text)) - 1
                 End If
             End If
             e.Handled = True 'Suppress default action
@@ -605,7 +605,7 @@ Public Class MyTextbox
                 ' this box.
                 DBOpenADODBRecordSet(False, GloADOConn, MyRecordset, "SELECT * FROM AutoComplete WHERE TBoxName='" & Me.Name & "'", False) 'Read columnname
 
-                Criteria = "TBoxText = '" & DoubleQuote(TextBox1.Text) & "'" 'Suche nach MyKey
+                Criteria = "TBoxText = '" & DoubleQuote(Microsoft.VisualBasic.Left(TextBox1.Text, 30)) & "'" 'Suche nach MyKey
                 MyRecordset.Find(Criteria)
                 If MyRecordset.EOF Then
                     MyRecordset.AddNew()
