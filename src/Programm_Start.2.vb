@@ -71,7 +71,12 @@ Partial Public Class Programm_Start
         If dummy = "" Then
             dummys = 10
         Else
-            dummys = CSng(dummy)
+            Try
+                dummys = CSng(dummy)
+            Catch ex As Exception
+                dummy2 = "Arial"
+                dummys = 10
+            End Try
         End If
 
         ' An invalid font name or size falls back to Arial 10.
@@ -338,7 +343,8 @@ Partial Public Class Programm_Start
         End If
 
         FileDlg.ShowDialog(Me)
-        Return FileDlg.MyFileName
+        FileOpenSaveDialog = FileDlg.MyFileName
+        FileDlg.Dispose()
     End Function
 
 End Class
