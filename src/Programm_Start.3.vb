@@ -128,6 +128,8 @@ Partial Public Class Programm_Start
             rs2.MoveNext()
           End While
           rs1.UpdateBatch()
+          rs2.Close()
+          rs1.Close()
           acc.Tables.Delete("FunktionenOLD")
 
           OptionPut("Version", "9.1.2.0")
@@ -232,7 +234,7 @@ Partial Public Class Programm_Start
             ' the row is kept.
             If ((InStr("LZDDLOMANADRPOKOBU94ABST", Strings.Left(rs.Fields(0).Value, 2)) - 1) Mod 2) = 0 Then
               rs.Delete()
-              rs.MovePrevious()
+              rs.MoveNext()
             Else
               rs.MoveNext()
             End If
@@ -246,6 +248,7 @@ Partial Public Class Programm_Start
           On Error Resume Next
           DBAddNewTable(acc, "EMailsLog", 32)
           OptionPut("Version", "9.2.4.0")
+          On Error GoTo DBaseOpen_ERR
         End If
 
         If OptionGet("Version") < "9.2.4.1" Then
@@ -277,6 +280,7 @@ Partial Public Class Programm_Start
           OptionPut("Version", "9.2.9.0")
           ' The picture folder is derived from the older option, with a backslash appended.
           OptionPut("Ordner_Bilder", OptionGet("DB_PicDir") & "\")
+          On Error GoTo DBaseOpen_ERR
         End If
 
         If OptionGet("Version") < "9.3.0.0" Then
@@ -307,7 +311,7 @@ Partial Public Class Programm_Start
           Dim rs As ADODB.Recordset
           rs = New ADODB.Recordset
           DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Konto", False)
-          Do
+          Do Until rs.EOF = True
             If Not (rs.Fields("Bankleitzahl").Value Is DBNull.Value _
               Or rs.Fields("Kontonummer").Value Is DBNull.Value) Then
               ' An IBAN is computed only when both bank code and account number are non-null.
@@ -316,7 +320,7 @@ Partial Public Class Programm_Start
               rs.Update()
             End If
             rs.MoveNext()
-          Loop Until rs.EOF = True
+          Loop
           rs.Close()
           OptionPut("Version", "2.1")
         End If
@@ -338,7 +342,7 @@ Partial Public Class Programm_Start
         DBAddNewTable(acc, "Zählerabrechnung", 32)
         AddRelationToTable(acc, "Zähler", "Zählerstände", "ZID", "ID", True)
         AddRelationToTable(acc, "Zählertypen", "Zähler", "Zählertyp", "ID", True)
-        On Error GoTo 0
+        On Error GoTo DBaseOpen_ERR
         OptionPut("Version", "2.3")
       End If
 
