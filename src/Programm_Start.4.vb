@@ -91,12 +91,12 @@ Partial Public Class Programm_Start
                     ' The current file must be renamed first, because the next rename targets its
                     ' name. Both renames run only after the connections above are closed.
                     Rename(myGloDBLocalOrServer, myDBaseKopie)
-                    Rename(GloDBLocalOrServer, myGloDBLocalOrServer)
-                    myText = "Es wurden umbenannt:" & vbCrLf & vbCrLf
-                    myText = myText & FileNameOnly(myGloDBLocalOrServer) & " >> " & FileNameOnly(myDBaseKopie) & vbCrLf & vbCrLf
-                    myText = myText & FileNameOnly(GloDBLocalOrServer) & " >> " & FileNameOnly(myGloDBLocalOrServer)
-                    MessageBox.Show(myText, "Datensicherung", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
+                Rename(GloDBLocalOrServer, myGloDBLocalOrServer)
+                myText = "Es wurden umbenannt:" & vbCrLf & vbCrLf
+                If myDBaseKopie <> "" Then myText = myText & FileNameOnly(myGloDBLocalOrServer) & " >> " & FileNameOnly(myDBaseKopie) & vbCrLf & vbCrLf
+                myText = myText & FileNameOnly(GloDBLocalOrServer) & " >> " & FileNameOnly(myGloDBLocalOrServer)
+                MessageBox.Show(myText, "Datensicherung", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         End If
 
@@ -198,7 +198,11 @@ Partial Public Class Programm_Start
         ' Re-read because the thinning changed the set. The oldest entries beyond the maximum are
         ' deleted; e.g. 9 copies with a maximum of 5 deletes the 4 oldest.
         myDBaseKopien = KopienLesen()
-        i = UBound(myDBaseKopien) - Math.Abs(GloSicherKopien)            'Restliche überzählige Kopien löschen
+        If myDBaseKopien Is Nothing Then
+            i = 0
+        Else
+            i = UBound(myDBaseKopien) - Math.Abs(GloSicherKopien)            'Restliche überzählige Kopien löschen
+        End If
         If i > 0 Then
             For k = 1 To i
                 myOutput = myOutput & vbCrLf & ShortDateTime(FilepartToDate(myDBaseKopien(k)))
@@ -248,9 +252,9 @@ Partial Public Class Programm_Start
         Dim myTemp As String
 
         k = 0
-        ' The pattern also matches the current database itself. Only names with a date part are
-        ' kept.
-        myDBaseKopie = Dir(BasisDateiName(GloDBLocalOrServer) & "*." & DateiTyp(GloDBLocalOrServer), FileAttribute.Normal)
+        ' The pattern matches only names with "#" right after the base name. Only names with a
+        ' date part are kept.
+        myDBaseKopie = Dir(BasisDateiName(GloDBLocalOrServer) & "#*." & DateiTyp(GloDBLocalOrServer), FileAttribute.Normal)
         myTemp = ""
         Do While myDBaseKopie <> ""
             myTemp = SicherungGetDatePart(myDBaseKopie)
@@ -319,15 +323,18 @@ Partial Public Class Programm_Start
 
         If Not myGloServerCopy And Not myFileCopyOnServer Then     'Kopieren von Datenbank nach Datenbank, als lokale Dateien
 
-            ' Deletes an existing target file beforehand; returns True if that fails, for example
-            ' while the file is in use.
-            If DBaseFileBlocked(myFileName) Then Return False
             myfrmProgress.MyText = "=Datenbank kopieren."
 
             ' Only the last three characters are compared ("mdb" against "cdb"), so a local copy
             ' is refused between .mdb and .accdb.
             If Not UCase(Strings.Right(GloDBLocalOrServer, 3)) = UCase(Strings.Right(myFileName, 3)) Then 'Datenbanken gleichen Formats?
                 myfrmProgress.MyText = "Abbruch wegen ungleicher Datenbankformate"
+                myfrmProgress.MyFertig = True
+                Return False
+            End If
+            ' Deletes an existing target file beforehand; returns True if that fails, for example
+            ' while the file is in use.
+            If DBaseFileBlocked(myFileName) Then
                 myfrmProgress.MyFertig = True
                 Return False
             End If
