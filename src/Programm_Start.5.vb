@@ -455,18 +455,17 @@ L_Exit:
         If OpenFileDialog_MDB_ACCDB.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         NeDBasePath = OpenFileDialog_MDB_ACCDB.FileName
-        ' The extension check ignores case, and the extension is turned into lower case so that
-        ' the Replace calls find it. For example, Verein.MDB gives the temporary target
-        ' Verein.$$$.
+        ' The extension check ignores case, and the extension is turned into lower case. For
+        ' example, Verein.MDB gives the temporary target Verein.$$$.
         If UCase(Strings.Right(NeDBasePath, 3)) = "MDB" Then
-            NeDBasePath = NeDBasePath.Replace(".MDB", ".mdb")
-            OldDBasePath = NeDBasePath.Replace(".mdb", ".$$$")
+            NeDBasePath = Strings.Left(NeDBasePath, Len(NeDBasePath) - 3) & "mdb"
+            OldDBasePath = Strings.Left(NeDBasePath, Len(NeDBasePath) - 3) & "$$$"
         Else
-            NeDBasePath = NeDBasePath.Replace(".ACCDB", ".accdb")
-            OldDBasePath = NeDBasePath.Replace(".accdb", ".$$$$$")
+            NeDBasePath = Strings.Left(NeDBasePath, Len(NeDBasePath) - 5) & "accdb"
+            OldDBasePath = Strings.Left(NeDBasePath, Len(NeDBasePath) - 5) & "$$$$$"
         End If
 
-        OldDBaseName = NeDBasePath.Replace(".", "_alt.")
+        OldDBaseName = Path.ChangeExtension(NeDBasePath, Nothing) & "_alt" & Path.GetExtension(NeDBasePath)
 
         ' The compact target must not already exist, so a leftover temporary file is removed
         ' first. File.Delete does not fail when the file is absent.
@@ -483,7 +482,7 @@ L_Exit:
         CloseOpen = False
         ' The database that is currently open has to be closed before it can be compacted. Its
         ' stored password is reused, and the file is reopened afterwards.
-        If NeDBasePath = GloDBLocalOrServer Then CloseOpen = True
+        If String.Equals(NeDBasePath, GloDBLocalOrServer, StringComparison.OrdinalIgnoreCase) Then CloseOpen = True
 
         If CloseOpen = True Then
             strDBPassword = GloAccessPwd
@@ -545,9 +544,13 @@ L1:
         If Err.Number = -2147217843 Then
             strDBPassword = GetInput("Paßwort", "", "", "")
             If strDBPassword <> "" Then Resume L0
-            Exit Sub
+        Else
+            MessageBox.Show(Err.Description, myType, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
-        MessageBox.Show(Err.Description, myType, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        If CloseOpen = True Then
+            GloDBLocalOrServer = NeDBasePath
+            DBaseOpen()
+        End If
     End Sub
 
     Private Sub DBFileRO()
