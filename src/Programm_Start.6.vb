@@ -25,7 +25,7 @@ Partial Public Class Programm_Start
                 AccessText = GloDBLocalOrServerOhnePW()
             End If
             StatusZeile.Items("StatusDatenbank").Text = AccessText
-            Dim toolTip1 As New ToolTip
+            Static toolTip1 As New ToolTip
             toolTip1.SetToolTip(StatusZeile, AccessText)
 
             ACRst = New Recordset
@@ -198,7 +198,7 @@ Partial Public Class Programm_Start
     End Sub
 
     Private Sub Gruppen_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles GruppenMenu.DropDownItemClicked
-        ExterneTabellenMenu.DropDown.SendToBack()
+        GruppenMenu.DropDown.SendToBack()
         Select Case e.ClickedItem.Name
             Case "GRTabelleMenu"
                 DBTabelle("Gruppen")
@@ -221,7 +221,7 @@ Partial Public Class Programm_Start
         End Select
     End Sub
     Private Sub StatistikMenu_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles StatistikMenu.DropDownItemClicked
-        MitgliederMenu.DropDown.SendToBack()
+        StatistikMenu.DropDown.SendToBack()
         Select Case e.ClickedItem.Name
             Case "Statistik1Menu"
                 Statistik1()
