@@ -402,11 +402,12 @@ Partial Public Class Programm_Start
             clmNEU.Properties("Jet OLEDB: Allow Zero Length").Value = True
             tblNEU.Columns.Append(clmNEU, ADOX.DataTypeEnum.adVarWChar, 0)
         Next i
-        MNRNeu.Tables.Append(tblNEU)
-        If Err.Number > 0 Then
+        Try
+            MNRNeu.Tables.Append(tblNEU)
+        Catch
             MNRNeu.Tables.Delete(tblNEU.Name)
             MNRNeu.Tables.Append(tblNEU)
-        End If
+        End Try
 
         IndexNEU = New ADOX.Index
         IndexNEU = New ADOX.Index
@@ -456,7 +457,8 @@ Partial Public Class Programm_Start
         For Each tblOLD In MNRNeu.Tables
             If tblOLD.Name = "LogbuchIST" Then LogbuchIST = True
             If tblOLD.Type = "TABLE" Then
-                For Each key In MNRNeu.Tables(tblOLD.Name).Keys
+                For k As Integer = MNRNeu.Tables(tblOLD.Name).Keys.Count - 1 To 0 Step -1
+                    key = MNRNeu.Tables(tblOLD.Name).Keys(k)
                     If key.RelatedTable = "Mitglieder" Then MNRNeu.Tables(tblOLD.Name).Keys.Delete(key.Name)
                 Next
             End If
