@@ -250,7 +250,7 @@ Partial Public Class Programm_Start
         Catch ex
             ' If the server database cannot be created, the globals stay unchanged and nothing
             ' else runs.
-            Return
+            Throw
         End Try
         GloDBLocalOrServer = LocalOrServerNew
         GloServerSelected = True
@@ -291,12 +291,12 @@ Partial Public Class Programm_Start
     Private Sub DBaseNewAccess(ByVal LocalOrServerNew As String)
         Dim cat As New ADOX.Catalog
 
-        ' A blocked file or a failed Create returns before any global is changed.
+        ' A blocked file returns and a failed Create throws before any global is changed.
         If DBaseFileBlocked(LocalOrServerNew) Then Return
         Try
             cat.Create(DBGetConnectionString(LocalOrServerNew))
         Catch ex As Exception
-            Return
+            Throw
         End Try
 
         GloDBLocalOrServer = LocalOrServerNew
@@ -353,6 +353,9 @@ Partial Public Class Programm_Start
             Me.BackgroundImage = Nothing
         Else
             ' Image.FromFile keeps the picture file open while the image is in use.
+            Dim oldImage As Image = Me.BackgroundImage
+            Me.BackgroundImage = Nothing
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             Me.BackgroundImage = Image.FromFile(GloScrBMP)
             If GloScrVoll Then
                 Me.BackgroundImageLayout = ImageLayout.Stretch
@@ -389,10 +392,13 @@ Partial Public Class Programm_Start
             sFore = New SolidBrush(GloScrFore)
             e.Graphics.DrawString(strApplicationNamePlus, f, sFore, (tClientSize - StrHead.Width) / 2 + 2, bClientSize / 3 - StrHead.Height / 2 + 2)
             e.Graphics.DrawString(strVersionAndFramework, f, sFore, (tClientSize - StrHead.Width) / 2 + 2, bClientSize / 3 * 2 - StrHead.Height / 2 + 2)
+            sFore.Dispose()
             sFore = New SolidBrush(GloScrBack)
             e.Graphics.DrawString(strApplicationNamePlus, f, sFore, (tClientSize - StrHead.Width) / 2, bClientSize / 3 - StrHead.Height / 2)
             e.Graphics.DrawString(strVersionAndFramework, f, sFore, (tClientSize - StrHead.Width) / 2, bClientSize / 3 * 2 - StrHead.Height / 2)
+            sFore.Dispose()
         End If
+        f.Dispose()
 
 
         ' Logo of 98 by 88, placed 120 from the right and 100 from the bottom edge.
