@@ -202,18 +202,20 @@ Folgemonat:
         DBOpenADODBRecordSet(False, GloADOConn, RSet, "SELECT * FROM Zählerabrechnung", False)
 
         ' The button caption is also the mode. Only a caption containing "speichern" saves;
-        ' "Abrechnung löschen" and "Tabelle löschen" delete the run selected in CoBox.
+        ' "Abrechnung löschen" deletes the run just saved, "Tabelle löschen" the run chosen in CoBox.
         If InStr(btnSavDel.Text, "speichern") > 0 Then
             'Abrechnung speichern ------------------------
+            Dim Zeitstempel As String = Format(Date.Now, "dd.MM.yyyy HH:mm:ss")
 
             With DGridAbrechnungen
 
                 For r = 0 To .RowCount - 1
 
                     RSet.AddNew()
-                    ' The run key is the 19-character timestamp text. Deleting and reloading match
-                    ' on Left(CoBox.Text, 19), so this format and that length must stay in step.
-                    RSet.Fields(0).Value = Format(Date.Now, "dd.MM.yyyy HH:mm:ss")
+                    ' The run key is the 19-character timestamp text. Reloading and deleting a chosen
+                    ' run match on Left(CoBox.Text, 19), so this format and that length must stay in
+                    ' step.
+                    RSet.Fields(0).Value = Zeitstempel
                     GloAbrechnungsdatum = RSet.Fields(0).Value
                     RSet.Fields(1).Value = .Item(0, r).Value
 
@@ -240,7 +242,7 @@ Folgemonat:
 
             ProgBar.Visible = True
             Do Until RSet.EOF
-                If RSet.Fields(0).Value = Strings.Left(CoBox.Text, 19) Then
+                If RSet.Fields(0).Value = GloAbrechnungsdatum Then
                     ' gefunden --------
                     RSet.Delete()
                     RSet.Update()
@@ -554,9 +556,12 @@ Folgemonat:
         If PrintDialog1.ShowDialog() = DialogResult.OK Then
             PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
             ' Each Print call raises BeginPrint again, so every copy restarts at row 0 and page 1.
-            For n = 1 To PrintDialog1.PrinterSettings.Copies
+            Dim Kopien As Short = PrintDialog1.PrinterSettings.Copies
+            PrintDialog1.PrinterSettings.Copies = 1
+            For n = 1 To Kopien
                 PrintDialog1.Document.Print()
             Next
+            PrintDialog1.PrinterSettings.Copies = Kopien
         End If
     End Sub
 
