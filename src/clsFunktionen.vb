@@ -43,7 +43,7 @@ Public Class clsFunktionen
                 '** Funktions-Code abtesten
                 Do
                     '** Ist der Feldname enthalten?
-                    If InStr(adoRSetFktn.Fields(2).Value, FieldName, CompareMethod.Text) > 0 Then
+                    If InStr("" & adoRSetFktn.Fields(2).Value, FieldName, CompareMethod.Text) > 0 Then
                         ' The text compare ignores case and matches anywhere in the definition,
                         ' including the target and string constants. A name contained in a longer
                         ' name counts too.
@@ -81,7 +81,7 @@ Public Class clsFunktionen
                 '** Funktions-Code abtesten
                 Do
                     '** Ist der Feldname enthalten?
-                    X_str = adoRSetFktn.Fields(2).Value
+                    X_str = "" & adoRSetFktn.Fields(2).Value
                     ' Only definitions containing ":=" are considered. The target is the text
                     ' before it, brackets removed, compared exactly.
                     Bound_int = InStr(X_str, ":=", CompareMethod.Text)
@@ -187,6 +187,7 @@ Public Class clsFunktionen
         DBOpenADODBRecordSet(False, GloADOConn, RSetMit, "SELECT * FROM Mitglieder", False)
         MWIND_int = RSetMit.RecordCount
         If MWIND_int = 0 Then
+            RSetMit.Close()
             Exit Sub
         End If
 
@@ -294,6 +295,10 @@ Public Class clsFunktionen
                     End If
                 End If
 
+                If Result_str Is Nothing Then
+                    EditField = False
+                End If
+
                 If EditField Then
 
                     '** find Target field in Order to edit
@@ -318,9 +323,11 @@ Public Class clsFunktionen
                             '** Server select database cursor
                             If GloServerSelected Then
 
-                                ' The comma becomes the SQL decimal point. This applies to text
-                                ' results as well.
-                                Result_str = Replace(Result_str, ",", ".")
+                                ' The comma becomes the SQL decimal point for numeric fields.
+                                Select Case MitRSet.Fields(F_int).Type
+                                    Case DataTypeEnum.adSingle, DataTypeEnum.adDouble, DataTypeEnum.adCurrency, DataTypeEnum.adNumeric, DataTypeEnum.adDecimal
+                                        Result_str = Replace(Result_str, ",", ".")
+                                End Select
 
                                 X_str = "UPDATE Mitglieder SET [" & MitRSet.Fields(F_int).Name & "]="
 
@@ -425,7 +432,7 @@ Public Class clsFunktionen
         Static TokenFound As Short
         Static ISEndToken As Boolean
         Dim ReadFunk As Short
-        Dim XTokenFound As Short
+        Dim XTokenFound As Short = 3
         Dim RToken_int As Short
         Dim I_int As Short
         Dim X_str As String
@@ -625,8 +632,8 @@ Public Class clsFunktionen
         Loop
 
 ' This is also reached by falling out of the parse loop, for example after an operator with no
-' operand before it or two operands in a row. The function then returns Nothing, which callers
-' compare equal to "".
+' operand before it or two operands in a row. The function then returns Nothing, which
+' FunktionOnRecord does not write and other callers compare equal to "".
 MELDE:
 
         If EditField = False Then
@@ -1004,6 +1011,8 @@ ERGEBNIS:
                         'numeric only
                         If CDbl(Operand_right) <> 0 Then
                             DStack(UBND_sht) = CDbl(Operand_left) / CDbl(Operand_right)
+                        Else
+                            Err.Raise(11)
                         End If
                     Case = 5
                         'Gleich aller, ergebnis = zahl
@@ -1175,21 +1184,23 @@ ERGEBNIS:
             Case 3
                 '**  (da 3 IsDate(left) nur zulässgt - braucht das nicht überprüft werden)
                 '**  Tag/Monat/Jahr
-                Ergebnis = DateAdd(DateInterval.Day, CDbl(Op2), CDate(Op1))
+                Ergebnis = DateAdd(DateInterval.Day, If(Plus, 1, -1) * CDbl(Op2), CDate(Op1))
             Case = 4
                 '**  (da 3 IsDate(left) nur zulässgt - braucht das nicht überprüft werden)
                 '**  Tag / Monat / Jahr mit d, m, y zusätzlich angefügt
                 Dim Ln As Short
                 Ln = Len(Op2)
-                ' The last character must be an uppercase D, M or Y: "3M" adds three months. An
-                ' Op2 of a single character gives "".
+                ' The last character must be D, M or Y in either case: "3M" adds three months. An
+                ' Op2 of a single character or another suffix gives "".
                 If Ln > 1 Then
-                    DPT = Mid$(Op2, Ln)
+                    DPT = UCase(Mid$(Op2, Ln))
                     If DPT = "D" Then Interval = DateInterval.Day
                     If DPT = "M" Then Interval = DateInterval.Month
                     If DPT = "Y" Then Interval = DateInterval.Year
                     Op2 = Left(Op2, Ln - 1)
-                    Ergebnis = DateAdd(Interval, CDbl(Op2), CDate(Op1))
+                    If InStr("DMY", DPT) > 0 Then
+                        Ergebnis = DateAdd(Interval, If(Plus, 1, -1) * CDbl(Op2), CDate(Op1))
+                    End If
                 End If
         End Select
 
