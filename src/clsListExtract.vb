@@ -24,7 +24,8 @@ Public Class clsListExtract
         Set(ByVal value As String)
             'Druckausgabe übernehmen
             Dim ListStr As String
-            Dim ListPtr, DummyIn, DummyIn2 As Short  'Zeiger
+            Dim ListPtr, DummyIn As Integer  'Zeiger
+            Dim DummyIn2 As Short
             Dim Stop1 As Boolean
             ListStr = value
             ListPtr = 1
@@ -41,7 +42,7 @@ Public Class clsListExtract
 
                 DummyIn2 = DummyIn2 + 1
                 ReDim Preserve ListZeil(DummyIn2)
-                ListZeil(DummyIn2) = Mid$(ListStr, ListPtr, CShort(DummyIn - ListPtr))
+                ListZeil(DummyIn2) = Mid$(ListStr, ListPtr, CInt(DummyIn - ListPtr))
                 ' Skips the CR and the one character after it, so lines are expected to end in CR
                 ' LF.
                 ListPtr = DummyIn + 2
