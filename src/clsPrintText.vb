@@ -270,7 +270,8 @@ Public Class clsPrintText
         NewPage()
 
         MyAlign = "Left"
-        MyFStyle = FontStyle.Bold
+        Dim OldStyle As FontStyle = MyFont.Style
+        FStyle = FontStyle.Bold
 
         ' Leaves 15 character widths at the right for the page number. Print moves MyPosX past the
         ' heading box, so the number lands in that space.
@@ -283,6 +284,7 @@ Public Class clsPrintText
             ' Str puts a leading space before positive numbers. Seite 0 prints no page number.
             Print("Seite: " & Str(Seite))
         End If
+        FStyle = OldStyle
 
     End Sub
 
@@ -328,6 +330,7 @@ Public Class clsPrintText
                 End If
                 PTxt = Format(PObject, "C")
                 If PObject < 0 Then
+                    MyBrush.Dispose()
                     MyBrush = New SolidBrush(System.Drawing.Color.Red)
                 End If
             Case "Date"
