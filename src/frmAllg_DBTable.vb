@@ -15,7 +15,12 @@ Public Class frmAllg_DBTable
             ' Backticks are doubled so that any table name stays a single identifier in MySQL.
             cmdEL.CommandText = "SELECT * FROM `" & Replace(TName, "`", "``") & "`"
             daEL.SelectCommand = cmdEL
-            daEL.Fill(ds, TName)
+            Try
+                daEL.Fill(ds, TName)
+            Finally
+                con.Close()
+                con.Dispose()
+            End Try
 
         Else
             Dim daEL As New System.Data.OleDb.OleDbDataAdapter(), cmdEL As New System.Data.OleDb.OleDbCommand()
@@ -26,7 +31,12 @@ Public Class frmAllg_DBTable
             ' will not match.
             cmdEL.CommandText = "SELECT * FROM [" & Replace(TName, "]", "") & "]"
             daEL.SelectCommand = cmdEL
-            daEL.Fill(ds, TName)
+            Try
+                daEL.Fill(ds, TName)
+            Finally
+                con.Close()
+                con.Dispose()
+            End Try
         End If
         ' Fill named the table TName, so it is found under that name.
         dgridTable.DataSource = ds.Tables(TName)

@@ -40,6 +40,10 @@ Namespace Global.System.Data.OleDb
             Inner.Close()
             Inner = Nothing
         End Sub
+
+        Public Sub Dispose()
+            Close()
+        End Sub
     End Class
 
     Public Class OleDbParameter
