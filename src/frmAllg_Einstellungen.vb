@@ -240,24 +240,31 @@ Public Class frmAllg_Einstellungen
         Dim BildW As Single = 136
         Dim BildP As Single = 96
         'BildW und BildP sind die konstanten Größen von picMuster
+        Dim AltBild As System.Drawing.Image = picMuster.Image
         If laScreenPic.Text = "" Then
             picMuster.Image = Nothing
         Else
-            Dim AktBild As System.Drawing.Image = System.Drawing.Image.FromFile(laScreenPic.Text)
-            BildH = AktBild.Height / AktBild.Width
-            picMuster.Width = BildW
-            picMuster.Height = BildP
-            If Not checkFull.Checked Then
-                If BildH > (BildP / BildW) Then
-                    'Hohes Bild
-                    picMuster.Width = BildP / BildH
-                Else
-                    'Breites Bild
-                    picMuster.Height = BildW * BildH
-                End If
-            End If
-            picMuster.Image = System.Drawing.Image.FromFile(laScreenPic.Text)
+            Try
+                Using AktBild As System.Drawing.Image = System.Drawing.Image.FromFile(laScreenPic.Text)
+                    BildH = AktBild.Height / AktBild.Width
+                    picMuster.Width = BildW
+                    picMuster.Height = BildP
+                    If Not checkFull.Checked Then
+                        If BildH > (BildP / BildW) Then
+                            'Hohes Bild
+                            picMuster.Width = BildP / BildH
+                        Else
+                            'Breites Bild
+                            picMuster.Height = BildW * BildH
+                        End If
+                    End If
+                    picMuster.Image = New System.Drawing.Bitmap(AktBild)
+                End Using
+            Catch ex As Exception
+                picMuster.Image = Nothing
+            End Try
         End If
+        If AltBild IsNot Nothing Then AltBild.Dispose()
     End Sub
 
     Private Sub btnFont_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFont.Click
@@ -316,7 +323,7 @@ Public Class frmAllg_Einstellungen
             SetControls(True)
         Else
             'Neues Paßwort setzen:
-            picOK.Visible = (texPWD_1.Text = texPWD_2.Text)
+            picOK.Visible = texPWD_2.Visible AndAlso (texPWD_1.Text = texPWD_2.Text)
             ' A new password is taken only when both fields agree, and only in memory until OK.
             If picOK.Visible Then PassWord = texPWD_1.Text
         End If
