@@ -37,6 +37,7 @@ Public Class frmAllg_Leitzahl
         If radBank.Checked Then myTableCode = "Bank" : radLZ.Text = "Bankleitzahl"
         If radPost.Checked Then myTableCode = "Post" : radLZ.Text = "Postleitzahl"
         If radTele.Checked Then myTableCode = "Tele" : radLZ.Text = "Ortsnetzkennzahl" : radCH.Enabled = False
+        If radTele.Checked AndAlso radCH.Checked Then radDE.Checked = True
         If radISO.Checked Then myTableCode = "ISO3166" : radLZ.Text = "Landeskürzel"
         If myTableCode = "ISO3166" Then radOrt.Text = "Land" Else radOrt.Text = "Ort"
         BankPostTeleChanged()
@@ -138,7 +139,9 @@ Public Class frmAllg_Leitzahl
         End With
     End Sub
     Private Sub btnLZ_Click(sender As Object, e As System.EventArgs) Handles btnCopy.Click
-        My.Computer.Clipboard.SetText(CStr(dgridFound.SelectedCells.Item(0).Value))
+        If dgridFound.SelectedCells.Count = 0 Then Exit Sub
+        Dim CellText As String = Convert.ToString(dgridFound.SelectedCells.Item(0).Value)
+        If CellText <> "" Then My.Computer.Clipboard.SetText(CellText)
     End Sub
     Private Sub btnEdit_Click(sender As Object, e As System.EventArgs) Handles btnEdit.Click
         If TableName = "TeleCH" Then Exit Sub
