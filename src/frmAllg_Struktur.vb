@@ -57,6 +57,7 @@ Public Class frmAllg_Struktur
         ' GloServerSelected decides which sections below are built.
         GloServerSelected = DBDatabaseOnServer(GloDBLocalOrServer) 'Server-DB ?
         Call DBOpenMyADODBConn(conn, GloDBLocalOrServer)
+        Try
 
         cat.ActiveConnection = conn
 
@@ -83,6 +84,7 @@ Public Class frmAllg_Struktur
                 strText = tbl.Name 'Objektname
                 If tbl.Type = "LINK" Then strText = strText & " (LINK)"
                 tn = New TreeNode(strText, 4, 4)
+                tn.Tag = tbl.Name 'Tabellenname ohne Zusatz
                 TreeView1.Nodes.Item(cnt - 1).Nodes.Add(tn)
                 j2 = j2 + 1
                 ' j1 restarts for every table because INDIZES, KEYS and FIELDS are numbered per
@@ -227,7 +229,10 @@ Public Class frmAllg_Struktur
 
         ' Index 2 is the tables root, after the database name (0) and the properties (1).
         TreeView1.Nodes.Item(2).Expand()
-        conn.Close()
+        Finally
+            If rs.State <> ObjectStateEnum.adStateClosed Then rs.Close()
+            If conn.State <> ObjectStateEnum.adStateClosed Then conn.Close()
+        End Try
 
         Label1.Visible = True
         Label2.Visible = True
@@ -249,7 +254,7 @@ Public Class frmAllg_Struktur
         ' Image index 4 marks table nodes, so other nodes ignore the double-click.
         If TreeView1.SelectedNode IsNot Nothing AndAlso TreeView1.SelectedNode.ImageIndex = 4 Then 'Tabelle
 
-            strTitel = TreeView1.SelectedNode.Text 'Tabellenname
+            strTitel = CStr(TreeView1.SelectedNode.Tag) 'Tabellenname
 
             frmNew = New frmAllg_DBTable
             frmNew.Start(GloDBLocalOrServer, strTitel)
