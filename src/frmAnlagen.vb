@@ -64,6 +64,7 @@ Public Class frmAnlagen
                         DELETE_Anlage(DataFile)
 
                     End If
+                    rsAnlage.Close()
 
                 End If
 
