@@ -77,7 +77,8 @@ Public Class frmBZ_Austausch
             DBOpenADODBRecordSet(False, GloADOConn, adoRSetMitgl, "SELECT * FROM [Mitglieder]", True)
         Catch ex As Exception
             MessageBox.Show("Die Verknüpfung ist falsch", "Tabelle 'Mitglieder' lesen", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            adoRSetMitgl.Close()
+            If adoRSetMitgl.State <> ADODB.ObjectStateEnum.adStateClosed Then adoRSetMitgl.Close()
+            adoRSet.Close()
             Exit Sub
         End Try
         DBOpenADODBRecordSet(False, GloADOConn, adoRSetGruppen, "SELECT * FROM Gruppen", False)
@@ -258,6 +259,7 @@ Public Class frmBZ_Austausch
             DBOpenADODBRecordSet(True, GloADOConn, adoRSetMitgl, sqlMitgl & "1", False)
             adoRSetMitgl.Close()
         Catch ex As Exception
+            MessageBox.Show(ex.Message & vbCrLf & sqlMitgl, "Fehler in der Mitglieder-Abfrage", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
 
@@ -327,7 +329,7 @@ Public Class frmBZ_Austausch
                 End If
 
                 If radInhalt.Checked Then
-                    Dim Len As Int16
+                    Dim Len As Integer
                     If btnRichtung.ImageIndex = 0 Then
                         ' Len is the size of the target field. Text is cut to it only for
                         ' adVarWChar targets, and trimmed afterwards. Example: size 50 and a
@@ -384,7 +386,7 @@ Public Class frmBZ_Austausch
                             End If
                             TestString &= vbCrLf & vbCrLf
                             TestString &= "Mitglied=" & adoRSetMitgl.Fields(0).Value & "  " & adoRSetMitgl.Fields("Nachname").Value & vbCrLf
-                            TestString &= "Verknüpfung: " & coxFld_Mit_Ref.Text & " Inhalt: " & adoRSetMitgl.Fields(coxFld_Mit_Inh.Text).Value & vbCrLf
+                            TestString &= "Verknüpfung: " & coxFld_Mit_Ref.Text & " Inhalt: " & adoRSetMitgl.Fields(coxFld_Mit_Ref.Text).Value & vbCrLf
                             TestString &= "Datenfeld: "
                             If lisFeldreihe.Items.Count = 0 Then
                                 TestString &= coxFld_Mit_Inh.Text & " Inhalt: " & adoRSetMitgl.Fields(coxFld_Mit_Inh.Text).Value
