@@ -75,7 +75,7 @@ Public Class frmDB_Compare
                 Exit Sub
 L0:
                 MessageBox.Show("Dateiname:" + vbCrLf + DBFileCmp + vbCrLf + vbCrLf + Err.Description, "Fehler beim Öffnen der Datenbank", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                ADOConnCmp.Close()
+                If ADOConnCmp.State <> ObjectStateEnum.adStateClosed Then ADOConnCmp.Close()
             End If
         End If
     End Sub
@@ -261,7 +261,7 @@ L0:
                     Call LogbuchWrite("Mitglieder", "D", adoRSetOrg.Fields(0).Value, adoRSetOrg.Fields(GloKeyF(1)).Value & ", " & adoRSetOrg.Fields(GloKeyF(2)).Value, "", "", "")
                     ' Requery returns to the first record. Stepping forward RNumOrg-1 times puts
                     ' the cursor back at the same position, which now shows the following member.
-                    RCountOrg -= 1 : adoRSetOrg.Requery()
+                    RCountOrg -= 1 : adoRSetOrg.Requery() : If RNumOrg > RCountOrg Then RNumOrg = RCountOrg
                     For RowNr = 1 To RNumOrg - 1 : adoRSetOrg.MoveNext() : Next RowNr
                     LoadFieldsToScreen()
                 Catch ex As Exception
@@ -288,7 +288,7 @@ L0:
             If msgres = DialogResult.Yes Then
                 Try
                     ADOConnCmp.Execute("DELETE FROM Mitglieder WHERE MNr =" & CLng(adoRSetCmp.Fields(0).Value))
-                    RCountCmp -= 1 : adoRSetCmp.Requery()
+                    RCountCmp -= 1 : adoRSetCmp.Requery() : If RNumCmp > RCountCmp Then RNumCmp = RCountCmp
                     For RowNr = 1 To RNumCmp - 1 : adoRSetCmp.MoveNext() : Next RowNr
                     LoadFieldsToScreen()
                 Catch ex As Exception
@@ -452,7 +452,7 @@ L0:
                     ' The save runs after every red field, even when the user answered No.
                     adoRSetCmp.UpdateBatch()
                 Catch ex As Exception
-                    UpdateError(adoRSetCmp, IOrg, ex.Message)
+                    UpdateError(adoRSetCmp, ICmp, ex.Message)
                 End Try
             End If
         Next IOrg
@@ -507,7 +507,7 @@ L0:
                 Try
                     adoRSetOrg.UpdateBatch()
                 Catch ex As Exception
-                    UpdateError(adoRSetOrg, ICmp, ex.Message)
+                    UpdateError(adoRSetOrg, IOrg, ex.Message)
                 End Try
             End If
         Next ICmp
