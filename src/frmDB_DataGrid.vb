@@ -147,7 +147,7 @@ Public Class frmDB_DataGrid
 
         'Name der Abfrage erkennen - zum speichern - Kopfkorrektur!!
         If intArr.Length > 0 Then
-            For intC = 0 To UBound(intArr) - 1
+            For intC = 0 To UBound(intArr, 2)
                 ' The second index holds the query text and the first holds its name; if several
                 ' entries match, the last one wins.
                 If intArr(1, intC) = QueryText Then StoredQueryName = intArr(0, intC)
