@@ -321,11 +321,12 @@ Public Class frmDTAUS_Print
 
         SaveFileDialog1.Title = "Drucktext in Datei schreiben"
         SaveFileDialog1.Filter = "Datei (*.TXT)|*.TXT|Alle Dateien|*.*"
-        SaveFileDialog1.ShowDialog()
+        If SaveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         FileName = SaveFileDialog1.FileName
         If FileName = "" Then Exit Sub
         ' False overwrites an existing file instead of appending to it.
         PrintFile = New StreamWriter(FileName, False)
+        Try
 
         DTAUS_GetInfo(Info)
         If Info.ESuDS = 0 Then Exit Sub
@@ -349,6 +350,9 @@ Public Class frmDTAUS_Print
         Else
             Begleitzettel_File()
         End If
+        Finally
+            PrintFile.Close()
+        End Try
     End Sub
     Private Sub Zusammenfassung_File()
         Dim s As String
