@@ -263,6 +263,7 @@ Public Class frmDatei_DatenExport
         ' or to -1. It is used only by ExportToAccessOld, so the field check must run before an
         ' append.
         ReDim FPoint(RSAnzTo)
+        dgridFields.Rows.Clear()
 
         For i = 0 To RSAnzTo - 1
             FName(0) = RecSetTo.Fields(i).Name
@@ -287,7 +288,7 @@ Public Class frmDatei_DatenExport
                     End If
                     'hier lange Kassenbuchposition einbauen
                     If (radKB.Checked And (k = 6)) Then
-                        If (RecSetOrg.Fields(k).Type = ADODB.DataTypeEnum.adInteger) And (RecSetTo.Fields(k).Type = ADODB.DataTypeEnum.adVarWChar) Then
+                        If (RecSetOrg.Fields(k).Type = ADODB.DataTypeEnum.adInteger) And (RecSetTo.Fields(i).Type = ADODB.DataTypeEnum.adVarWChar) Then
                             FName(2) = "i.O."
                         End If
                     End If
@@ -594,8 +595,9 @@ L0:
             SaveFileDialog1.Filter = "Serienbriefdatei (*.TXT)|*.TXT"
             SaveFileDialog1.InitialDirectory = PathName(GloDBLocalOrServer)
 
-            SaveFileDialog1.ShowDialog()
-            cName = SaveFileDialog1.FileName
+            If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                cName = SaveFileDialog1.FileName
+            End If
 
             If cName <> "" Then
                 ' The file is overwritten and written in the encoding shown on the form.
@@ -619,6 +621,7 @@ L0:
 
             ' When appending is chosen, records are added to the end of the existing file.
             Dim objWriter As New System.IO.StreamWriter(StrAlles, Not radNew.Checked, GloEncoding)
+            Try
             Call OpenRecSetOrg()
             RecSetOrg.MoveLast()
             RecSetOrg.MoveFirst()
@@ -686,7 +689,9 @@ L0:
             RecSetOrg.Close()
             ProgressBar1.Value = 0
 
-            objWriter.Close()
+            Finally
+                objWriter.Close()
+            End Try
 
 
         End If
