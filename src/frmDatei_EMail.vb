@@ -112,8 +112,8 @@ Public Class frmDatei_EMail
                 End If
             Next
 
-            adoRSet.Close()
         End If
+        adoRSet.Close()
 
     End Sub
 
@@ -141,11 +141,11 @@ Public Class frmDatei_EMail
 
         On Error Resume Next
         ' Tries the view first and then the procedure. If the name is also a procedure, that
-        ' command wins. If the name is neither, myACmd stays Nothing and the next line fails once
-        ' On Error GoTo 0 is back in force.
+        ' command wins. If the name is neither, myACmd stays Nothing and nothing is opened.
         myACmd = adoxCatalog.Views(lisStoredQueries.SelectedItem).Command
         myACmd = adoxCatalog.Procedures(lisStoredQueries.SelectedItem).Command
         On Error GoTo 0
+        If myACmd Is Nothing Then Exit Sub
 
         mySQLText = myACmd.CommandText
         OpenRecordset(mySQLText)
@@ -180,11 +180,15 @@ Public Class frmDatei_EMail
         End If
 
         laMailCount.Text = "0"
+        If adoRSetMitgl IsNot Nothing AndAlso adoRSetMitgl.State = ADODB.ObjectStateEnum.adStateOpen Then adoRSetMitgl.Close()
         adoRSetMitgl = New ADODB.Recordset
         Try
             DBOpenADODBRecordSet(True, GloADOConn, adoRSetMitgl, SQL, True)
         Catch ex As Exception
             MessageBox.Show(SQL & vbNewLine & ex.Message, "Fehlerhafte Abfrage")
+            btnTest.Enabled = False
+            btnSendMail.Enabled = False
+            scrollRecordSet.Enabled = False
             Exit Sub
         End Try
 
@@ -330,6 +334,7 @@ Public Class frmDatei_EMail
         ' Sending always starts at the first record, whatever record is being previewed.
         adoRSetMitgl.MoveFirst()
 
+        SendWasCanceled = False
         EMailCount = adoRSetMitgl.RecordCount
         myfrmProgress = New frm_Progress
         myfrmProgress.Show()
@@ -489,6 +494,7 @@ Public Class frmDatei_EMail
         Next I
 
         laMailNr.Text = "0"
+        btnTest.Text = "Test"
 
     End Sub
 
