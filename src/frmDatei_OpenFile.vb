@@ -136,7 +136,7 @@ Public Class frmDatei_OpenFile
         End If
         If FileSave Then
             SaveFileDialog1.InitialDirectory = startVerzeichnis
-            OpenFileDialog1.Filter = AccessFileEnd
+            SaveFileDialog1.Filter = AccessFileEnd
             If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then FileName = SaveFileDialog1.FileName
         Else
             OpenFileDialog1.InitialDirectory = startVerzeichnis
