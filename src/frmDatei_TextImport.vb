@@ -41,6 +41,7 @@ Public Class frmDatei_TextImport
     ''' </summary>
     Dim FieldStart(MAXFLDIMPORT) As Short   'Speicherung der Feldbegrenzungsstellen
     Dim StoppGetRecords As Boolean          ' Loop wird beendet
+    Dim ImportLaeuft As Boolean             ' Import läuft gerade
     Dim DrawLine As Boolean                 'zeichne Linie 
     ''' <summary>
     ''' Holds a 1-based target column number per left-grid row, or 0 when the row is unlinked. Index
@@ -132,7 +133,7 @@ Public Class frmDatei_TextImport
             ' Fixed-width rule: a run of two or more blanks ends a field, and the next field
             ' starts at the first non-blank after the run. New starts go into FieldStart from
             ' index 2 on, capped at MAXFLDIMPORT.
-            Z = 1 : k = 0
+            Z = 1 : k = 0 : Record = BinaryRecord
             Do
                 k = InStr(FieldStart(Z), Record, "  ")
                 If k > 0 Then
@@ -231,6 +232,7 @@ Handles Me.Closed
 
         ' ImageIndex 4 and 5 mark locked steps, and clicking them does nothing. Step 3 is unlocked
         ' only by visiting step 2, and step 4 only by visiting step 3.
+        If ImportLaeuft Then tabSteps.SelectedIndex = 3 : Exit Sub
         If tabSteps.TabPages(tabSteps.SelectedIndex).ImageIndex > 3 Then Exit Sub
 
         Select Case tabSteps.SelectedIndex
@@ -306,6 +308,7 @@ Handles Me.Closed
                 i = UBound(FieldLinks, 1)
                 On Error GoTo 0      'kann die Liste neu geschrieben werden
                 If i = 0 Then ListReset()
+                If i > 0 And i < dgridLeft.Rows.Count Then ReDim Preserve FieldLinks(dgridLeft.Rows.Count)
 
                 'dgridleft und dgridright verfügbar machen
                 dgridLeft.Visible = True
@@ -361,7 +364,7 @@ Handles Me.Closed
             Record = StreamRecord("NEXT")
             ' VB treats Nothing as equal to "". So the end of the file and an empty line both end
             ' the listing here, and both overwrite the limit in texMaxDS.
-            If Record = "" Then texMaxDS.Text = Str(i - 1)
+            If Record = "" Then texMaxDS.Text = Str(i)
             If i >= Val(texMaxDS.Text) Then Record = "** EOF **"
         Loop Until Record = "** EOF **"
         Record = StreamRecord("CLOSE")
@@ -489,7 +492,7 @@ Handles Me.Closed
     Handles labFieldMark.MouseDown
         '--------------------------------------------------
 
-        ShowFieldSep(CShort(e.X - 6))
+        ShowFieldSep(CShort((e.X - 6) / 9.273 + 1))
 
         FieldsToSource()
 
@@ -579,7 +582,7 @@ Handles Me.Closed
         'Datei kann auch vom Typ ASCII sein. ( proceed)
 
         Dim Record As String = ""
-        Dim i As Short
+        Dim i As Integer
         Dim E850, EASC, EDOS, EUTF As System.Text.Encoding
 
         E850 = System.Text.Encoding.GetEncoding(852) 'Codepage 852: Central Europe (DOS)
@@ -587,7 +590,7 @@ Handles Me.Closed
         EDOS = System.Text.Encoding.Default          'the ANSI code page of the operating system 
         EUTF = System.Text.Encoding.UTF8             'für Anlauf 00 prüfen
 
-        ' Any failure, including more than 32767 lines overflowing i, returns "Fehler". Only
+        ' Any failure returns "Fehler". Only
         ' ShowBinary checks for that value.
         On Error GoTo 5
 
@@ -761,8 +764,8 @@ Handles Me.Closed
         If tabSteps.SelectedIndex = 2 Then
             myPen = New Pen(Color:=Color.Blue(), Width:=2)
 
-            Call CreateGraphics.Clear(SystemColors.Control)
             g = CreateGraphics()
+            g.Clear(SystemColors.Control)
 
             ' The left grid takes a third of the width and the right grid starts at twice that
             ' width minus 8, which leaves the middle third for the lines. Example: Width 916 gives
@@ -875,8 +878,9 @@ Handles Me.Closed
         dgridLeft.Rows.Clear()
 
         For i = 0 To RecFiZl - 1
-            dgridLeft.Rows.Add(i, dgridSource.Item(i + 1, scrollRecords.Value).Value)
+            dgridLeft.Rows.Add(i + 1, dgridSource.Item(i + 1, scrollRecords.Value).Value)
         Next i
+        MarkFields()
 
         laFootAkt.Text = Str(scrollRecords.Value)
     End Sub
@@ -907,14 +911,22 @@ Handles Me.Closed
 
     Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
         StoppGetRecords = False
-        ImportTextRecords(True)
+        Try
+            ImportTextRecords(True)
+        Finally
+            ImportLaeuft = False
+        End Try
 
     End Sub
 
     Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
 
         StoppGetRecords = False
-        ImportTextRecords(False)
+        Try
+            ImportTextRecords(False)
+        Finally
+            ImportLaeuft = False
+        End Try
 
     End Sub
     Private Sub ImportTextRecords(ByVal TEST As Boolean)
@@ -934,6 +946,7 @@ Handles Me.Closed
         Dim gefunden As Short = 0
 
         AnzRec = CInt(Val(StreamRecord("OPEN")))
+        ImportLaeuft = True
         ProgressBar1.Visible = True
 
         If chFirstRecord.Checked Then
@@ -957,7 +970,8 @@ Handles Me.Closed
                 ReDim Preserve kontoeinst(J)
                 FieldsGen()
                 adoZielRecSet.AddNew()
-                For i = 1 To RecFiZl
+                On Error GoTo 9
+                For i = 1 To Math.Min(RecFiZl, UBound(FieldLinks))
                     If FieldLinks(i) > 0 And RecField(i) <> "" Then
 
                         R = RecField(i)
@@ -1011,8 +1025,8 @@ Handles Me.Closed
 
                                 Case DataTypeEnum.adCurrency, DataTypeEnum.adNumeric
                                     ' CDec, CInt, CSng, CDbl and CDate use the current culture.
-                                    ' They throw on text they cannot convert, and no handler in
-                                    ' this method catches that.
+                                    ' They throw on text they cannot convert, and the handler at
+                                    ' the end of this method reports that.
                                     adoZielRecSet.Fields(K).Value = CDec(R)
                                 Case DataTypeEnum.adSmallInt
                                     adoZielRecSet.Fields(K).Value = CInt(R)
@@ -1101,6 +1115,7 @@ Handles Me.Closed
                         End If
                     End If
                 Next i
+                On Error GoTo 0
 
                 ' A test run and every Kassenbuch run discard the pending ADO row. Kassenbuch
                 ' records are collected in kontoeinst instead.
@@ -1161,7 +1176,7 @@ Handles Me.Closed
             Exit Sub
 
 
-            Msg = "Import von Datensatz Nr.:" & J & vbCrLf & _
+9:          Msg = "Import von Datensatz Nr.:" & J & vbCrLf & _
             "FeldTyp: " &
             DBFTypeConv("ADOType", "Klartext", CStr(adoZielRecSet.Fields(K).Type)) &
             vbCrLf & "Feldinhalt: " & R & vbCrLf &
@@ -1317,7 +1332,7 @@ Handles Me.Closed
         Z = X.GetNext : laFldSep.Text = Str(InValue(Z))
         FldSep = laFldSep.Text
 
-        radFiVari.Checked = Z <> ""
+        If FldSep <> 0 Then radFiVari.Checked = True Else radFiFix.Checked = True
 
         Z = X.GetNext : chFirstRecord.Checked = (Z = "Feldnamen")
 
