@@ -237,7 +237,7 @@ Public Class frmDruck
                 IFeld = ListI
             End If
         Next
-        IFeld = CStr(IFeld) + CStr(1)
+        IFeld = IFeld + 1
         For IDaten = (IFeld) To UBound(ListeObjekte)
             For ListI = IDaten To IFeld Step -1
                 ' The sort key is the bottom edge and then X, each padded to five digits, so
@@ -574,6 +574,7 @@ Public Class frmDruck
                         BoxOfPic = BoxOfImage
                     End If
                     e.Graphics.DrawImage(ImageObj1, BoxOfPic)
+                    ImageObj1.Dispose()
                 End If
                 If Mid(ObjTyp, 3) = "Ru" Then e.Graphics.ResetClip()
             End If
@@ -651,7 +652,7 @@ Public Class frmDruck
 
         Me.SaveFileDialog1.Title = "Drucktext in Datei schreiben"
         Me.SaveFileDialog1.Filter = "Datei (*.TXT)|*.TXT|Alle Dateien|*.*"
-        Me.SaveFileDialog1.ShowDialog()
+        If Me.SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim FileName As String = Me.SaveFileDialog1.FileName
         If Not FileName = "" Then
             PrintFile = New System.IO.StreamWriter(FileName, False, Module1.GloEncoding)
@@ -842,7 +843,7 @@ Public Class frmDruck
                     ' Decimals add their value and Int16/Int32 add theirs. Any other column type
                     ' adds 1 per record, so a sum over a text column counts rows. Empty values of
                     ' numeric columns are not added.
-                    If ObjTyp = "FFix" Or ObjTyp = "FVari" Then
+                    If ObjTyp = "FFix" Or ObjTyp = "FVar" Then
                         FeldArt = MyReader.GetFieldType(FeldNr).ToString
                         If FeldArt = "System.Boolean" Then
                             If UCase(FeldInhalt) = "TRUE" Then
