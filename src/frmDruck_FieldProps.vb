@@ -42,6 +42,7 @@ Public Class frmDruck_FieldProps
 
         texFeld.Font = newFont
         texFeld.Text = Conte
+        texFeld.ForeColor = Color.FromArgb(FColr)
 
         ' Checking a radio button here fires its CheckedChanged handler, which sets the highlight
         ' colour and assigns the same Objekt again.
@@ -115,7 +116,7 @@ Public Class frmDruck_FieldProps
         FontDialog1.ShowColor = True
 
         Dim txtFont As Font
-        txtFont = New Font(Me.Font, Me.Font.Style)
+        txtFont = New Font(texFeld.Font, texFeld.Font.Style)
 
         texFeld.Font = txtFont
 
