@@ -90,6 +90,7 @@ Public Class frmDruck_GrafProps
                 NewRekt = BildRekt
             End If
             e.Graphics.DrawImage(Bild, NewRekt)
+            If Bild IsNot picAccess.Image Then Bild.Dispose()
         End If
         '------------------------------------------------------------------
         ' Zeichnet bei Rahmen und Kreis, also am Anfang und bei Rahmen & Text
@@ -117,6 +118,7 @@ Public Class frmDruck_GrafProps
             e.Graphics.DrawString(Conte, font, brush, rect, format)    'Texte liegen grundsätzlich im Rechteck
             format.Dispose()
             font.Dispose()
+            brush.Dispose()
         End If
     End Sub
 
@@ -318,18 +320,19 @@ Public Class frmDruck_GrafProps
 
         If Objekt.Substring(0, 2) = "Bi" Then              'Wird für Bild UND QR_Code abgehandelt
             If Objekt.Substring(2, 1) = "Q" Then             'QR-Code
+                Dim QRArt As String = Objekt.Substring(3, 1)
                 ' The rectangle is checked before the QR button: its handler rewrites the suffix
                 ' to "Re", and checking radQRText or radQRDB afterwards rebuilds Objekt as "BiQT"
                 ' or "BiQD".
                 radRechteck.Checked = True
-                If Objekt.Substring(3, 1) = "T" Then         'Text als Code
+                If QRArt = "T" Then                          'Text als Code
                     radQRText.Checked = True
                 Else                                         'Feldinhalt als Code
                     radQRDB.Checked = True
                 End If
             ElseIf File.Exists(Euro) Then                    'Bild aus Datei
                 radBildDatei.Checked = True
-                texTextBild.Text = OptionGet("Ordner_Bilder")
+                texTextBild.Text = Euro
             Else                                             'Bild aus DB-Feld
                 radBildDB.Checked = True
             End If
