@@ -36,7 +36,7 @@ Public Class frmDruck_LineProps
 
         strLab = Objekt
         strLab &= ";FName=" & FName
-        strLab &= ";FAlig=1"
+        strLab &= ";FAlig=" & CStr(falig)
         ' CStr formats with the current culture, so 2.5 is written as "2,5" under German settings.
         strLab &= ";FSize=" & CStr(FSize)
         strLab &= ";FBold=" & CStr(FBold)
@@ -70,5 +70,10 @@ Public Class frmDruck_LineProps
         pen.Color = Color.FromArgb(PColr)
         pen.Width = PWidt
         e.Graphics.DrawLine(pen, 0, 4, picGrafik.Width, 4)
+    End Sub
+
+    Private Sub frmDruck_LineProps_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) _
+            Handles Me.FormClosed
+        pen.Dispose()
     End Sub
 End Class
