@@ -5,8 +5,8 @@ Public Class frmDruck_Neu
    Friend Liste As String
    ''' <summary>
    ''' Each If runs in turn, so a later match overrides an earlier one. Every panel is its own radio
-   ''' group and radMitglListe1 starts checked, so one button per visible panel can be checked at
-   ''' once.
+   ''' group and radMitglListe1 starts checked; checking a button clears the others in every panel,
+   ''' so only one button is checked at once.
    ''' </summary>
    Private Sub myOK_MyClick() Handles myOK.MyClick
 		If radMitglListe1.Checked Then Liste = GetNormListe("Mitglieder1")
@@ -33,6 +33,26 @@ Public Class frmDruck_Neu
       If RadMGVO.Checked Then Liste = GetNormListe("MGVO")
 
       DialogResult = Windows.Forms.DialogResult.OK
+   End Sub
+
+   Private Sub rad_CheckedChanged(sender As Object, e As EventArgs) Handles _
+      radMitglListe1.CheckedChanged, radMitglListe3.CheckedChanged, radBeiträge1.CheckedChanged,
+      radBeiträge2.CheckedChanged, radBeiträge3.CheckedChanged, radBeiträge4.CheckedChanged,
+      radBilder1.CheckedChanged, radBilder2.CheckedChanged, radMitglAll1.CheckedChanged,
+      radMitglAll2.CheckedChanged, radMitglAdress3.CheckedChanged, radMitglAdress4.CheckedChanged,
+      radMitglAusweis2.CheckedChanged, radMitglAusweis3.CheckedChanged, radKassenbuch.CheckedChanged,
+      radHPlan.CheckedChanged, radKPlan.CheckedChanged, radAbr.CheckedChanged, radAbrM.CheckedChanged,
+      radAbrMM.CheckedChanged, RadMGV.CheckedChanged, RadMGVO.CheckedChanged
+      Dim alle = {radMitglListe1, radMitglListe3, radBeiträge1, radBeiträge2, radBeiträge3, radBeiträge4,
+                  radBilder1, radBilder2, radMitglAll1, radMitglAll2, radMitglAdress3, radMitglAdress4,
+                  radMitglAusweis2, radMitglAusweis3, radKassenbuch, radHPlan, radKPlan, radAbr, radAbrM,
+                  radAbrMM, RadMGV, RadMGVO}
+      For Each r In alle
+         If r Is sender AndAlso Not r.Checked Then Return
+      Next
+      For Each r In alle
+         If r IsNot sender Then r.Checked = False
+      Next
    End Sub
 
    Private Sub myCL_MyClick() Handles myCL.MyClick
