@@ -343,6 +343,11 @@ Public Class frmHelp_Testdaten
                     progBar.Value = i / iEnd * 100
                 Next
                 Vrs.Close()
+            Else
+                Do While Not rs.EOF
+                    If rs(1).Value = "Wasser" Then StromWasser = rs(0).Value
+                    rs.MoveNext()
+                Loop
             End If
             rs.Close()
             DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT ID, Zählertyp FROM Zähler", False)
