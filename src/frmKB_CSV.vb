@@ -26,7 +26,7 @@ Public Class frmKB_CSV
             Datei = OpenFileDialog1.FileName
             Me.Text = Datei
 
-            Dim sR As New StreamReader(Datei, Enc)
+            Using sR As New StreamReader(Datei, Enc)
             Zeile = sR.ReadLine()
 
             Dim A() As String
@@ -40,7 +40,8 @@ Public Class frmKB_CSV
                     For B = 0 To UBound(A)
                         A(B) = Replace(A(B), Chr(34), "")
                     Next
-                    ' A line may hold at most six fields, one per grid column.
+                    ' Fields beyond the six grid columns are dropped.
+                    If UBound(A) >= dgridMT940.Columns.Count Then ReDim Preserve A(dgridMT940.Columns.Count - 1)
                     dgridMT940.Rows.Add(A)
                 End If
 
@@ -48,7 +49,7 @@ Public Class frmKB_CSV
                 Zeile = sR.ReadLine()
             Loop
 
-            sR.Close()
+            End Using
 
             Dim i1 As Int16
             For Each R As DataGridViewRow In dgridMT940.Rows
@@ -148,8 +149,8 @@ Public Class frmKB_CSV
         ' ends it.
         If dgridMT940.SelectedRows.Count <> 1 Then Return
         With dgridMT940.SelectedRows.Item(0)
-            ' Val of a header or text cell gives 0, so that row is not copied.
-            If Val(.Cells(ColumnMapping(2)).Value()) <> 0 Then
+            ' A header or text cell is not numeric, so that row is not copied.
+            If IsNumeric(.Cells(ColumnMapping(2)).Value()) AndAlso CDbl(.Cells(ColumnMapping(2)).Value()) <> 0 Then
 
                 Try
                     myfrmKB_Maske.dtpDatum.Value = .Cells(ColumnMapping(0)).Value()
