@@ -27,6 +27,7 @@ Public Class frmKB_DataGrid
     ''' option KB_Steuer.
     ''' </summary>
     Private ShowSteuer As String
+    Private DeletePosted As Boolean
 
     ''' <summary>
     ''' Reloads with the default query and restores the scroll position and selected row. At least
@@ -205,6 +206,7 @@ Public Class frmKB_DataGrid
         Dim SqlQuery As String
         Dim Mitglied As Boolean
         Dim Gruppe As Boolean
+        Dim GloTmpADORst As Recordset = Nothing
 
         SqlQuery = "SELECT * FROM [Buchparameter] ORDER BY ID"
         If GloServerSelected Then
@@ -224,7 +226,6 @@ Public Class frmKB_DataGrid
 
             On Error GoTo L1
 
-            Dim GloTmpADORst As Recordset
             GloTmpADORst = New Recordset
             DBOpenADODBRecordSet(True, GloADOConn, GloTmpADORst, SqlQuery, False)
             ' Windows Forms narrows a column to its MinimumWidth when given less; Mono throws.
@@ -238,6 +239,7 @@ Public Class frmKB_DataGrid
             Next
             GloTmpADORst.Close()
         End With
+L2:
         dgridKBuch.Columns(8).Visible = (ShowSteuer <> "")
         dgridKBuch.Columns(9).Visible = (ShowSteuer <> "")
         dgridKBuch.Columns(10).Visible = (ShowSteuer <> "")
@@ -252,10 +254,14 @@ Public Class frmKB_DataGrid
 
         dgridKBuch.Columns(6).Visible = Mitglied
         dgridKBuch.Columns(7).Visible = Gruppe
+        If Norm Then SetNormWidth(GridWidth)
         Exit Sub
 
 L1:
-        SetNormWidth(GridWidth)
+        On Error GoTo 0
+        If GloTmpADORst IsNot Nothing AndAlso (GloTmpADORst.State And ObjectStateEnum.adStateOpen) <> 0 Then GloTmpADORst.Close()
+        Norm = True
+        GoTo L2
     End Sub
 
     ''' <summary>
@@ -473,6 +479,8 @@ L1:
                     End If
                     GloADOConn.Execute(SQLString)
                     dgridKBuch.Rows.RemoveAt(dgridKBuch.SelectedRows(0).Index)
+                Else
+                    dgridKBuch.SelectedRows(0).Selected = False
                 End If
             Next
             ' Frage holds the answer from the last pass only.
@@ -624,6 +632,7 @@ L1:
             btnQuery.Enabled = True
 
         Else
+            KBQuery.Close()
             btnEdit.Enabled = False
             btnDelete.Enabled = False
             btnNewOrder.Enabled = False
@@ -700,7 +709,7 @@ L1:
             End If
         End If
 
-        If dgridKBuch(4, e.RowIndex).Value = "Anfangskassenstand" Then
+        If Convert.ToString(dgridKBuch(4, e.RowIndex).Value) = "Anfangskassenstand" Then
             dgridKBuch.Rows(e.RowIndex).DefaultCellStyle.BackColor = Color.LightBlue
         End If
 
@@ -732,6 +741,15 @@ L1:
     ''' The Delete key goes through the same confirmation and database delete as the button.
     ''' </summary>
     Private Sub dgridKBuch_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgridKBuch.UserDeletingRow
+        e.Cancel = True
+        If Not DeletePosted Then
+            DeletePosted = True
+            Me.BeginInvoke(New MethodInvoker(AddressOf DeletePostedRows))
+        End If
+    End Sub
+
+    Private Sub DeletePostedRows()
+        DeletePosted = False
         DeleteSelectedRows()
     End Sub
 
@@ -798,7 +816,7 @@ L1:
         n1 = InStr(LaHeadline1.Text, "=")
         If n1 = 0 Then n1 = 1
         n2 = InStr(n1, LaHeadline1.Text, " ")
-        If n1 > 0 And n2 > 0 Then s1 = s1 & Mid(LaHeadline1.Text, n1, n2)
+        If n1 > 0 And n2 > 0 Then s1 = s1 & Mid(LaHeadline1.Text, n1, n2 - n1)
         Me.Text = s1
 
         s1 = ""
