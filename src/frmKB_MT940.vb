@@ -29,6 +29,7 @@ Public Class frmKB_MT940
         Dim myDatei As String
         Dim myrepZeichen As String
         Dim neuerAuszug As Boolean
+        Dim zeileVorhanden As Boolean
 
         Sql = "SELECT * FROM Konto WHERE Bankleitzahl='"
 
@@ -44,6 +45,7 @@ Public Class frmKB_MT940
             FILE_NAME = OpenFileDialog1.FileName 'Filename aus Dialog
             Me.Text = FILE_NAME
             objFS = New System.IO.StreamReader(FILE_NAME, prefType) 'File lesen in Stream
+            Try
 
             user_inp = objFS.ReadLine() '1.Zeile einlesen in String
             Do While Not user_inp Is Nothing
@@ -109,8 +111,9 @@ Public Class frmKB_MT940
 
                                     'Ergänzende Angaben bei Folgestring :86
                                     user_inp = objFS.ReadLine()
-                                    ' Only the text is reset, so myGVC keeps the previous
-                                    ' booking's code when ":86:" is missing.
+                                    ' Text and code are reset, so a booking without ":86:"
+                                    ' gets no code.
+                                    myGVC = 0
                                     myPN = ""
                                     If Not user_inp Is Nothing Then
                                         If Strings.Left(user_inp, 4) = ":86:" Then
@@ -119,6 +122,8 @@ Public Class frmKB_MT940
                                             ' every occurrence of it in the rest becomes a space.
                                             myDatei = Mid(user_inp, 8, 1)
                                             myPN = Replace(Mid(user_inp, 9), myDatei, " ")
+                                        Else
+                                            zeileVorhanden = True 'Zeile im nächsten Durchlauf auswerten
                                         End If
                                     End If
 
@@ -128,7 +133,11 @@ Public Class frmKB_MT940
                                 End If
                             End If
 
-                            user_inp = objFS.ReadLine() 'nächste Zeile
+                            If zeileVorhanden Then
+                                zeileVorhanden = False
+                            Else
+                                user_inp = objFS.ReadLine() 'nächste Zeile
+                            End If
                             ' When the inner loop stops on a new ":25:" line, the flag keeps the
                             ' outer loop from reading past it, so that line is evaluated as the
                             ' next statement header.
@@ -143,7 +152,9 @@ Public Class frmKB_MT940
                 End If
             Loop
 
-            objFS.Close()
+            Finally
+                objFS.Close()
+            End Try
 
         End If
 
