@@ -222,7 +222,7 @@ Public Class frmKB_Maske
             rsKonto.Update()
         End If
 
-        If chMitglied.Checked Then rsKonto.Close()
+        If chMitglied.Checked Or chGruppe.Checked Then rsKonto.Close()
 
         DBOpenADODBRecordSet(True, GloADOConn, rsTable, "SELECT * FROM Abschnitt", False)
         BuAbschnitt = Name_to_ID(rsTable, coxAbschnitt.Text, False)
@@ -317,8 +317,21 @@ Public Class frmKB_Maske
         Try
             GloADOConn.Execute(MCmd)
         Catch ex As Exception
-            ' The failed statement is shown with the error. The grid refresh below still runs.
+            ' The failed statement is shown with the error. The account value and the input are
+            ' restored and the form stays open.
             ErrorHandler("Buchen", Err.Description & vbCrLf & vbCrLf & MCmd)
+            If (chMitglied.Checked Or chGruppe.Checked) And chKonto.Checked Then
+                DBOpenADODBRecordSet(False, GloADOConn, rsKonto, "SELECT " & bez & ", [" & coxKonten.Text & "] FROM " & tabelle & " WHERE " & bez & "=" & InValue(coxMitgl.Text), False)
+                If rsKonto.RecordCount > 0 Then
+                    rsKonto.Fields(1).Value = wert
+                    rsKonto.Update()
+                End If
+                rsKonto.Close()
+            End If
+            texFolge.Text = BuFolge
+            MyTexZweck.MyText = BuVerwendungszweck
+            MyTexBetrag.MyText = BuBetrag
+            Exit Sub
         End Try
         If myfrmKB_DataGrid IsNot Nothing Then
             myfrmKB_DataGrid.KBRequery()
@@ -456,6 +469,7 @@ Public Class frmKB_Maske
                 End If
             End If
         Next
+        rsKonten.Close()
         If coxKonten.Items.Count > 0 Then coxKonten.SelectedIndex = 0
         KontoFinden()
     End Sub
