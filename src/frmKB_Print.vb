@@ -70,6 +70,7 @@ Public Class frmKB_Print
             GruppFound = False
             ' Every record is read once to see whether any booking has a member or group number.
             ' This decides whether that column is printed.
+            If adoRSetKB.EOF = False Then
             Do
                 If adoRSetKB.Fields("MNr").Value IsNot DBNull.Value Then MitglFound = True
                 If adoRSetKB.Fields("GNr").Value IsNot DBNull.Value Then GruppFound = True
@@ -80,6 +81,7 @@ Public Class frmKB_Print
             adoRSetKB.MoveLast()
             LastFolgeNummer = adoRSetKB.Fields(2).Value
             adoRSetKB.MoveFirst()
+            End If
         End If
     End Sub
 
@@ -93,6 +95,7 @@ Public Class frmKB_Print
         If texVereinsname.Text <> "" Then OptionPut("KB_Name", texVereinsname.Text)
         On Error Resume Next
         adoRSetKB.Close()
+        adoKonto.Close()
     End Sub
 
     Private Sub Me_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
@@ -143,6 +146,7 @@ Public Class frmKB_Print
             ' Each copy is a separate print job. Each job raises BeginPrint, which starts the page
             ' counting again.
             For NrCopys As Short = 1 To PrintDialog1.PrinterSettings.Copies
+                PrintDialog1.PrinterSettings.Copies = 1
                 PrintDialog1.Document.Print()
             Next
         End If
@@ -196,7 +200,7 @@ Public Class frmKB_Print
                 ' The page height in lines, minus 3 for the header rows. For example, DocH 1000
                 ' with LineH 20 gives 50 - 3 = 47 rows.
                 RecPerPage = MyPrint.DocH \ MyPrint.LineH - 3
-                LastPage = RCountKB \ RecPerPage + 1
+                LastPage = (RCountKB - 1) \ RecPerPage + 1
             End If
             If radKBuch.Checked Then
                 RecPerPage = MyPrint.DocH \ MyPrint.LineH - 3
@@ -204,8 +208,8 @@ Public Class frmKB_Print
                 ' example, RCountHP 9 gives 10 \ 2 + 2 = 7 lines.
                 If chPlusPos.Checked Then RecPerPage -= (RCountHP + 1) \ 2 + 2
                 If chPlusKto.Checked Then RecPerPage -= (RCountKP + 1) \ 2 + 2
-                ' For example, 100 bookings at 47 per page give 100 \ 47 + 1 = 3 pages.
-                LastPage = RCountKB \ RecPerPage + 1
+                ' For example, 100 bookings at 47 per page give (100 - 1) \ 47 + 1 = 3 pages.
+                LastPage = (RCountKB - 1) \ RecPerPage + 1
                 ' With fewer than 5 booking rows left per page, the print job is cancelled.
                 If RecPerPage < 5 Then
                     MessageBox.Show("Auf der Seite bleibt kein Platz für Buchungen.", "Kassenbuch drucken", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -572,12 +576,12 @@ Public Class frmKB_Print
 
                 For i = FirstRecKB To LastRecKB
                     If SeitenNr >= FirstPrintPage And SeitenNr <= LastPrintPage Then
-                        If i <= KPRecInSpalte Then
+                        If i - FirstRecKB < KPRecInSpalte Then
                             MyPrint.PosX = PrintDocument1.DefaultPageSettings.Margins.Left
-                            MyPrint.PosY = MittePos + MyPrint.LineH * i
+                            MyPrint.PosY = MittePos + MyPrint.LineH * (i - FirstRecKB + 1)
                         Else
                             MyPrint.PosX = PrintDocument1.DefaultPageSettings.Margins.Left + MyPrint.DocW / 2
-                            MyPrint.PosY = MittePos + MyPrint.LineH * (i - KPRecInSpalte)
+                            MyPrint.PosY = MittePos + MyPrint.LineH * ((i - FirstRecKB) - KPRecInSpalte + 1)
                         End If
                         MyPrint.OType = "Auto"
                         MyPrint.RectW = MyPrint.ChrW * 4
@@ -624,6 +628,9 @@ Public Class frmKB_Print
     End Sub
 
     Private Sub PrintDocHPlan_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocHPlan.BeginPrint
+        ' The budget plan uses PrintDocument1's page settings, which are the ones set by page
+        ' setup and saved under "KB".
+        PrintDocHPlan.DefaultPageSettings = PrintDocument1.DefaultPageSettings
         PrintInit = True
     End Sub
 
@@ -638,9 +645,6 @@ Public Class frmKB_Print
         MyPrint.PrintToFile = checkDatei.Checked
         If PrintInit Then
             MyPrint.PrintDoc = PrintDocHPlan
-            ' The budget plan uses PrintDocument1's page settings, which are the ones set by page
-            ' setup and saved under "KB".
-            PrintDocHPlan.DefaultPageSettings = PrintDocument1.DefaultPageSettings
 
             ' The page height in lines, minus 4 for the title and header lines.
             RecPerPage = MyPrint.DocH \ MyPrint.LineH - 4
@@ -729,8 +733,8 @@ Public Class frmKB_Print
         Next
         StartRec = LastRecHP + 1
 
-        ' More pages follow while the last printed entry is before RCountHP.
-        If LastRecHP < RCountHP Then
+        ' More pages follow while the last printed entry is before RCountHP + 1, the total.
+        If LastRecHP <= RCountHP Then
             e.HasMorePages = True
         Else
             e.HasMorePages = False
