@@ -88,8 +88,8 @@ Public Class frmKB_Query
 
         'Test
         myQuery = BuildSQL()
-        ' A query that finds nothing is not kept, so the default query stays in force.
-        If TestQuery(myQuery) = 0 Then
+        ' A query that finds nothing or is faulty is not kept, so the default query stays in force.
+        If TestQuery(myQuery) <= 0 Then
             MessageBox.Show("Keine Buchung gefunden.", "Buchungen auswählen", MessageBoxButtons.OK, MessageBoxIcon.Information)
             GloKBQuery = ""
         Else
@@ -156,6 +156,9 @@ Public Class frmKB_Query
         DBOpenADODBRecordSet(True, GloADOConn, rsAS, "SELECT * FROM Abschnitt", False)
         AS_ID = Name_to_ID(rsAS, coxAS.Text, False)
         rsAS.Close()
+        If rad2Position.Checked Or rad2Konto.Checked Then
+            FillComboBox()
+        End If
 
     End Sub
 
@@ -196,7 +199,7 @@ Public Class frmKB_Query
             End If
             DBOpenADODBRecordSet(True, GloADOConn, rsKtoPosMit, KontoSelect, False)
 
-            Do
+            Do Until rsKtoPosMit.EOF
                 If rad1All.Checked Then
                     tmpWas = rsKtoPosMit.Fields("NameI").Value
                 Else
@@ -210,7 +213,7 @@ Public Class frmKB_Query
                     coxAuswahl.Items.Add(tmpWas)
                 End If
                 rsKtoPosMit.MoveNext()
-            Loop Until rsKtoPosMit.EOF
+            Loop
             rsKtoPosMit.Close()
             ' rsHelp is opened only in the per-section branch.
             If Not rad1All.Checked Then
@@ -222,8 +225,8 @@ Public Class frmKB_Query
             ComboFillMitglGrupp(coxAuswahl, True, False)
         End If
 
-        ' The list must hold at least one entry here.
-        coxAuswahl.SelectedIndex = 0
+        ' The first entry is selected when the list has any.
+        If coxAuswahl.Items.Count > 0 Then coxAuswahl.SelectedIndex = 0
 
         Visible_Controls()
 
@@ -231,7 +234,13 @@ Public Class frmKB_Query
 
     Private Sub Visible_Controls()
         'Sichtbarkeit der Controlls abhängig von Radiobutton
+        coxAS.Visible = rad1KB.Checked
+        laVon.Visible = rad1Datum.Checked
+        laBis.Visible = rad1Datum.Checked
+        dtPickVon.Visible = rad1Datum.Checked
+        dtPickBis.Visible = rad1Datum.Checked
         If checkNULL.Checked Or checkNOTNULL.Checked Then
+            chGenau.Visible = False
             laSuchen.Visible = False
             laWonach.Visible = False
             coxAuswahl.Visible = False
@@ -239,11 +248,6 @@ Public Class frmKB_Query
             MyTexZweck.Visible = False
             Exit Sub
         End If
-        coxAS.Visible = rad1KB.Checked
-        laVon.Visible = rad1Datum.Checked
-        laBis.Visible = rad1Datum.Checked
-        dtPickVon.Visible = rad1Datum.Checked
-        dtPickBis.Visible = rad1Datum.Checked
         coxAuswahl.Visible = False
         laSuchen.Visible = False
         laWonach.Visible = False
