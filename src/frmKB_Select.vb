@@ -41,18 +41,22 @@ Public Class frmKB_Select
     Private Sub btnLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLöschen.Click
 
         If MessageBox.Show("Wollen Sie wirklich das gewählte Kassenbuch löschen?", "Kassenbuch " & coxBücher.Text & " löschen", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+            Dim DelActive As Boolean = False
             adoRSet.MoveFirst()
             Do While Not adoRSet.EOF
                 If adoRSet.Fields("NameI").Value = coxBücher.Text Then
+                    If adoRSet.Fields("ID").Value = GloKBAbschnitt Then DelActive = True
                     adoRSet.Delete(ADODB.AffectEnum.adAffectCurrent)
                     Exit Do
                 End If
                 adoRSet.MoveNext()
             Loop
             ' The recordset is sorted by NameI descending, so the book with the alphabetically
-            ' smallest name becomes the active one after a delete.
-            adoRSet.MoveLast()
-            GloKBAbschnitt = adoRSet.Fields("ID").Value
+            ' smallest name becomes the active one after the active book is deleted.
+            If DelActive Then
+                adoRSet.MoveLast()
+                GloKBAbschnitt = adoRSet.Fields("ID").Value
+            End If
         End If
         ' This runs even when the user answers No.
         adoRSet.Requery()
