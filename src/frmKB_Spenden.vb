@@ -400,6 +400,7 @@ Nextds:
         Dim adoRSet As New ADODB.Recordset
         DBOpenADODBRecordSet(False, GloADOConn, adoRSet, "SELECT * FROM Zuwendungen", False)
         CountZuw = adoRSet.RecordCount
+        adoRSet.Close()
     End Function
 
     Private Sub btnDTAUS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDTAUS.Click
@@ -729,8 +730,9 @@ Nextds:
         SaveFileDialog1.Filter = "Zuwendungsdatei (*.TXT)|*.TXT"
         SaveFileDialog1.InitialDirectory = PathName(GloDBLocalOrServer)
 
-        SaveFileDialog1.ShowDialog()
-        texFName.Text = PathNameShort(SaveFileDialog1.FileName)
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
+            texFName.Text = PathNameShort(SaveFileDialog1.FileName)
+        End If
 
     End Sub
 
@@ -915,7 +917,7 @@ Schleife1:
 
                 End While
 
-                If MitgliedMax < MaxZeilen Then SerienbriefDaten += StrDup(MaxZeilen - adoRSetV.RecordCount, ";")
+                If adoRSetV.RecordCount < MaxZeilen Then SerienbriefDaten += StrDup(MaxZeilen - adoRSetV.RecordCount, ";")
                 If Not checkSingleDS.Checked Then SerienbriefDaten += vbCrLf
 
                 adoRSetV.Close()
