@@ -44,7 +44,7 @@ Public Class frmKB_Statistik
         MyRec.Close()
         ' FindString returns -1 when the saved value is missing. The first account is chosen only
         ' if the list has entries.
-        coxEinzug.SelectedIndex = coxEinzug.FindString(OptionGet("ST4_LastHP"))
+        coxEinzug.SelectedIndex = coxEinzug.FindString(OptionGet("ST4_LastZU"))
         If coxEinzug.Items.Count > 0 And coxEinzug.SelectedIndex < 0 Then
             coxEinzug.SelectedIndex = 0
         End If
@@ -84,6 +84,7 @@ Public Class frmKB_Statistik
         ' empty result the grid stays cleared, gets no "Summe:" row, and the count labels keep
         ' their old text.
         If MyRec.RecordCount = 0 Then
+            MyRec.Close()
             Exit Sub
         End If
         Do
@@ -192,11 +193,8 @@ Public Class frmKB_Statistik
             PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
 
             'Druckdokument öffnen und drucken
-            Dim p As Short
-            ' Print() runs once for each requested copy.
-            For p = 1 To PrintDialog1.PrinterSettings.Copies
-                PrintDialog1.Document.Print()
-            Next
+            ' A single Print() call prints all requested copies.
+            PrintDialog1.Document.Print()
         End If
     End Sub
 
