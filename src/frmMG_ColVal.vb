@@ -65,8 +65,8 @@ Partial Public Class frmMG_ColVal
 
     Private Sub NumUpDownChanged()
 
-        ' A value that does not convert skips only its own line, so the preview keeps the previous
-        ' NewDec or NewInt, and SetOneRow would write that.
+        ' A value that does not convert skips only its own line; typed text that does not convert
+        ' keeps the row's old value, so SetOneRow writes nothing new.
         On Error Resume Next
 
         Dim NewString As String
@@ -89,7 +89,9 @@ Partial Public Class frmMG_ColVal
                 If NewString = "" Then NewString = "0"
                 OldDec = NewString
                 OldString = Format(OldDec, "#0.00")
+                Err.Clear()
                 TextDec = TextBox1.Text
+                If Err.Number <> 0 Then NewDec = OldDec : NewText = OldString : Exit Select
 
                 If radErsetzen.Checked Then NewDec = TextDec
                 If radPlus.Checked Then NewDec = OldDec + TextDec
@@ -102,7 +104,9 @@ Partial Public Class frmMG_ColVal
                 If NewString = "" Then NewString = "0"
                 OldInt = CInt(NewString)
                 OldString = Format(OldInt, "#0")
+                Err.Clear()
                 TextInt = CInt(TextBox1.Text)
+                If Err.Number <> 0 Then NewInt = OldInt : NewText = OldString : Exit Select
 
                 If radErsetzen.Checked Then NewInt = TextInt
                 If radPlus.Checked Then NewInt = OldInt + TextInt
@@ -201,6 +205,7 @@ Partial Public Class frmMG_ColVal
             If myfrmDB_DataGrid.ErrorCancel Then Exit For
         Next
         'alte Anzeige zurückstellen
+        NumUpDown.Value = 1
         myfrmDB_DataGrid.ItemRow = 1
     End Sub
 
