@@ -92,9 +92,9 @@ Public Class frmMG_Maske
 
                     Do
                         RecNr = RecNr + Step_Renamed
-                        ' Position RecMax itself is never visited; the loop ends when the counter
-                        ' reaches 0 or RecMax.
-                        If RecNr > 0 And RecNr < RecMax Then
+                        ' Position RecMax is visited too; the loop ends when the counter reaches
+                        ' 0 or RecMax.
+                        If RecNr > 0 And RecNr <= RecMax Then
                             adoRSet.AbsolutePosition = RecNr
                             If (Step_Renamed = 1) And (UCase(adoRSet.Fields.Item(MaskKFlds(1)).Value) > KeyChar) Then
                                 Exit Do
@@ -103,7 +103,7 @@ Public Class frmMG_Maske
                                 Exit Do
                             End If
                         End If
-                    Loop Until (RecNr = 0) Or (RecNr = RecMax)
+                    Loop Until (RecNr <= 0) Or (RecNr >= RecMax)
 
                     SetFieldValues()
                     RSetChanged = False
@@ -489,7 +489,7 @@ Public Class frmMG_Maske
 
         For Each bo As Control In Panel1.Controls
             'Labels sind immer Textboxen oder Memos zugeordnet
-            If (Strings.Left(bo.Name, 2) = "La") Or (Strings.Left(bo.Name, 2) = "Te") Then
+            If (Strings.Left(bo.Name, 2) = "La") Or (Strings.Left(bo.Name, 2) = "Te") Or (Strings.Left(bo.Name, 2) = "Co") Then
                 bo.Visible = False
             End If
         Next
@@ -1051,9 +1051,9 @@ Public Class frmMG_Maske
     End Sub
 
     Private Sub TBox_MyPageEnd()
-        ' Maximum can exceed the record count by LargeChange - 1 (see SetScroll). The EOF check in
-        ' scrollRecordSet_ValueChanged covers a position past the end.
-        scrollRecordSet.Value = scrollRecordSet.Maximum
+        ' Maximum can exceed the record count by LargeChange - 1 (see SetScroll), so the last
+        ' value the scroll bar can reach is used.
+        scrollRecordSet.Value = scrollRecordSet.Maximum - scrollRecordSet.LargeChange + 1
     End Sub
 
     Private Sub TBox_MyPageHome()
@@ -1164,7 +1164,7 @@ Public Class frmMG_Maske
                         End If
                         If Len(NewPicName) > Len(PicDir) Then
                             If Strings.Left(NewPicName, Len(PicDir)) = PicDir Then
-                                ActPicName = Mid(NewPicName, Len(PicDir) + 2)
+                                ActPicName = Mid(NewPicName, Len(PicDir) + 1).TrimStart("\"c, "/"c)
                                 TBox(Index).MyText = ActPicName
                                 LastPicFNum = Index
                                 LastFNum = Index
@@ -1177,17 +1177,19 @@ Public Class frmMG_Maske
                         Exit Sub
                     End If
                 End If
-                If (Dir(PicDir & ActPicName, FileAttribute.Normal) = "") Then
+                If (Dir(System.IO.Path.Combine(PicDir, ActPicName), FileAttribute.Normal) = "") Then
                     picBox.Visible = False
                     TBox(Index).Visible = True
                 Else
-                    PicPath = PicDir & ActPicName
+                    PicPath = System.IO.Path.Combine(PicDir, ActPicName)
                     picBox.Visible = False
                     picBox.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
                     ' AutoSize makes picBox take the image's size, which gives the aspect ratio.
                     ' The picture then fits the text box. A 400x200 image (Faktor 2) is shown
                     ' 200x100 in a 300x100 box and 100x50 in a 100x100 box.
+                    Dim OldImage As System.Drawing.Image = picBox.Image
                     picBox.Image = System.Drawing.Image.FromFile(PicPath)  'Wichtig: Versucht Größe einzulesen
+                    If OldImage IsNot Nothing Then OldImage.Dispose()
                     With TBox(Index)  'Faktor=Bildbreite zur Bildhöhe
                         Faktor = picBox.Width / picBox.Height
                         If (.Width / .Height) > Faktor Then
