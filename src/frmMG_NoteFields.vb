@@ -139,8 +139,7 @@ Public Class frmMG_NoteFields
         SaveFileDialog1.Title = "Textdatei als Adressdatei für Serienbriefe"
         SaveFileDialog1.Filter = "Notizen (*.TXT)|*.TXT"
         SaveFileDialog1.InitialDirectory = PathName(GloDBLocalOrServer)
-        SaveFileDialog1.ShowDialog()
-        texFName.Text = SaveFileDialog1.FileName
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then texFName.Text = SaveFileDialog1.FileName
 
     End Sub
 
