@@ -189,6 +189,7 @@ Public Class frmMG_Query
         ' Prüfen auf gültige Integer-Werte
         If (labOperandHelp.Text = "Ganze Zahl") AndAlso _
                InStr("0123456789", CStr(e.KeyChar)) = 0 AndAlso _
+               e.KeyChar <> ChrW(8) AndAlso _
                       (Me.texOperand.Text <> "") Then '8 = BackSpace = delete one character
             ' The queued backspace arrives after the typed non-digit and removes it. The check
             ' applies only once the box already holds text.
@@ -299,6 +300,8 @@ Public Class frmMG_Query
         ' Verknüpfung
         If SQLA = "" Then
             SQLNeu = PartA
+        ElseIf PartA = "keine" Then
+            SQLNeu = SQLA
         Else
             SQLNeu = "(" & SQLA
             If O Then SQLNeu = SQLNeu & " OR " Else SQLNeu = SQLNeu & " AND "
@@ -385,6 +388,8 @@ Public Class frmMG_Query
             If Me.coxOperator.Text = "LIKE" And _
                    InStr(Me.texOperand.Text, "*") = 0 Then
                 OperandValue = "%" & OperandValue & "%"
+            ElseIf Me.coxOperator.Text = "LIKE" Then
+                OperandValue = OperandValue.Replace("*", "%")
             End If
             ' Text bei Text-Operanden inklusive '
             If Me.labOperandHelp.Text = "Text" Then OperandValue = "'" & OperandValue & "'"
@@ -409,11 +414,11 @@ Public Class frmMG_Query
             If Me.checkSort1.Checked Then PartO = PartO & " DESC"
         End If
         If coxSort2.Text <> "" Then
-            PartO = PartO & ", " & FieldForm(coxSort2.Name, coxSort2.Text)
+            If PartO = "keine" Then PartO = FieldForm(coxSort2.Name, coxSort2.Text) Else PartO = PartO & ", " & FieldForm(coxSort2.Name, coxSort2.Text)
             If Me.checkSort2.Checked Then PartO = PartO & " DESC"
         End If
         If coxSort3.Text <> "" Then
-            PartO = PartO & ", " & FieldForm(coxSort3.Name, coxSort3.Text)
+            If PartO = "keine" Then PartO = FieldForm(coxSort3.Name, coxSort3.Text) Else PartO = PartO & ", " & FieldForm(coxSort3.Name, coxSort3.Text)
             If Me.checkSort3.Checked Then PartO = PartO & " DESC"
         End If
         BuildPart_ORDER = PartO
@@ -583,8 +588,8 @@ DBError:
                 Me.lisStoredQueries.Items.Add(QueryNames(0, I))
             End If
         Next
+        Me.lisStoredQueries.Enabled = (Me.lisStoredQueries.Items.Count > 0)
         If Me.lisStoredQueries.Items.Count > 0 Then
-            Me.lisStoredQueries.Enabled = True
             Me.lisStoredQueries.SelectedIndex = 0
         End If
         ' Delete is offered only while the list is enabled.
