@@ -61,7 +61,8 @@ Public Class frmMG_SOLLmIST
 
         DBOpenMyADODBConn(GloADOConn, GloDBLocalOrServer)
         DBOpenADODBRecordSet(False, GloADOConn, myRS, GetMGSelectedQuery(1, True, TableName), False)
-        Do
+        Try
+        Do Until myRS.EOF
             If Not IsDBNull(myRS.Fields(cBTG).Value) Then
                 cSoll = myRS.Fields(cBTG).Value
                 If IsDBNull(myRS.Fields(cKTO).Value) Then
@@ -81,8 +82,10 @@ Public Class frmMG_SOLLmIST
                 DBExecuteCommand(CmdS, False, False)
             End If
             myRS.MoveNext()
-        Loop Until myRS.EOF
-        myRS.Close()
+        Loop
+        Finally
+            myRS.Close()
+        End Try
         MessageBox.Show("FERTIG!", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
         If myfrmDB_DataGrid IsNot Nothing Then myfrmDB_DataGrid.AdapterFill()
         If myfrmDB_Maske IsNot Nothing AndAlso myfrmDB_Maske.Visible Then myfrmDB_Maske.Hide()
