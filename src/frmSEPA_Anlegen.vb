@@ -375,6 +375,8 @@ Public Class frmSEPA_Anlegen
         'Dateinamen ermitteln
         ExportFileDateiname = GetSEPAFiles()
         If ExportFileDateiname = "" Then Exit Sub
+        ExportFileDateiname = SEPAOverwrite(ExportFileDateiname)
+        If ExportFileDateiname = "" Then Exit Sub
 
         labFileName.Text = FileNameOnly(ExportFileDateiname) & " Lastschriften"
 
@@ -394,7 +396,15 @@ Public Class frmSEPA_Anlegen
 
         II = DTable.Rows.Count
         Count_SeqType()
-        RCURSum = Format(CDec(laRCURSum.Text), "######0.00").Replace(",", ".")
+        Dim AnzRCUR As Int16 = 0
+        Dim SumRCUR As Decimal = 0
+        For Each SumRow As DataRow In DTable.Rows
+            If SumRow(3) > 0 Then
+                AnzRCUR = AnzRCUR + 1
+                SumRCUR = SumRCUR + SumRow(3)
+            End If
+        Next
+        RCURSum = Format(SumRCUR, "######0.00").Replace(",", ".")
         '
         Dim FileDRow As DataRow
         Dim AssRow As Integer
@@ -407,7 +417,8 @@ Public Class frmSEPA_Anlegen
         Dim FileDIBAN As String
 
         Dim ExportFileDSSEPA As New StreamWriter(ExportFileDateiname, False, New UTF8Encoding(False))
-        Call WriteExportFile_Head(ExportFileDSSEPA, "RCUR", II, RCURSum)
+        Try
+        Call WriteExportFile_Head(ExportFileDSSEPA, "RCUR", AnzRCUR, RCURSum)
         teZwck.Text = Microsoft.VisualBasic.Left(teZwck.Text, 69)
         ProgressBar1.Visible = True
 
@@ -467,7 +478,10 @@ Public Class frmSEPA_Anlegen
         Next AssRow
 
         Call WriteExportFile_Foot(ExportFileDSSEPA)
-        laRCURAnz.Text = CStr(II) & " Lastschriften"
+        Finally
+            ExportFileDSSEPA.Close()
+        End Try
+        laRCURAnz.Text = CStr(AnzRCUR) & " Lastschriften"
 
         CodeAbs = "Der Dateiname ist:" & vbCrLf & ExportFileDateiname & " mit " & laRCURAnz.Text
 
@@ -762,7 +776,7 @@ Public Class frmSEPA_Anlegen
             ADORSet.Requery()
             laCount.Text = ADORSet.RecordCount
         End If
-        If ADORSet.RecordCount = 0 Then Exit Sub
+        If ADORSet.RecordCount = 0 Then ADORSet.Close() : Exit Sub
         ADORSet.MoveFirst()
 
         StatiBtg = 0
@@ -817,6 +831,7 @@ Public Class frmSEPA_Anlegen
 
         MessageBox.Show(TText, "Beitragseinzugsstatistik",
                         MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ADORSet.Close()
 
         btnKtoBerichtigen.Enabled = False
         FileWasRead = False
@@ -824,6 +839,7 @@ Public Class frmSEPA_Anlegen
 MyError1:
         MessageBox.Show("Mitgliederauswahl fehlgeschlagen.", "Beitragseinzug",
                         MessageBoxButtons.OK, MessageBoxIcon.Error)
+        If ADORSet.State = ObjectStateEnum.adStateOpen Then ADORSet.Close()
     End Sub
 
     Private Function GetSEPAEinzugsdaten(ByVal adoRSet As Recordset, ByVal SOLLF As String, ByVal ISTF As String,
@@ -855,7 +871,7 @@ MyError1:
             If GloKeyF(16) > 0 Then If Not IsDBNull(adoRSet.Fields(GloKeyF(16)).Value) Then .MNrZahler = adoRSet.Fields(GloKeyF(16)).Value 'Abweichender Zahler
             If GloKeyF(14) > 0 Then .Kontoinhaber = .Kontoinhaber & adoRSet.Fields(GloKeyF(14)).Value 'Kontoinhaber
             If GloKeyF(11) > 0 Then .VerwZweck = .VerwZweck & adoRSet.Fields(GloKeyF(11)).Value
-            If .MNrZahler < 0 Then
+            If .MNrZahler <= 0 Then
                 .IBAN = .IBAN & adoRSet.Fields(GloKeyF(19)).Value
                 .BIC = .BIC & adoRSet.Fields(GloKeyF(20)).Value
                 .DOS = .DOS & adoRSet.Fields(GloKeyF(24)).Value
@@ -866,7 +882,7 @@ MyError1:
                     .VNZahler = "" & adoRSetc.Fields(GloKeyF(2)).Value
                     .IBAN = .IBAN & adoRSetc.Fields(GloKeyF(19)).Value
                     .BIC = .BIC & adoRSetc.Fields(GloKeyF(20)).Value
-                    .DOS = .DOS & adoRSet.Fields(GloKeyF(24)).Value
+                    .DOS = .DOS & adoRSetc.Fields(GloKeyF(24)).Value
                 Else    ' MNr existiert nicht
                     .MNrZahler = -2
                 End If
@@ -1070,6 +1086,7 @@ MyError1:
                                        ButtName,
                                MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then
                     GloADOConn.RollbackTrans()
+                    adoRSetc.Close()
                     Exit For
                 End If
             Else
@@ -1108,6 +1125,7 @@ MyError1:
             Application.DoEvents()
         Next II
         adoRSetZahlungsvorgang.Close()
+        adoRSetMG.Close()
         ProgressBar1.Visible = False
         If Not myfrmDB_DataGrid Is Nothing Then
             myfrmDB_DataGrid.Close()
@@ -1180,13 +1198,14 @@ MyError1:
         For IX = 0 To II - 1
             Dim MRow As Int16
             MRow = dgridSEPA.SelectedRows(IX).Index
-            dgridSEPA(4, MRow - 1).Value = dgridSEPA(4, MRow - 1).Value + _
-                dgridSEPA(4, MRow).Value
-            dgridSEPA(4, MRow).Value = 0
-            TText = dgridSEPA(5, MRow - 1).Value
+            If MRow = 0 Then Continue For
+            dgridSEPA(3, MRow - 1).Value = dgridSEPA(3, MRow - 1).Value + _
+                dgridSEPA(3, MRow).Value
+            dgridSEPA(3, MRow).Value = 0
+            TText = dgridSEPA(4, MRow - 1).Value
             If TText <> "" Then TText = TText & "+"
-            TText = TText & dgridSEPA(5, MRow).Value
-            dgridSEPA(5, MRow - 1).Value = Microsoft.VisualBasic.Left(TText, 69)
+            TText = TText & dgridSEPA(4, MRow).Value
+            dgridSEPA(4, MRow - 1).Value = Microsoft.VisualBasic.Left(TText, 69)
         Next IX
         AnzahlDS()
     End Sub
