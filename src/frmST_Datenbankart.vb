@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 Imports ADODB
 Public Class frmST_Datenbankart
+	Private bezirkAngelegt As Boolean
 	Private Sub myCL_MyClick() Handles myCL.MyClick
         Me.Close()
 		
@@ -47,6 +48,7 @@ Public Class frmST_Datenbankart
 		Zaehler = InStr(GloDatenbankart, "Z") > 0
 		Haushalt = InStr(GloDatenbankart, "H") > 0
 		Bezirk = InStr(GloDatenbankart, "G") > 0
+		bezirkAngelegt = Bezirk
 
 		radMitglieder.Checked = Mitglieder
 		radKassenbuch.Checked = Kassenbuch
@@ -96,6 +98,7 @@ Public Class frmST_Datenbankart
         If checkHaushaltsbuch.Enabled And checkHaushaltsbuch.Checked Then GloDatenbankart = GloDatenbankart & "H"
 
         If checkBezirk.Enabled And checkBezirk.Checked Then
+            If Not bezirkAngelegt OrElse GloKeyF(25) = -1 Then
             Dim cat As ADOX.Catalog
             cat = New ADOX.Catalog
             If GloKeyF(25) = -1 Then
@@ -135,10 +138,12 @@ Public Class frmST_Datenbankart
                 If rs.RecordCount = 1 Then
                     rs.Fields(10).Value = 0    'Poskorrektur
                     rs.Update()
-                    rs.Close()
                 End If
+                rs.Close()
             End If
 
+            bezirkAngelegt = True
+            End If
             ' Letters are appended in a fixed order, so a full choice reads "MKZHG".
             GloDatenbankart = GloDatenbankart & "G"
         End If
