@@ -289,6 +289,7 @@ Public Class frmST_EMail
     Private Sub HTMLCommand(ByVal Command As String, Optional ByVal Value As Object = Nothing)
         ' als Basis diente: http://www.codeproject.com/KB/string/html_editor.aspx
         Dim data As String
+        If webHTML.Document Is Nothing Then Exit Sub
         Select Case Command
             Case "ForeColor"
                 webHTML.Document.ExecCommand(Command, False, Value)
@@ -313,6 +314,7 @@ Public Class frmST_EMail
         ' fragment between the two markers. The clipboard data must contain both markers.
         Dim indexStart As Integer = InStr(data, "<!--StartFragment-->", CompareMethod.Binary) + 20
         Dim indexEnd As Integer = InStr(data, "<!--EndFragment-->", CompareMethod.Binary)
+        If indexStart = 20 OrElse indexEnd < indexStart Then Exit Sub
         data = BodyFormat(Mid(data, indexStart, indexEnd - indexStart))
         texHTML.Text = data
 
@@ -346,7 +348,7 @@ Public Class frmST_EMail
         Else
             test = Color.Black
         End If
-        HTMLCommand("ForeColor", test)
+        HTMLCommand("ForeColor", ColorTranslator.ToHtml(test))
 
     End Sub
 
@@ -358,7 +360,8 @@ Public Class frmST_EMail
 
     Private Sub coboxSize_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles coboxSize.TextChanged
 
-        HTMLCommand("FontSize", CType(coboxSize.Text, Integer))
+        Dim iSize As Integer
+        If Integer.TryParse(coboxSize.Text, iSize) Then HTMLCommand("FontSize", iSize)
 
     End Sub
 
@@ -394,6 +397,7 @@ Public Class frmST_EMail
         Dim i As Int16 = 1
         Dim sChar As String
         Dim sText As String = "<p>"
+        If Not SplitContainer1.Panel2Collapsed Then Exit Sub
         Do
             sChar = Mid$(texHTML.Text, i, 1)
             ' Each vbCr becomes "<br>" plus CRLF, and the next character is skipped, which assumes
