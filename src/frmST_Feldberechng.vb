@@ -150,6 +150,7 @@ Public Class frmST_Feldberechng
                 If myfrmDB_DataGrid IsNot Nothing Then myfrmDB_DataGrid.AdapterFill()
             End If
         End If
+        RSet.Close()
     End Sub
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
@@ -201,6 +202,7 @@ Public Class frmST_Feldberechng
     End Sub
     Private Sub DGridRemove(ByRef DGrid As DataGridView)
         If DataGridView_SelRowsDelete(DGrid, False, "") Then
+            If DGrid.Name = "dgridFktn" Then FunktionChanged = True Else WertChanged = True
             If myfrmDB_Maske IsNot Nothing Then
                 ' After a deletion the open mask form recomputes its read-only fields.
                 myfrmDB_Maske.SetFieldRO()
@@ -243,7 +245,7 @@ Public Class frmST_Feldberechng
             GloADOConn.Execute("DELETE FROM Optionen WHERE NameI LIKE '>%'")
             RecCount = DGrid.Rows.Count
             For RecNo = 1 To RecCount  'Alle Records vom Grid zum Recordset
-                If DGrid.Item(0, RecNo - 1).Value IsNot DBNull.Value Then
+                If DGrid.Item(0, RecNo - 1).Value IsNot Nothing AndAlso DGrid.Item(0, RecNo - 1).Value IsNot DBNull.Value Then
                     OptionPut(">" & DGrid.Item(0, RecNo - 1).Value, DGrid.Item(1, RecNo - 1).Value)
                 End If
             Next
