@@ -122,13 +122,13 @@ Public Class frmST_Feldeingabe
     End Sub
 
     Private Sub btnBICIBAN_Click(sender As Object, e As EventArgs) Handles btnBICIBAN.Click
-        If GloKeyF(10) < 0 Then KeyFieldsMsgNo(19, -1) : Exit Sub
+        If GloKeyF(19) < 0 Then KeyFieldsMsgNo(19, -1) : Exit Sub
         texFunktion.Text = "BIC := BIC(IBAN)"
     End Sub
 
     Private Sub btnErstesJahr_Click(sender As Object, e As EventArgs) Handles btnErstesJahr.Click
         WertPrüfen("Beitrag")
-        texFunktion.Text = "Beitrag SOLL := (YEAR(DATE) # YEAR(Eintritt)) * Beitrag "
+        texFunktion.Text = "Beitrag SOLL := (YEAR(DATE) # YEAR(Eintritt)) * WERT(Beitrag) "
     End Sub
 
     Private Sub btnKennung_Click(sender As Object, e As EventArgs) Handles btnKennung.Click
