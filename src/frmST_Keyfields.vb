@@ -63,7 +63,7 @@ Public Class frmST_Keyfields
             dgridKeyfields.Rows.Add(New String() {KEYFIELDNAMES(26), "Text", "30", "Name der Gruppe"})
             dgridKeyfields.Rows.Add(New String() {"GNr", "Ganzzahl 32 Bit", "4", "Verweis auf den Gruppendatensatz"})
             dgridKeyfields.Rows.Add(New String() {"GNrXXX", "Ganzzahl 32 Bit", "4", "Verweis auf einen Gruppendatensatz"})
-            dgridKeyfields.Item(2, 21).Style.BackColor = SystemColors.ControlDark
+            dgridKeyfields.Item(2, 23).Style.BackColor = SystemColors.ControlDark
             dgridKeyfields.Item(2, 22).Style.BackColor = SystemColors.ControlDark
         End If
 
