@@ -134,7 +134,7 @@ Public Class frmST_Ordner
     Private Sub btnFilename_Click(sender As Object, e As EventArgs) Handles btnFilename.Click
         OpenFileDialog1.Title = Text
         OpenFileDialog1.InitialDirectory = PathNameLong(texOrdner.Text)
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim FN As String = OpenFileDialog1.FileName
         If FN <> "" Then
             ' Only the folder of the picked file is kept. The file itself does not need to exist.
