@@ -13,6 +13,8 @@ Public Class frmST_Schutz
     Private Sub myOK_MyClick() Handles myOK.MyClick
         Dim txt As String
         Dim myCN As New ADODB.Connection
+        Dim mySC As New MySqlConnection
+        Dim myMC As New MySqlCommand
         Dim NP, AP As String
 
         On Error GoTo ErrHandler
@@ -22,9 +24,6 @@ Public Class frmST_Schutz
 
         If GloServerSelected Then
 
-            Dim mySC As New MySqlConnection
-            Dim myMC As New MySqlCommand
-
             ' FName must hold at least three "/"-separated parts: part 0 is used as the host, part
             ' 2 as the account.
             Dim FParts() As String = Split(FName, "/")
@@ -33,8 +32,10 @@ Public Class frmST_Schutz
 
             myMC.Connection = mySC
             myMC.CommandText = "SET PASSWORD FOR '" & MySqlHelper.EscapeString(FParts(2)) & "'@'" & MySqlHelper.EscapeString(FParts(0)) & "' = PASSWORD(@NeuPW);"
-            myMC.Parameters.AddWithValue("@NeuPW", NP)
+            myMC.Parameters.AddWithValue("@NeuPW", teNeuPW.Text)
             myMC.ExecuteNonQuery()
+            myMC.Dispose()
+            mySC.Dispose()
 
         Else
 
@@ -47,7 +48,7 @@ Public Class frmST_Schutz
             ' 12.0.
             If UCase(Microsoft.VisualBasic.Right(FName, 3)) = "MDB" Then myPR &= "Jet.OLEDB.4.0"
             If UCase(Microsoft.VisualBasic.Right(FName, 5)) = "ACCDB" Then myPR &= "ACE.OLEDB.12.0"
-            myPR &= ";Data Source = " & FName & ";Jet OLEDB:Database Password = " & AP
+            myPR &= ";Data Source = " & FName & ";Jet OLEDB:Database Password = """ & Replace(AP, """", """""") & """"
             myCN.ConnectionString = myPR
             myCN.Open()
 
@@ -60,7 +61,7 @@ Public Class frmST_Schutz
         If teNeuPW.Text = "" Then txt = "gelöscht." Else txt = "eingetragen."
         MessageBox.Show("Ist " & txt, Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-        GloAccessPwd = NP
+        GloAccessPwd = teNeuPW.Text
         Close()
 
         Exit Sub
@@ -68,7 +69,9 @@ Public Class frmST_Schutz
 ErrHandler:
 
         MessageBox.Show(Err.Description, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        myCN.Close()
+        If (myCN.State And CInt(ADODB.ObjectStateEnum.adStateOpen)) <> 0 Then myCN.Close()
+        myMC.Dispose()
+        mySC.Dispose()
 
     End Sub
 
