@@ -53,6 +53,7 @@ Public Class frmStati_Beiträge
         Do While Not myMembers.EOF
             If Val(GloSollIstFields(1, 0)) > 0 Then
                 For I = 1 To Val(GloSollIstFields(1, 0))
+                    ZahlBG = 0
                     If GloSollIstFields(1, I) <> "" Then
                         MyValue = myMembers.Fields(GloSollIstFields(1, I)).Value
                         If MyValue Is System.DBNull.Value Then ZahlBG = 0 Else ZahlBG = CType(MyValue, Decimal)
@@ -172,14 +173,10 @@ Public Class frmStati_Beiträge
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPrint.Click
-        Dim I As Short
-
         Überschrift = GetInput("Statistik_3", "", "", "")
         If Me.PrintDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
-            For I = 1 To PrintDialog1.PrinterSettings.Copies
-                Me.PrintDialog1.Document.Print()
-            Next
+            Me.PrintDialog1.Document.Print()
         End If
     End Sub
 
@@ -269,12 +266,12 @@ Public Class frmStati_Beiträge
         Dim X As Int16, I As Int16, MyTitel As String
         If Me.DataGrid.SelectedColumns.Count = 0 Then Exit Sub
 
-        myfrmGrafik = New frm_Grafik
-        myfrmGrafik.Show()
-
         X = Me.DataGrid.SelectedColumns(0).HeaderCell.ColumnIndex
         ' Column 0 holds the row labels and has no values to chart.
         If X = 0 Then Exit Sub
+
+        myfrmGrafik = New frm_Grafik
+        myfrmGrafik.Show()
 
         MyTitel = "Konto: "
 
