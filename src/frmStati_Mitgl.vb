@@ -92,14 +92,11 @@ Public Class frmStati_Mitgl
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
-        Dim i As Short
         Überschrift = GetInput("Statistik_1", "", "", "")
         If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
-            ' Each pass sends a separate print job.
-            For i = 1 To PrintDialog1.PrinterSettings.Copies
-                PrintDialog1.Document.Print()
-            Next
+            ' One print job; the printer produces the copies set in the dialog.
+            PrintDialog1.Document.Print()
         End If
     End Sub
 
@@ -237,9 +234,9 @@ Public Class frmStati_Mitgl
                 LastField = FeldType
                 If coxField.SelectedIndex >= 0 Then
                     dgridStatistic.Columns(0).HeaderText = FeldType
-                    ' When texDistance is disabled the step stays at 1.
-                    If texDistance.Enabled Then
-                        Dist = CShort(texDistance.Text)
+                    ' When texDistance is disabled or holds no valid step, the step stays at 1.
+                    If texDistance.Enabled AndAlso Val(texDistance.Text) >= 1 Then
+                        Dist = CShort(Val(texDistance.Text))
                     End If
                     FeldType = AddDiffToField(FeldType, CShort(Dist))
 
@@ -369,7 +366,7 @@ Public Class frmStati_Mitgl
 
             'Zuerst alle mit/ohne Geburtstagsdatum
             Try
-                ' Errors from the query are swallowed. The grid then keeps its previous rows, but
+                ' If the query fails, the grid is emptied and the recordset closed, but
                 ' the header still switches to "Jahre".
                 DBOpenADODBRecordSet(False, GloADOConn, RSet, MyQ, False)
 
@@ -377,7 +374,8 @@ Public Class frmStati_Mitgl
 
                 RSet.Close()
             Catch ex As Exception
-
+                dgridStatistic.Rows.Clear()
+                If (RSet.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then RSet.Close()
             End Try
             dgridStatistic.Columns(0).HeaderText = "Jahre"
         End If
@@ -388,9 +386,9 @@ Public Class frmStati_Mitgl
         Dim FeldType As String
 
         FeldType = GetFieldType(coxField.Text)
-        ' A step width only makes sense for numeric, currency and date fields, so texDistance is
-        ' disabled for the others.
-        texDistance.Enabled = (FeldType = "N" Or FeldType = "C" Or FeldType = "D")
+        ' A step width only makes sense for numeric, currency and date fields, so in the field view
+        ' texDistance is disabled for the others.
+        texDistance.Enabled = Not radDatenfeld.Checked OrElse (FeldType = "N" Or FeldType = "C" Or FeldType = "D")
 
         With dgridStatistic
             .Rows.Clear()
