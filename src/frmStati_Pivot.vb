@@ -81,6 +81,7 @@ Public Class frmStati_Pivot
             ' were already cleared.
             If ColCount > 50 Then
                 MessageBox.Show("Es sind max. 50 Spalten zulässig" & vbCrLf & "und " & CStr(ColCount) & " sind erforderlich.", "PIVOT-Tabelle zu groß", MessageBoxButtons.OK)
+                myRecordSet.Close()
                 Exit Sub
             End If
             sqlStr = "SELECT " & sqlRow & " AS Datenfeldinhalt, COUNT(*) AS 'Gesamt'"
@@ -100,7 +101,13 @@ Public Class frmStati_Pivot
                 myRecordSet.MoveNext()
             Next
             ' Gesamt counts every member in the row group, whichever column value they have.
-            sqlStr &= "FROM Mitglieder GROUP BY " & sqlRow & ";"
+            sqlStr &= "FROM Mitglieder"
+            If checkRefDate.Checked Then sqlStr &= " WHERE " & QueryReplaceRefdate(DBRefDate(1))
+            If checkQuery.Checked Then
+                If checkRefDate.Checked Then sqlStr &= " AND " Else sqlStr &= " WHERE "
+                sqlStr &= SelectQueryPart
+            End If
+            sqlStr &= " GROUP BY " & sqlRow & ";"
             myRecordSet.Close()
             SetMySqlAdapter(myMySqlDataAdapter, myDataSet, sqlStr, "Mitglieder", "MNr", False)
         Else
@@ -185,10 +192,12 @@ Public Class frmStati_Pivot
             PrintDialog1.Document.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
             Dim i, Copies As Int16
             Copies = PrintDialog1.PrinterSettings.Copies
+            PrintDialog1.PrinterSettings.Copies = 1
             ' Each copy is sent as a separate print job.
             For i = 1 To Copies
                 PrintDialog1.Document.Print()
             Next i
+            PrintDialog1.PrinterSettings.Copies = Copies
         End If
     End Sub
 
@@ -239,7 +248,7 @@ Public Class frmStati_Pivot
             .Print(text)
             ' Every column gets an equal share of the page width. For example, DocW 700 with 8
             ' columns gives 87.5, which CShort rounds to 88.
-            .RectW = CShort(.DocW / dgridPivot.Columns.Count)
+            If dgridPivot.Columns.Count > 0 Then .RectW = CShort(.DocW / dgridPivot.Columns.Count)
             .NewLine(2)
 
             .FStyle = FontStyle.Bold
