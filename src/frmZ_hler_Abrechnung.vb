@@ -234,7 +234,7 @@ Public Class frmZähler_Abrechnung
 
         '### Ist ein Zähler für den Fall Abgerechnet
         For ZPoint = 1 To gridZähler.RowCount
-            If gridZähler.Rows(ZPoint - 1).Selected = True Then
+            If gridZähler.Rows(ZPoint - 1).Selected = True AndAlso Not IsDBNull(gridZähler.Item(0, ZPoint - 1).Value) Then
                 ' This stores the member number from column 0, not the meter ID.
                 ZArray(ZPoint) = gridZähler.Item(0, ZPoint - 1).Value
             End If
