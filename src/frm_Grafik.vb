@@ -129,8 +129,8 @@ Public Class frm_Grafik
         Dim ImageForm As Short
         SaveFileDialog1.Filter = _
         "Bitmaps (*.bmp)|*.bmp|GIF (*.gif)|*.gif|JPEG (*.jpg)|*.jpg|TIFF (*.tiff)|*.tiff|Metafiles (*.emf)|*.emf"
-        SaveFileDialog1.ShowDialog()
-        If Not SaveFileDialog1.FileName = "" Then
+        If SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK AndAlso _
+        Not SaveFileDialog1.FileName = "" Then
             ' FilterIndex is 1-based in the order of the filter string. Each case picks the
             ' matching image format.
             Select Case SaveFileDialog1.FilterIndex
