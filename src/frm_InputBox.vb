@@ -142,8 +142,8 @@ Public Class frm_Inputbox
                 Text = "Überschrift für die Druckausgabe."
                 laQuestion.Text = "Wie soll die Überschrift lauten?"
                 ' The digit comes from the last character of the mode, so "Statistik_2" reads
-                ' "ST2_Name".
-                teInput.Text = OptionGet("ST" & Microsoft.VisualBasic.Right(Mode, 1) & "_Name")
+                ' "ST2_Kopf".
+                teInput.Text = OptionGet("ST" & Microsoft.VisualBasic.Right(Mode, 1) & "_Kopf")
 
             Case "WERT"                                         ' Festlegen eines Wertes
                 teInput.Left = 64
