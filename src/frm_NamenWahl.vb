@@ -124,7 +124,7 @@ Public Class frm_NamenWahl
         Dim I, L As Short
         e.Handled = True
         L = Len(KeyString)
-        If L = 0 Then Exit Sub
+        If L = 0 OrElse lisMitgl.Items.Count = 0 Then Exit Sub
         lisMitgl.SetSelected(LastIndex, False)
         ' The search runs forward from the last match over the sorted list. When nothing matches,
         ' the last match is selected again.
