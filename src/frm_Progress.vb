@@ -36,6 +36,7 @@ Public Class frm_Progress
     Friend WriteOnly Property MyProgSteps() As Single
         Set(ByVal Value As Single)
             ProgSteps = Value
+            ProgValue = 0
             ProgBar.Value = 0
             ProgBar.Visible = True
         End Set
