@@ -291,6 +291,8 @@ Public Class MyDatagrid
 
     Private Sub FillNotizenMitglFields()
         NotizenMitglFields = GetNotizenMitglFields(False)
+        ' The group notes query joins no member table, so it has no member fields.
+        If TableName = "GruppeNotizen" Then ReDim NotizenMitglFields(-1, 1)
     End Sub
 
     Private Function GridColsNotizen(Join As Boolean) As String
