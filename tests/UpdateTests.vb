@@ -40,6 +40,13 @@ Public Class UpdateTests
         Check.IsTrue(shown(0).Contains("Die neue Version ist:  9.9.9") AndAlso shown(0).Contains("für die Installation der neuen Version beenden?"), shown(0))
     End Sub
 
+    ''' <summary>Version parts compare as numbers: 10.0.0 is newer than any 3.x.</summary>
+    Public Sub TestTwoDigitVersionIsOffered()
+        Dim shown = CheckWith("10.0.0", True)
+        Check.AreEqual(1, shown.Count, "boxes")
+        Check.IsTrue(shown(0).Contains("Die neue Version ist:  10.0.0") AndAlso shown(0).Contains("für die Installation der neuen Version beenden?"), shown(0))
+    End Sub
+
     Public Sub TestAcceptedNewVersionOpensHomepage()
         Dim calls = RecordOpener()
         CheckWith("9.9.9", True, True)
