@@ -527,6 +527,21 @@ Public Class MGJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Gruppen > Notizen lists the group notes also while member fields are chosen for
+    ''' the notes table.</summary>
+    Public Sub TestGruppenNotizenWithMemberNoteFields()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   OptionPut("DB_Notizen_Tabelle", Str(GloKeyF(1)) & ",-1")
+                   GloADOConn.Execute("INSERT INTO GruppeNotizen (MNr, Datum, Notiz) VALUES (1, #03/01/2026#, 'Sitzung')")
+                   myfrmMain_Start.GRNotizenMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
+                   Check.AreEqual("01.03.2026|Sitzung", Shown(f.MyGridRecord.DataGrid), "group notes")
+                   f.Close()
+               End Sub)
+    End Sub
+
     ' ---- Server databases: dates and amounts of notes and payments, the compare, the mask's tabs
 
     ''' <summary>Notizen on a server: "Neue Notiz" in the mask files today's note under the member
