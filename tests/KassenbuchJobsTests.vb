@@ -247,6 +247,12 @@ Public Class KassenbuchJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>The plan header of the next section: a number that gets one digit longer keeps
+    ''' the name and adds the difference.</summary>
+    Public Sub TestPlanHeaderAfterSectionNine()
+        Check.AreEqual("Jahr 9+1", NextAbschnitt(1, "Jahr 9"), "next section")
+    End Sub
+
     ' ---- 18 Jahresübersicht ------------------------------------------------------------------
 
     Public Sub TestJahresuebersichtSumsByMonthAndDrawsChart()
@@ -353,6 +359,11 @@ Public Class KassenbuchJobsTests
         Dim lines = IO.File.ReadAllLines(PathNameLong(f.texFName.Text), GloEncoding)
         Dim name = Rows("SELECT Nachname FROM Mitglieder WHERE MNr = " & m)
         Check.IsTrue(lines.Length = 2 AndAlso lines(1).Contains(name) AndAlso lines(1).Contains("*75,50 €") AndAlso lines(1).Contains("undsiebzig") AndAlso lines(1).Contains(Today.ToShortDateString()), String.Join(vbLf, lines))
+    End Sub
+
+    ''' <summary>The sum in words: a thousands part ending in one after hundreds says "ein".</summary>
+    Public Sub TestSumInWordsOfHundredAndOneThousand()
+        Check.AreEqual("Einhunderteintausendfünfhundert", NumToText(101500), "101500")
     End Sub
 
     Public Sub TestZuwendungenFromPositionIntoFileOnFile()
