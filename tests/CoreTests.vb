@@ -197,6 +197,17 @@ Public Class CoreTests
                End Sub)
     End Sub
 
+    ''' <summary>Text for a quoted SQL string: every apostrophe is doubled, also the last of two.</summary>
+    Public Sub TestDoubleQuoteDoublesTrailingApostrophes()
+        Check.AreEqual("ab''''", DoubleQuote("ab''"), "ab''")
+    End Sub
+
+    ''' <summary>A number longer than its format keeps all its digits (integer box stepped up from
+    ''' 9999).</summary>
+    Public Sub TestDecRightKeepsLongerNumber()
+        Check.AreEqual("10000", Dec_Right(10000, "0000"), "10000")
+    End Sub
+
     Public Sub TestHiddenStringsStayHidden()
         ' cls3Des decodes nothing: Decrypt catches its CryptographicException and gives "".
         Check.AreEqual("", Decrypt("Ip1WvUu3xFylYchk1fnhz0UFMYdIn7MQ"), "Decrypt")
