@@ -220,6 +220,17 @@ Public Class KassenbuchJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>The headline of a query names section and account, each followed by the rest of
+    ''' the condition.</summary>
+    Public Sub TestQueryHeadlineNamesSectionAndAccount()
+        InMain(Sub()
+                   Start(False)
+                   Dim konto = Rows("SELECT ID FROM Konto WHERE NameI = 'Girokonto'")
+                   Dim shown = GetQueryKB_Analyse("SELECT * FROM Kassenbuch WHERE Abschnitt=" & GloKBAbschnitt & " AND Konto=" & konto & " ORDER BY Datum")
+                   Check.IsTrue(shown.Contains("Abschnitt=" & GloKBAbschnittName() & " AND Konto=Girokonto "), shown)
+               End Sub)
+    End Sub
+
     Public Sub TestQueryWithoutHitKeepsDefault()
         InMain(Sub()
                    Start(False)
