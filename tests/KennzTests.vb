@@ -73,4 +73,32 @@ Public Class KennzTests
                    conn.Close()
                End Sub)
     End Sub
+
+    ''' <summary>A bank code typed for a member without account number leaves the IBAN empty.</summary>
+    Public Sub TestBankCodeWithoutAccountLeavesIbanEmpty()
+        InMain(Sub()
+                   UseKennzFile()
+                   Dim db = Path.Combine(TempDir(), "Verein.accdb")
+                   Dim cat As New ADOX.Catalog
+                   cat.Create(DBGetConnectionString(db))
+                   Dim conn As New ADODB.Connection
+                   DBOpenMyADODBConn(conn, db)
+                   conn.Execute("CREATE TABLE Mitglieder (ID INTEGER PRIMARY KEY, Bankleitzahl VARCHAR(8), Bankname VARCHAR(50), BIC VARCHAR(11), LKZ VARCHAR(2), Kontonummer VARCHAR(10), IBAN VARCHAR(34))")
+                   conn.Execute("INSERT INTO Mitglieder (LKZ) VALUES ('AT')")
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(False, conn, rs, "SELECT * FROM Mitglieder")
+                   Dim keep = CType(GloKeyF.Clone(), Short())
+                   Try
+                       For i = 0 To UBound(GloKeyF) : GloKeyF(i) = -1 : Next
+                       GloKeyF(9) = 1 : GloKeyF(10) = 2 : GloKeyF(20) = 3 : GloKeyF(15) = 4 : GloKeyF(8) = 5 : GloKeyF(19) = 6
+                       DBSetFieldValue_TypeChecked("Mitglieder", rs, 1, "1000")
+                   Finally
+                       Array.Copy(keep, GloKeyF, keep.Length)
+                   End Try
+                   Check.AreEqual("NABAATWWXXX", rs.Fields("BIC").Value, "BIC")
+                   Check.IsTrue(IsDBNull(rs.Fields("IBAN").Value), "IBAN: " & rs.Fields("IBAN").Value.ToString())
+                   rs.Close()
+                   conn.Close()
+               End Sub)
+    End Sub
 End Class
