@@ -527,6 +527,21 @@ Public Class MGJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>A text longer than its member field is cut at its end.</summary>
+    Public Sub TestTooLongNameKeepsItsStart()
+        InMain(Sub()
+                   NewFileDatabase()
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(False, GloADOConn, rs, "SELECT * FROM Mitglieder")
+                   Dim f = GloKeyF(1)
+                   Dim name = "Meier" & StrDup(rs.Fields(f).DefinedSize, "x")
+                   Dim shown = Answering(Sub() DBSetFieldValue_TypeChecked("Mitglieder", rs, f, name))
+                   Check.AreEqual("Eingabefehler", Captions(shown), "message")
+                   Check.AreEqual(Left(name, rs.Fields(f).DefinedSize), rs.Fields(f).Value, "stored")
+                   rs.Close()
+               End Sub)
+    End Sub
+
     ''' <summary>Gruppen > Notizen lists the group notes also while member fields are chosen for
     ''' the notes table.</summary>
     Public Sub TestGruppenNotizenWithMemberNoteFields()
