@@ -90,6 +90,28 @@ Public Class MailTests
         Check.AreEqual(0, mails.Count, "mails received")
     End Sub
 
+    ''' <summary>The body of template Gruß for the first member, as a mail (or an Outlook link).</summary>
+    Private Shared Function TemplateBody(inhalt As String, outlook As Boolean) As String
+        Dim body = ""
+        InMain(Sub()
+                   NewFileDatabase()
+                   AddRow("EMails", "Name", "Gruß", "Betreff", "Gruß", "Inhalt", inhalt)
+                   Dim rs As New ADODB.Recordset
+                   DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM Mitglieder", False)
+                   EMail_Read("Gruß", False, "", "", "", body, rs, outlook)
+                   rs.Close()
+               End Sub)
+        Return body
+    End Function
+
+    Public Sub TestTemplateWithOpenBraceIsRead()
+        Check.AreEqual("Bis bald :-{", TemplateBody("Bis bald :-{", False), "body")
+    End Sub
+
+    Public Sub TestOutlookLinkEscapesLineBreaksWithoutPlaceholder()
+        Check.AreEqual("Hallo%0D%0ABis bald", TemplateBody("Hallo" & vbCrLf & "Bis bald", True), "body")
+    End Sub
+
     Public Sub TestMailsToMembersArriveAndAreLogged()
         Dim log As New List(Of String)
         Dim mails = WithMailServer(
