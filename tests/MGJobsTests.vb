@@ -527,6 +527,16 @@ Public Class MGJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Up in an empty number or amount box of the mask steps to 1.</summary>
+    Public Sub TestUpInEmptyNumberBoxGivesOne()
+        For Each fmt In {"Integer|0001", "Currency|1"}
+            Dim t As New MyTextbox With {.MyFormat = Split(fmt, "|")(0)}
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(t.TextBox1, {New KeyEventArgs(System.Windows.Forms.Keys.Up)})
+            Check.AreEqual(Split(fmt, "|")(1), t.TextBox1.Text, fmt)
+            t.Dispose()
+        Next
+    End Sub
+
     ''' <summary>A text longer than its member field is cut at its end.</summary>
     Public Sub TestTooLongNameKeepsItsStart()
         InMain(Sub()
