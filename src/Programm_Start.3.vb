@@ -359,7 +359,7 @@ Partial Public Class Programm_Start
 
         acc.Tables("AnlMitglieder").Keys.Delete(0)
         acc.Tables("AnlMitglieder").Name = "AnlMitgliederOLD"
-        On Error GoTo 0
+        On Error GoTo DBaseOpen_ERR
 
         Dim rs2 As ADODB.Recordset
         Dim rs1 As ADODB.Recordset
@@ -387,7 +387,7 @@ Partial Public Class Programm_Start
 
         On Error Resume Next
         acc.Tables("AnlKassenbuch").Keys.Delete(0)
-        On Error GoTo 0
+        On Error GoTo DBaseOpen_ERR
 
         acc.Tables("AnlKassenbuch").Name = "AnlKassenbuchOLD"
         'neu für V3.3.0
@@ -418,7 +418,7 @@ Partial Public Class Programm_Start
         DBAddNewFieldValues("Gruppen", Nothing)
         DBAddNewFieldValues("GruppeParameter", Nothing)
         acc.Tables("Mitglieder").Columns("Zahler").Name = "MNr_Zahler"
-        On Error GoTo 0
+        On Error GoTo DBaseOpen_ERR
         OptionPut("Version", "3.4.0")
       End If
 
@@ -431,7 +431,7 @@ Partial Public Class Programm_Start
         ' A KassenbuchOLD left over from an interrupted run would block the rename below. Any
         ' error from the delete is ignored.
         acc.Tables.Delete("KassenbuchOLD")
-        On Error GoTo 0
+        On Error GoTo DBaseOpen_ERR
         acc.Tables("Kassenbuch").Name = "KassenbuchOLD"
         DBAddNewTable(acc, "Kassenbuch", 32)
         Dim rs2 As ADODB.Recordset
@@ -479,7 +479,7 @@ Partial Public Class Programm_Start
         If acc.Tables("Verknüpfungen").Columns.Count = 9 Then
           Call DBAddFieldToTable(acc, acc.Tables("Verknüpfungen"), "Feldreihe", ADOX.DataTypeEnum.adVarWChar, 100, True, False)
         End If
-        On Error GoTo 0
+        On Error GoTo DBaseOpen_ERR
         DBAddNewTable(acc, "Serienbriefe", 32)
         OptionPut("Version", "3.4.4")
       End If
@@ -500,7 +500,7 @@ Partial Public Class Programm_Start
           If DatenbankUmstellen() = False Then Exit Sub
           On Error Resume Next
           acc.Tables.Delete("KassenbuchOLD")
-          On Error GoTo 0
+          On Error GoTo DBaseOpen_ERR
           acc.Tables("Kassenbuch").Name = "KassenbuchOLD"
           DBAddNewTable(acc, "Kassenbuch", 32)
           Dim rs2 As ADODB.Recordset
