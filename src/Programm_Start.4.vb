@@ -365,7 +365,10 @@ Partial Public Class Programm_Start
 
         If myGloServerCopy And Not myFileCopyOnServer Then     'Kopieren von Datenbank nach Datenbank, geladene als Server, kopieren als lokale Datei
 
-            If DBaseFileBlocked(myFileName) Then Return False
+            If DBaseFileBlocked(myFileName) Then
+                myfrmProgress.MyFertig = True
+                Return False
+            End If
             Try
                 MySQLCopyToAccess(GloDBLocalOrServer, myFileName)
             Catch myException As Exception
