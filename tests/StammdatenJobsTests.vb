@@ -454,4 +454,44 @@ Public Class StammdatenJobsTests
                    Check.AreEqual("Berechnung ausführen;Feldfunktion testen", Captions(msgs), "run, then tested")
                End Sub)
     End Sub
+
+    ''' <summary>Feldberechnungen: a formula run on all members with the given text of Ort before,
+    ''' returns Ort of member 1 after, and the messages shown.</summary>
+    Private Shared Function RunFormula(formula As String, Optional ort As String = Nothing) As String
+        If ort IsNot Nothing Then GloADOConn.Execute("UPDATE Mitglieder SET Ort = '" & ort & "' WHERE MNr = 1")
+        Dim msgs = WhileShown(Of frmST_Feldberechng)(Sub() Click(myfrmMain_Start.FunktionenMenu),
+            Sub(f)
+                Dim r = f.dgridFktn.Rows.Add(True, formula)
+                f.dgridFktn.ClearSelection()
+                f.dgridFktn.Rows(r).Selected = True
+                f.btnRunFunktion.PerformClick()
+            End Sub)
+        Return "" & Scalar("SELECT Ort FROM Mitglieder WHERE MNr = 1") & "|" & Captions(msgs)
+    End Function
+
+    ''' <summary>Feldberechnungen: a formula that fails on the members' data is reported and
+    ''' leaves the target field as it was.</summary>
+    Public Sub TestFeldberechnungFailingFormulaKeepsTheField()
+        InMain(Sub()
+                   Open(False)
+                   Check.AreEqual("Bonn|Berechnung ausführen;Fehler in Feldberechnung", RunFormula("[Ort] := Nachname * 2", "Bonn"), "field kept")
+               End Sub)
+    End Sub
+
+    ''' <summary>Feldberechnungen: a number of days subtracted from a date gives the earlier date.</summary>
+    Public Sub TestFeldberechnungSubtractsDaysFromADate()
+        InMain(Sub()
+                   Open(False)
+                   GloADOConn.Execute("UPDATE Mitglieder SET Eintritt = #01/11/2020# WHERE MNr = 1")
+                   Check.AreEqual("01.01.2020|Berechnung ausführen", RunFormula("[Ort] := Eintritt - 10"), "ten days earlier")
+               End Sub)
+    End Sub
+
+    ''' <summary>Feldberechnungen on the server: a text with a comma is stored as it is.</summary>
+    Public Sub TestFeldberechnungKeepsTheCommaOfATextOnServer()
+        InMain(Sub()
+                   Open(True)
+                   Check.AreEqual("Mustermann, Max|Berechnung ausführen", RunFormula("[Ort] := Nachname + ', ' + Vorname"), "text as computed")
+               End Sub)
+    End Sub
 End Class
