@@ -415,6 +415,29 @@ Public Class StatJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Zähler abrechnen: a billing saved and then deleted with the same button is gone.</summary>
+    Public Sub TestZaehlerAbrechnungDeletedRightAfterSaving()
+        InMain(Sub()
+                   NewFileDatabase()
+                   WaterTariff()
+                   NewMeter("W-17")
+                   Readings(#1/1/2024#, "100", #12/31/2024#, "220,5")
+                   Answering(Sub() myfrmMain_Start.Zählerabrechnung())
+                   Dim a = Open(Of frmZähler_Abrechnung)()
+                   a.DGridDatum.CurrentCell = a.DGridDatum(3, 1)
+                   Raise(a.DGridDatum, "OnCellClick", New DataGridViewCellEventArgs(3, 1))
+                   Answering(Sub() a.btnSTART.PerformClick())
+                   Dim l = Open(Of frmZähler_Abrechnungsliste)()
+                   Answering(Sub() l.btnSavDel.PerformClick())
+                   Check.AreEqual("1", "" & Scalar("SELECT count(*) FROM Zählerabrechnung"), "saved")
+                   Check.AreEqual("Abrechnung löschen", l.btnSavDel.Text, "offers deleting")
+                   Answering(Sub() l.btnSavDel.PerformClick())
+                   Check.AreEqual("", Rows("SELECT * FROM Zählerabrechnung"), "deleted")
+                   l.Close()
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
     ''' <summary>Statistik 2: the amount column and the chart are named after the account field
     ''' without its suffix KTO.</summary>
     Public Sub TestStatistik2HeaderAndChartTitle()
