@@ -194,6 +194,23 @@ Public Class AdodbTests
                End Sub)
     End Sub
 
+    ''' <summary>Reparieren/komprimieren of the open database in a folder whose name has a dot:
+    ''' the original is kept as _alt beside it and the compacted copy is reopened.</summary>
+    Public Sub TestCompactInFolderWithDotReopens()
+        InMain(Sub()
+                   Dim dir = Path.Combine(TempDir(), "Verein.2024")
+                   Directory.CreateDirectory(dir)
+                   Dim db = Path.Combine(dir, "Verein.accdb")
+                   Answering(Sub() CallMain("DBaseNewAccess", db))
+                   OpenBehindCheck()
+                   Dim shown = Answering(Sub() CallMain("AccessCompact"))
+                   Check.IsTrue(shown.Any(Function(s) s.Contains("Die Datenbank ist komprimiert und nicht verschlüsselt.")), String.Join(vbLf, shown))
+                   Check.IsTrue(File.Exists(Path.Combine(dir, "Verein_alt.accdb")), "old file kept as _alt")
+                   Check.AreEqual(db, GloDBLocalOrServer, "reopened")
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
     ''' <summary>A file with a database password: DBOpenMyADODBConn asks for it; no answer leaves
     ''' the connection closed and the name empty; the right password opens the file.</summary>
     Public Sub TestWrongFilePasswordAsksAndStaysClosed()
