@@ -231,6 +231,26 @@ Public Class DateiJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>A backup copy whose current database file is gone becomes the current database on
+    ''' closing when wished.</summary>
+    Public Sub TestBackupCopyPromotedWhenCurrentFileIsMissing()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   myfrmMain_Start.CloseDBase()
+                   Dim backup = Path.Combine(Path.GetDirectoryName(db), "Verein#2026-0101-1200.accdb")
+                   File.Move(db, backup)
+                   Try
+                       Menu(myfrmMain_Start.FileOpenMenu, backup)
+                       Check.AreEqual(backup, GloDBLocalOrServer, "backup opened")
+                       CallMain("SetMenueEnabled", True)
+                       Check.AreEqual("Datensicherung;Datensicherung", Captions(Menu(myfrmMain_Start.FileCloseMenu)), "question and report")
+                   Finally
+                       If GloDBLocalOrServer <> "" Then Dialogs(Sub() myfrmMain_Start.CloseDBase(), accept:=False)
+                   End Try
+                   Check.IsTrue(File.Exists(db) AndAlso Not File.Exists(backup), String.Join(", ", Directory.GetFiles(Path.GetDirectoryName(db))))
+               End Sub)
+    End Sub
+
     ''' <summary>Copying a file database into the other file format (.accdb to .mdb) is refused: no
     ''' file, the loaded database stays open.</summary>
     Public Sub TestCopyToOtherFormatRefused()
