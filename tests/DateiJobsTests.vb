@@ -251,6 +251,25 @@ Public Class DateiJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Datensicherung lists only the backups of the open database, not those of another
+    ''' database whose name starts with the same name.</summary>
+    Public Sub TestBackupListsOnlyOwnCopies()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   Dim dir = Path.GetDirectoryName(db)
+                   File.Copy(db, Path.Combine(dir, "Verein#2026-0101-1200.accdb"))
+                   File.Copy(db, Path.Combine(dir, "Verein2#2026-0102-1300.accdb"))
+                   GloSicherKopien = 5
+                   Try
+                       Dim shown = Answering(Sub() CallMain("Datensicherung", #1/1/2026 12:05:00 PM#))
+                       Check.IsTrue(shown.Count = 1 AndAlso shown(0).Contains("01.01.2026 12:00") AndAlso Not shown(0).Contains("02.01.2026"), String.Join(vbLf, shown))
+                   Finally
+                       GloSicherKopien = 0
+                   End Try
+                   Check.IsTrue(File.Exists(Path.Combine(dir, "Verein2#2026-0102-1300.accdb")), "other database's backup kept")
+               End Sub)
+    End Sub
+
     ''' <summary>Copying a file database into the other file format (.accdb to .mdb) is refused: no
     ''' file, the loaded database stays open.</summary>
     Public Sub TestCopyToOtherFormatRefused()
