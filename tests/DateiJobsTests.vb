@@ -320,8 +320,9 @@ Public Class DateiJobsTests
 
     ''' <summary>Datei > Daten importieren, text file of members: the file with the given lines is
     ''' chosen, split at its separator, its header names link the fields, and Start adds the
-    ''' members with no message. Returns the import window.</summary>
-    Private Shared Function ImportText(lines As String) As frmDatei_TextImport
+    ''' members with no message (or with message boxes of the given captions). Returns the import
+    ''' window.</summary>
+    Private Shared Function ImportText(lines As String, Optional captionsShown As String = Nothing) As frmDatei_TextImport
         Dim csv = Path.Combine(TempDir(), "Mitglieder.csv")
         File.WriteAllText(csv, lines, New Text.UTF8Encoding(False))
         myfrmMain_Start.ImportMenu.PerformClick()
@@ -339,7 +340,7 @@ Public Class DateiJobsTests
         Next
         t.chFirstRecord.Checked = True
         Dim shown = Dialogs(Sub() t.btnStart.PerformClick())
-        Check.AreEqual("", String.Join(vbLf, shown), "messages")
+        If captionsShown Is Nothing Then Check.AreEqual("", String.Join(vbLf, shown), "messages") Else Check.AreEqual(captionsShown, Captions(shown), String.Join(vbLf, shown))
         Return t
     End Function
 
@@ -361,6 +362,26 @@ Public Class DateiJobsTests
                    Loop
                    rs.Close()
                    Check.AreEqual("2|Müller|Anna|Hauptstr. 1|12345|Berlin|" & CDate("01.02.1970") & ";3|Schulz|Bernd|Ringweg 7|54321|Köln|", String.Join(";", rows), "members imported")
+                   t.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>Datei > Daten importieren, a birthday that is no date: the import says so, leaves
+    ''' that field empty and goes on with the other fields and members.</summary>
+    Public Sub TestTextImportReportsUnreadableDateAndGoesOn()
+        InMain(Sub()
+                   NewFileDatabase()
+                   CallMain("SetMenueEnabled", True)
+                   Dim t = ImportText("Nachname;Vorname;Ort;Geburtstag;Hobby" & vbCrLf &
+                                      "Müller;Anna;Berlin;01.02.1970;Schach" & vbCrLf &
+                                      "Schulz;Bernd;Köln;unbekannt;Lesen" & vbCrLf &
+                                      "Meier;Carl;Bonn;03.04.1980;Golf" & vbCrLf, "Fehler beim Datenimport")
+                   Check.AreEqual("Müller|Berlin|" & CDate("01.02.1970") & ";Schulz|Köln|;Meier|Bonn|" & CDate("03.04.1980"),
+                                  Rows("SELECT Nachname, Ort, Geburtstag FROM Mitglieder WHERE MNr > 1 ORDER BY MNr"), "members imported")
+                   Check.IsTrue(t.tabSteps.SelectedIndex = 3, "step 4")
+                   t.tabSteps.SelectedIndex = 2
+                   CallForm(t, "tabSteps_Click", t.tabSteps, EventArgs.Empty)
+                   Check.IsTrue(t.tabSteps.SelectedIndex = 2 AndAlso t.dgridLeft.Visible, "step 3 open again after the import")
                    t.Close()
                End Sub)
     End Sub
