@@ -360,4 +360,8 @@ Public Class frmDruck_GrafProps
         Conte = texTextBild.Text
         picGrafik.Invalidate()
     End Sub
+
+    Private Sub GrafProps_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        pen.Dispose()
+    End Sub
 End Class
