@@ -186,6 +186,25 @@ Public Class StatJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Einstellungen opens when the stored background picture file is gone; the preview
+    ''' stays empty.</summary>
+    Public Sub TestEinstellungenOpenWithMissingPicture()
+        InMain(Sub()
+                   NewFileDatabase()
+                   GloScrBMP = Path.Combine(TempDir(), "Hintergrund.jpg")
+                   Try
+                       Dim shown = Answering(Sub() CallMain("Optionen"))
+                       Check.AreEqual("", String.Join(vbLf, shown), "messages")
+                       Dim f = Open(Of frmAllg_Einstellungen)()
+                       Check.IsTrue(f.picMuster.Image Is Nothing AndAlso f.teCSVChar.Text = ";", "settings shown, no preview")
+                       f.Close()
+                   Finally
+                       GloScrBMP = ""
+                   End Try
+                   myfrmMain_Start.CloseDBase()
+               End Sub)
+    End Sub
+
     ' ------------------------------------------------------------------ Statistiken
 
     ''' <summary>Statistik 1: members by a field's values, by year (Entwicklung), by years of
