@@ -146,6 +146,9 @@ Public Class MailTests
 
                                  Dim f As New frmDatei_EMail
                                  f.Show()
+                                 ' Two test runs that end by themselves before: they leave sending to all.
+                                 Answering(Sub() f.btnTest.PerformClick(), False)
+                                 Answering(Sub() f.btnTest.PerformClick(), False)
                                  Dim shown = Answering(Sub() f.btnSendMail.PerformClick(), False)
                                  Check.AreEqual("", String.Join(";", shown), "messages")
                                  Check.AreEqual("1", f.laEmpty.Text, "members without address")
