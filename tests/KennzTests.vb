@@ -41,6 +41,11 @@ Public Class KennzTests
                    Check.AreEqual("CH|Schweiz", Search(f, f.radISO, f.radDE, "CH"), "ISO3166")
                    ' One character runs no query.
                    Check.AreEqual("", Search(f, f.radBank, f.radDE, "3"), "too short")
+                   ' Dialling codes picked while Switzerland is chosen: there is no Swiss table, Germany's is searched.
+                   f.radCH.Checked = True
+                   f.radTele.Checked = True
+                   f.teSearch.Text = "022"
+                   Check.AreEqual("Telefon Ortsnetzkennzahlen (ONKZ) von Deutschland|2", f.Text & "|" & f.dgridFound.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow), "TeleDE after CH")
                    f.Close()
                End Sub)
     End Sub
