@@ -441,6 +441,27 @@ Public Class KassenbuchJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>A booking line with no ":86:" line after it is still read, gets no transaction
+    ''' code, and the booking line that follows it is read too.</summary>
+    Public Sub TestMT940BookingWithoutDetailsLine()
+        InMain(Sub()
+                   Start(False)
+                   Dialogs(Sub() myfrmMain_Start.KBMaske())
+                   myfrmKB_Maske.btnMT940.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmKB_MT940)().Single()
+                   Dim file = Path.Combine(TempDir(), "ohne86.sta")
+                   IO.File.WriteAllLines(file, {":20:STARTUMSE", ":25:12030000/1234567890", ":60F:C260314EUR1000,00",
+                                                ":61:2603150315D12,50NTRFNONREF", ":86:020?00UEBERWEISUNG?20Porto",
+                                                ":61:2603160316D7,00NTRFNONREF",
+                                                ":61:2603170317C150,00NTRFNONREF", ":86:051?00GUTSCHRIFT?20Spende",
+                                                ":62F:C260317EUR1131,00", "-"})
+                   Dialogs(Sub() f.btnDatRead.PerformClick(), file:=file)
+                   Check.AreEqual("15.03.2026|-12,50|20;16.03.2026|-7,00|0;17.03.2026|150,00|51",
+                                  Shown(f.dgridMT940, 3, 4, 5).Replace(" €", ""), "statement lines")
+                   f.Close()
+               End Sub)
+    End Sub
+
     Public Sub TestCSVLineFillsMaskAndIsBooked()
         InMain(Sub()
                    Start(False)
@@ -506,6 +527,7 @@ Public Class KassenbuchJobsTests
                    f.Close()
                End Sub)
     End Sub
+
 
     ''' <summary>Haushaltspositionen, Umbuchen on the server: the bookings of the second selected
     ''' position go to the first.</summary>
