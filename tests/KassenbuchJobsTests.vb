@@ -528,6 +528,21 @@ Public Class KassenbuchJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>CSV import: a line whose amount is below one is copied to the mask.</summary>
+    Public Sub TestCSVLineWithAmountBelowOne()
+        InMain(Sub()
+                   Start(False)
+                   Dialogs(Sub() myfrmMain_Start.KBMaske())
+                   myfrmKB_Maske.btnCSV.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmKB_CSV)().Single()
+                   Dim file = Path.Combine(TempDir(), "zinsen.csv")
+                   IO.File.WriteAllLines(file, {"Buchungstag;Verwendungszweck;Betrag", "03.03.2026;""Zinsen Maerz"";0,50"})
+                   Dialogs(Sub() f.btnRead.PerformClick(), file:=file)
+                   f.dgridMT940.Rows(1).Selected = True
+                   Check.AreEqual("Zinsen Maerz|0,50 €", myfrmKB_Maske.MyTexZweck.MyText & "|" & myfrmKB_Maske.MyTexBetrag.MyText, "mask")
+                   f.Close()
+               End Sub)
+    End Sub
 
     ''' <summary>Haushaltspositionen, Umbuchen on the server: the bookings of the second selected
     ''' position go to the first.</summary>
