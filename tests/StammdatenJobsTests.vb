@@ -438,6 +438,25 @@ Public Class StammdatenJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Testdaten with Kleingarten run a second time: the readings then added to the
+    ''' water meters are water readings too.</summary>
+    Public Sub TestTestdatenKleingartenSecondRunKeepsWaterReadings()
+        InMain(Sub()
+                   Open(False)
+                   GloDatenbankart = "MKZ"
+                   For run = 1 To 2
+                       Answering(Sub() Click(myfrmMain_Start.TestdatenMenu))
+                       Dim f = Application.OpenForms.OfType(Of frmHelp_Testdaten)().Single()
+                       f.checkKleingarten.Checked = True
+                       f.teMitglieder.Text = "2"
+                       f.myOK.Button1.PerformClick()
+                       f.Close()
+                   Next
+                   Dim water = CInt(Scalar("SELECT MIN(ID) FROM Zählertypen"))
+                   Check.AreEqual(0, CInt(Scalar("SELECT count(*) FROM Zählerstände INNER JOIN Zähler ON Zählerstände.ZID = Zähler.ID WHERE Zähler.Zählertyp = " & water & " AND Zählerstände.Zählerstand < 100000")), "water readings below the water start value")
+               End Sub)
+    End Sub
+
     ''' <summary>Feldberechnungen: Test Funktion after Run Funktion tests the formula on the first
     ''' member again.</summary>
     Public Sub TestFeldberechnungTestAfterRun()
