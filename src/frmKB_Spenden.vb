@@ -407,8 +407,9 @@ Nextds:
         OpenFileDialog1.Title = "Lastschriftdatei einlesen"
         OpenFileDialog1.Filter = "SEPA (*.xml)|*.xml|DTAUS (DTAUS*.*)|DTAUS*.*|Alle Dateien|*.*"
         OpenFileDialog1.InitialDirectory = PathName(GloDBLocalOrServer)
-        OpenFileDialog1.ShowDialog()
-        texDTAUS.Text = OpenFileDialog1.FileName
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            texDTAUS.Text = OpenFileDialog1.FileName
+        End If
 
     End Sub
 
