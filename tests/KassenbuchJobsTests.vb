@@ -351,6 +351,23 @@ Public Class KassenbuchJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Datei > Drucken (Kassenbuch) of a cash book without bookings: the form opens and
+    ''' the print into a file runs.</summary>
+    Public Sub TestDruckKassenbuchWithoutBookings()
+        InMain(Sub()
+                   Start(False)
+                   GloADOConn.Execute("DELETE FROM Kassenbuch")
+                   Dim f = Open(Of frmKB_Print)(Sub() myfrmMain_Start.DruckKassenbuch())
+                   f.radKBuch.Checked = True
+                   f.checkDatei.Checked = True
+                   Dim printed = False
+                   AddHandler f.PrintDocument1.EndPrint, Sub() printed = True
+                   Dim shown = Dialogs(Sub() f.btnPreview.PerformClick(), file:=Path.Combine(TempDir(), "leer.txt"), ready:=Function() printed)
+                   Check.AreEqual("Druck in Datei|Fertig!", String.Join(vbLf, shown), "messages")
+                   f.Close()
+               End Sub)
+    End Sub
+
     ' ---- 21 Zuwendungsbestätigungen ----------------------------------------------------------
 
     Private Shared Sub ZuwendungenJob()
