@@ -1026,7 +1026,7 @@ Public Class frmMG_Maske
     Private Sub TBox_MyKeyUp()
         ' MyKeyUp moves to the next record and MyKeyDown to the previous one. The ValueChanged
         ' handler saves the pending field first.
-        If scrollRecordSet.Value < scrollRecordSet.Maximum Then
+        If scrollRecordSet.Value < scrollRecordSet.Maximum - scrollRecordSet.LargeChange + 1 Then
             scrollRecordSet.Value += 1
         End If
     End Sub
@@ -1038,8 +1038,8 @@ Public Class frmMG_Maske
     End Sub
 
     Private Sub TBox_MyPageUp()
-        ' Moves 10 records only if all 10 fit; at Value 95 with Maximum 100 nothing happens.
-        If scrollRecordSet.Value < (scrollRecordSet.Maximum - 10) Then
+        ' Moves 10 records only if all 10 fit; at Value 95 with 100 records nothing happens.
+        If scrollRecordSet.Value < (scrollRecordSet.Maximum - scrollRecordSet.LargeChange + 1 - 10) Then
             scrollRecordSet.Value += 10
         End If
     End Sub
