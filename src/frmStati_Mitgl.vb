@@ -346,7 +346,7 @@ Public Class frmStati_Mitgl
         Dim RSet As New ADODB.Recordset
 
         If texDistance.Text <> "" Then
-            Dist = CShort(texDistance.Text)
+            Dist = CShort(Val(texDistance.Text))
             ' Datumsfunktionen garantieren in Dist-Jahres-Perioden Zuordnung
             TD = "((INT((NOW-" & DFeld & ")/365.25)+" & Dist & "-1)\" & Dist & ")*" & Dist
             If GloServerSelected Then TD = "((FLOOR(DATEDIFF(NOW," & DFeld & ")/365.25)+" & Dist & "-1) DIV " & Dist & ")*" & Dist
