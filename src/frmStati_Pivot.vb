@@ -67,8 +67,8 @@ Public Class frmStati_Pivot
             Exit Sub
         End If
 
-        sqlRow = AddDiffToField(coxFieldRow.Text, texDistance.Text) 'for Row
-        sqlCol = AddDiffToField(coxFieldCol.Text, texDistance.Text) 'for Column
+        sqlRow = AddDiffToField(coxFieldRow.Text, CShort(Val(texDistance.Text))) 'for Row
+        sqlCol = AddDiffToField(coxFieldCol.Text, CShort(Val(texDistance.Text))) 'for Column
         dgridPivot.Columns.Clear()
         If GloServerSelected Then
             Dim myRecordSet As New Recordset
