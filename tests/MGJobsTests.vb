@@ -224,7 +224,7 @@ Public Class MGJobsTests
 
     ''' <summary>Beiträge einziehen as the user runs it: account, creditor data, "einziehen", then
     ''' the file written into the database's folder. Returns the open form.</summary>
-    Private Shared Function DebitAndWrite(db As String, ByRef sepa As String) As frmSEPA_Anlegen
+    Private Shared Function DebitAndWrite(db As String, ByRef sepa As String, Optional beforeWrite As Action(Of frmSEPA_Anlegen) = Nothing) As frmSEPA_Anlegen
         GloKENNZFile = Application.StartupPath & "\TaltaNoKENNZ.accdb"
         AddDebitMembers()
         myfrmMain_Start.SEPALastschriftMenu.PerformClick()
@@ -238,6 +238,7 @@ Public Class MGJobsTests
         Dim shown = Answering(Sub() f.btnBeitrEinziehen.PerformClick())
         Check.AreEqual("Beitrag einziehen;Fehler im Mitgliederdatensatz;Beitragseinzug;Beitragseinzugsstatistik", String.Join(";", shown.Select(Function(x) x.Split("|"c)(0))), String.Join(vbLf, shown))
         sepa = Path.Combine(If(GloServerSelected, TempDir(), Path.GetDirectoryName(db)), "Lastschrift.xml")
+        If beforeWrite IsNot Nothing Then beforeWrite(f)
         WithFile(sepa, Sub() f.btnDatWrite.PerformClick())
         Return f
     End Function
@@ -268,6 +269,30 @@ Public Class MGJobsTests
 
     Public Sub TestSepaDebitWritesFileAndBooksAccountsOnServer()
         InMain(Sub() SepaDebit(NewServerDatabase()))
+    End Sub
+
+    ''' <summary>Beiträge einziehen, two debits merged ("zusammenfassen") before the file is written:
+    ''' the amount goes to the row above, and the file's count and sum are those of the one
+    ''' debit written.</summary>
+    Public Sub TestSepaMergedDebitsGiveCountAndSumOfWrittenRows()
+        InMain(Sub()
+                   Dim db = NewFileDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   Dim sepa = ""
+                   Dim f = DebitAndWrite(db, sepa, Sub(s)
+                                                       s.dgridSEPA.ClearSelection()
+                                                       s.dgridSEPA.Rows(1).Selected = True
+                                                       s.btnMerge.PerformClick()
+                                                   End Sub)
+                   Dim amounts = f.dgridSEPA.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CDec(r.Cells(3).Value).ToString("0.00")).ToList()
+                   Check.AreEqual("80,00;0,00", String.Join(";", amounts), "merged into the row above")
+                   Dim xml = XDocument.Load(sepa)
+                   Dim ns As XNamespace = "urn:iso:std:iso:20022:tech:xsd:pain.008.001.02"
+                   Check.AreEqual("1", xml.Descendants(ns + "DrctDbtTxInf").Count().ToString(), "debits written")
+                   Check.AreEqual("1", xml.Descendants(ns + "NbOfTxs").First().Value, "count")
+                   Check.AreEqual("80.00", xml.Descendants(ns + "CtrlSum").First().Value, "sum")
+                   f.Close()
+               End Sub)
     End Sub
 
     ''' <summary>SEPA bearbeiten reads a written file back into its list; SEPA drucken previews it.</summary>
