@@ -426,6 +426,30 @@ Public Class MGJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Konten minus Beiträge with no current member: it finishes and changes no account.</summary>
+    Public Sub TestKontenMinusBeitraegeWithoutCurrentMembers()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   GloADOConn.Execute("UPDATE Mitglieder SET Austritt = #1/1/2000#")
+                   Dim failure As Exception = Nothing
+                   WithDialog(Of frmMG_SOLLmIST)(Sub() myfrmMain_Start.KTOminBTGMenu.PerformClick(),
+                                                 Sub(d)
+                                                     d.coxSOLLIST.SelectedItem = "BeitragKTO"
+                                                     d.BeginInvoke(Sub()
+                                                                       Try
+                                                                           d.myOK.Button1.PerformClick()
+                                                                       Catch ex As Exception
+                                                                           failure = ex
+                                                                       End Try
+                                                                       d.myCL.Button1.PerformClick()
+                                                                   End Sub)
+                                                 End Sub)
+                   Check.IsTrue(failure Is Nothing, If(failure Is Nothing, "", failure.Message))
+                   Check.AreEqual(-120D, CDec(Scalar("SELECT BeitragKTO FROM Mitglieder WHERE MNr=1")), "unchanged")
+               End Sub)
+    End Sub
+
     ''' <summary>Datenbanken vergleichen: another database file is chosen; the differing fields of
     ''' the member are marked and copied from the right side to the open database.</summary>
     Public Sub TestCompareCopiesDifferingFieldsFromOtherDatabase()
