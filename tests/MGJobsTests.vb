@@ -212,6 +212,27 @@ Public Class MGJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Auswählen with LIKE and "*" in the value: "*" stands for any text.</summary>
+    Public Sub TestQueryLikeWithAsterisk()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   AddMember("Beispiel", "Berta", "Ort", "Köln")
+                   AddMember("Zander", "Karl", "Ort", "Bonn")
+                   Dim title = ""
+                   WithDialog(Of frmMG_Query)(Sub() myfrmMain_Start.DBQueryMenu.PerformClick(),
+                                              Sub(d)
+                                                  d.coxField.SelectedItem = "Ort"
+                                                  d.coxOperator.SelectedItem = "LIKE"
+                                                  d.texOperand.Text = "Kö*"
+                                                  d.radNew.PerformClick()
+                                                  title = d.Text
+                                                  d.myCancel.Button1.PerformClick()
+                                              End Sub)
+                   Check.AreEqual("Anzahl der ausgewählten Mitglieder: 1", title, "count shown")
+               End Sub)
+    End Sub
+
     ''' <summary>Members paying by SEPA debit (Zahlungsart 1, fee due, IBAN and BIC).</summary>
     Private Shared Sub AddDebitMembers()
         AddMember("Beispiel", "Berta", "Zahlungsart", "1", "BeitragBTG", 60D, "BeitragKTO", -60D, "IBAN", "DE17100500000123456789",
