@@ -173,6 +173,25 @@ Public Class CoreTests
                End Sub)
     End Sub
 
+    Public Sub TestNeuerSpalteninhaltKeepsTheValueForTextThatIsNoNumber()
+        InMain(Sub()
+                   NewFileDatabase()
+                   myfrmMain_Start.DBTabelle("Mitglieder")
+                   myfrmDB_DataGrid.btnColVal.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmMG_ColVal)().Single()
+                   f.radErsetzen.Checked = True
+                   f.coxFields.SelectedItem = "BeitragKTO"
+                   Dim old = f.laOld.Text
+                   Check.AreEqual("-120,00", old, "the first member's account")
+                   f.TextBox1.Text = "1x"
+                   Check.AreEqual(old, f.laNew.Text, "preview keeps the value")
+                   f.myOK.Button1.PerformClick()
+                   myfrmDB_DataGrid.ItemRow = 1
+                   myfrmDB_DataGrid.ItemCol = f.coxFields.SelectedIndex
+                   Check.AreEqual(old, Format(CDec(myfrmDB_DataGrid.ItemValue), "#0.00"), "value kept")
+               End Sub)
+    End Sub
+
     Public Sub TestToolArrangeTogglesTheButtonsBehindIt()
         InMain(Sub()
                    Dim items = myfrmMain_Start.Tools.Items.Cast(Of ToolStripItem)().ToList()
