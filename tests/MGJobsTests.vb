@@ -105,6 +105,27 @@ Public Class MGJobsTests
                End Sub)
     End Sub
 
+    ''' <summary>Eingabemaske with more than ten members: End shows the last one, and the next-record
+    ''' key stays on it.</summary>
+    Public Sub TestMaskeEndAndNextKeysStopAtTheLastMember()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen(externalTables:=False)
+                   For i = 1 To 11
+                       AddMember("Mitglied" & i, "Vorname")
+                   Next
+                   myfrmMain_Start.DBMaskeMenu.PerformClick()
+                   Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
+                   Dim count = CInt(Scalar("SELECT COUNT(*) FROM Mitglieder"))
+                   Dim b = Box(f, GloKeyF(1)).TextBox1
+                   Raise(b, "OnKeyDown", New KeyEventArgs(System.Windows.Forms.Keys.End))
+                   Check.AreEqual(count, f.scrollRecordSet.Value, "End shows the last member")
+                   Raise(b, "OnKeyDown", New KeyEventArgs(System.Windows.Forms.Keys.Right))
+                   Check.AreEqual(count, f.scrollRecordSet.Value, "next stays on the last member")
+                   Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+               End Sub)
+    End Sub
+
     Public Sub TestMaskeAddsAndEditsMemberOnServer()
         InMain(Sub()
                    NewServerDatabase()
