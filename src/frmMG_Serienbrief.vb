@@ -698,8 +698,9 @@ Public Class frmMG_Serienbrief
         SaveFileDialog1.Title = "Textdatei als Steuerdatei für Serienbriefe"
         SaveFileDialog1.Filter = "Serienbriefdatei (*.TXT)|*.TXT"
         SaveFileDialog1.InitialDirectory = PathName(GloDBLocalOrServer)
-        SaveFileDialog1.ShowDialog()
-        texFName.Text = PathNameShort(SaveFileDialog1.FileName)
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
+            texFName.Text = PathNameShort(SaveFileDialog1.FileName)
+        End If
 
     End Sub
 End Class
