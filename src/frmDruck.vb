@@ -261,11 +261,8 @@ Public Class frmDruck
             Case 2 ' Drucken
                 If PrintDialog1.ShowDialog() = DialogResult.OK Then
                     PrintDocument1.PrintController = New Printing.StandardPrintController      ' to the printer, whatever controller a preview or the print dialog left on the document
-                    ' Every Print call raises BeginPrint, which reopens the reader and resets the
-                    ' counters, so each copy prints all records.
-                    For ListI = 1 To PrintDialog1.PrinterSettings.Copies
-                        PrintDocument1.Print()
-                    Next
+                    ' A single Print() call prints all requested copies.
+                    PrintDocument1.Print()
                 End If
             Case 3 ' Drucken in Datei
                 PrintToFile()
