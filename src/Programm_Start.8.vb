@@ -356,7 +356,11 @@ Partial Public Class Programm_Start
             Dim oldImage As Image = Me.BackgroundImage
             Me.BackgroundImage = Nothing
             If oldImage IsNot Nothing Then oldImage.Dispose()
-            Me.BackgroundImage = Image.FromFile(GloScrBMP)
+            Try
+                Me.BackgroundImage = Image.FromFile(GloScrBMP)
+            Catch ex As Exception
+                ' A file that is no picture leaves the background empty.
+            End Try
             If GloScrVoll Then
                 Me.BackgroundImageLayout = ImageLayout.Stretch
             Else
