@@ -11,7 +11,7 @@ Partial Public Class Programm_Start
     ''' case.
     ''' </summary>
     Private Sub FensterMenu_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles FensterMenu.DropDownItemClicked
-        HilfeMenu.DropDown.SendToBack()
+        FensterMenu.DropDown.SendToBack()
 
         Select Case e.ClickedItem.Name
             Case "FensterFreeMenu"
