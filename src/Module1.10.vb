@@ -60,7 +60,7 @@ Partial Module Module1
 			If FileType = "mdb" Or FileType = "xls" Then ConnStrg &= "Jet.OLEDB.4.0"
 			If FileType = "accdb" Or FileType = "xlsx" Then ConnStrg &= "ACE.OLEDB.12.0"
 			ConnStrg &= ";Data Source = '" & Destination & "'"
-			If FileType = "mdb" Or FileType = "accdb" Then ConnStrg &= ";Jet OLEDB:Database Password = " & GloAccessPwd
+			If FileType = "mdb" Or FileType = "accdb" Then ConnStrg &= ";Jet OLEDB:Database Password = """ & Replace(GloAccessPwd, """", """""") & """"
 			If FileType = "xls" Then ConnStrg &= ";Extended Properties=Excel 8.0;"
 			If FileType = "xlsx" Then ConnStrg &= ";Extended Properties=Excel 12.0 Xml;"
 		End If
