@@ -497,7 +497,7 @@ L0:
             "Data Source="
         strEngineType = ";Jet OLEDB:Engine Type=5"
         strEncrypt = ";Jet OLEDB:Encrypt Database="
-        strPassword = ";Jet OLEDB:Database Password=" & strDBPassword
+        strPassword = ";Jet OLEDB:Database Password=""" & Replace(strDBPassword, """", """""") & """"
 
         If Strings.Right(NeDBasePath, 5) = "accdb" Then
             strProvider =
