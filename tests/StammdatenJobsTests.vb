@@ -201,7 +201,22 @@ Public Class StammdatenJobsTests
                    GloAccessPwd = "geheim"
                    DBOpenMyADODBConn(conn, db)
                    Check.AreEqual(1, conn.State, "opens with it")
-                   conn.Close()
+                   ' A new password with a semicolon is set on the reopened file and opens it as well.
+                   GloADOConn = conn
+                   GloDBLocalOrServer = db
+                   OpenBehindCheck()
+                   AsAfterOpen()
+                   WhileShown(Of frmST_Schutz)(Sub() Click(myfrmMain_Start.DatenschutzMenu),
+                       Sub(f)
+                           f.teAltPW.Text = "geheim"
+                           f.teNeuPW.Text = "neu;wort"
+                           f.teKonPW.Text = "neu;wort"
+                           f.myOK.Button1.PerformClick()
+                       End Sub)
+                   Dim again As New ADODB.Connection
+                   asked = Answering(Sub() DBOpenMyADODBConn(again, db), accept:=False)
+                   Check.AreEqual("0|1", asked.Count & "|" & again.State, "opens with the new password")
+                   again.Close()
                    GloAccessPwd = ""
                End Sub)
     End Sub
