@@ -1,4 +1,0 @@
-Partial Class Programm_Start
-    Inherits System.Windows.Forms.Form
-
-End Class
