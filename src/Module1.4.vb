@@ -358,7 +358,7 @@ Partial Module Module1
 
     Friend Sub OptionGetLocation(ByRef Frm As Form, Optional ByVal FormPara As String = "")
         Dim Width As Short
-        Dim Optiuuu As String
+        Dim OptWert As String
         Dim FName As String
 
         If FormPara = "" Then
@@ -371,18 +371,18 @@ Partial Module Module1
         ' e.g. "frmMitglieder" at 1080 lines uses "Mitglieder1080_Left".
         FName = FName & Trim(Str(Screen.PrimaryScreen.Bounds.Height))
 
-        Optiuuu = OptionGet(FName & "_Left")
-        If Optiuuu <> "" Then
-            Frm.Left = Val(Optiuuu)
+        OptWert = OptionGet(FName & "_Left")
+        If OptWert <> "" Then
+            Frm.Left = Val(OptWert)
             Frm.Top = OptionGet(FName & "_Top")
         End If
 
 
         ' Size is restored only for sizable forms, with at least 200 pixels per side.
         If Frm.FormBorderStyle = FormBorderStyle.Sizable Then
-            Optiuuu = OptionGet(FName & "_Width")
-            If Optiuuu <> "" Then
-                Width = Val(Optiuuu)
+            OptWert = OptionGet(FName & "_Width")
+            If OptWert <> "" Then
+                Width = Val(OptWert)
                 If Width < 200 Then Width = 200
                 Frm.Width = Width
                 Width = CShort(OptionGet(FName & "_Height"))
