@@ -40,7 +40,7 @@ Partial Public Class Programm_Start
     End If
 
 
-    Dim Mmm As Date
+    Dim DatumDB As Date
 
     If GloServerSelected = False Then
       If Not System.IO.File.Exists(GloDBLocalOrServer) Then
@@ -53,7 +53,7 @@ Partial Public Class Programm_Start
       ' Read before connecting, because OptionPut below and any upgrade step change the file. The
       ' backup at the end gets the time from before this open. For server databases it keeps the
       ' default Date value.
-      Mmm = System.IO.File.GetLastWriteTime(GloDBLocalOrServer)
+      DatumDB = System.IO.File.GetLastWriteTime(GloDBLocalOrServer)
     End If
 
     Dim acc As New ADOX.Catalog
@@ -89,12 +89,12 @@ Partial Public Class Programm_Start
         ' Anything between "7" and "9.0.0" cannot be upgraded. The message is shown and the jump
         ' to the handler closes the connection.
         If OptionGet("Version") < "9.0.0" Then
-          Dim bbb As String
-          bbb = "Die Datenbank wurde mit Programmversion " & OptionGet("Version") & " angelegt."
-          bbb = bbb & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Eine automatische Anpassung an die aktuelle"
-          bbb = bbb & Chr(13) & Chr(10) & "Programmversion " & Application.ProductVersion & " ist nicht möglich."
-          bbb = bbb & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Bitte wenden Sie sich an den Autor."
-          MessageBox.Show(bbb, GloDBLocalOrServer, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+          Dim Meldung As String
+          Meldung = "Die Datenbank wurde mit Programmversion " & OptionGet("Version") & " angelegt."
+          Meldung = Meldung & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Eine automatische Anpassung an die aktuelle"
+          Meldung = Meldung & Chr(13) & Chr(10) & "Programmversion " & Application.ProductVersion & " ist nicht möglich."
+          Meldung = Meldung & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Bitte wenden Sie sich an den Autor."
+          MessageBox.Show(Meldung, GloDBLocalOrServer, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
           GoTo DBaseOpen_ERR
         End If
 
@@ -609,7 +609,7 @@ Partial Public Class Programm_Start
 
     SetMenueEnabled(True)
 
-    Datensicherung(Mmm)
+    Datensicherung(DatumDB)
 
     GoTo DBaseOpen_END
 
