@@ -436,7 +436,7 @@ Public Class MyTextbox
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         Dim Value As String
         Dim BoolVal As Short
-        Static javariable As Boolean
+        Static ErgaenzungGesetzt As Boolean
         Dim MyRecordset As ADODB.Recordset
         Dim Criteria As String
 
@@ -464,8 +464,8 @@ Public Class MyTextbox
         ' Setting TextBox1.Text below raises this event again, so the flag set before a completion
         ' makes the next TextChanged return here without another lookup and without raising
         ' MyTextChanged. As a Static local it keeps its value between calls.
-        If javariable = True Then
-            javariable = False
+        If ErgaenzungGesetzt = True Then
+            ErgaenzungGesetzt = False
             Exit Sub
         End If
 
@@ -491,7 +491,7 @@ Public Class MyTextbox
                             Value = Microsoft.VisualBasic.Left(TextBox1.Text, 1) & Mid$(MyRecordset.Fields(2).Value, 2)
 
                             If TextBox1.MaxLength >= Len(Value) Then 'Do not exceed fieldlenght
-                                javariable = (TextBox1.Text <> Value)
+                                ErgaenzungGesetzt = (TextBox1.Text <> Value)
                                 TextBox1.Text = Microsoft.VisualBasic.Left(TextBox1.Text, 1) & Mid(MyRecordset.Fields(2).Value, 2)
                                 ' Selecting from the typed length to the end lets the next
                                 ' keystroke overwrite the suggestion; a length of 100 is cut back
