@@ -326,27 +326,27 @@ Public Class frmSEPA_Anlegen
 
     Private Function GetSEPAFiles() As String
 
-        Dim TEntweder As String
+        Dim Dateipfad As String
 
-        TEntweder = "SEPA"
+        Dateipfad = "SEPA"
         SaveFileDialog1.CheckFileExists = False
         SaveFileDialog1.OverwritePrompt = False
-        SaveFileDialog1.FileName = TEntweder
+        SaveFileDialog1.FileName = Dateipfad
         SaveFileDialog1.Title = "SEPA Lastschriftdatei"
         SaveFileDialog1.Filter = "Datei (*.xml)|*.xml|Alle Dateien|*.*"
         SaveFileDialog1.InitialDirectory = PathName(GloDBLocalOrServer)
 
         If SaveFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            TEntweder = SaveFileDialog1.FileName
+            Dateipfad = SaveFileDialog1.FileName
 
-            If LCase(Microsoft.VisualBasic.Right(TEntweder, 4)) <> ".xml" Then
-                TEntweder = TEntweder & ".xml"
+            If LCase(Microsoft.VisualBasic.Right(Dateipfad, 4)) <> ".xml" Then
+                Dateipfad = Dateipfad & ".xml"
             End If
         Else
-            TEntweder = ""
+            Dateipfad = ""
         End If
 
-        Return TEntweder
+        Return Dateipfad
     End Function
 
     Private Function SEPAOverwrite(ByVal F As String) As String
