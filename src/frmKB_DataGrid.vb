@@ -833,7 +833,7 @@ L1:
     ''' </summary>
     Private Sub checkBelege_CheckStateChanged(sender As Object, e As EventArgs) Handles checkBelege.CheckStateChanged
         Dim n As Short
-        Dim Berleg As Short
+        Dim AnzBelege As Short
         Dim NeuAnlagen As Short
         Dim File1 As String
         Dim SqlString As String
@@ -849,18 +849,18 @@ L1:
             For n = 0 To dgridKBuch.RowCount - 1
                 Dim MyADORST As New Recordset
                 DBOpenADODBRecordSet(False, GloADOConn, MyADORST, "SELECT COUNT(Anlage) FROM AnlKassenbuch WHERE RelaID=" & dgridKBuch.Item(0, n).Value & ";", False)
-                Berleg = MyADORST.Fields(0).Value
+                AnzBelege = MyADORST.Fields(0).Value
                 MyADORST.Close()
-                If Berleg = 0 Then
-                    Dim DateiZahl As String = Dir(File1 & "\" & Year(dgridKBuch.Item(3, n).Value) & " " & Trim(Str(dgridKBuch.Item(0, n).Value)) & ".pdf")
-                    If DateiZahl <> "" Then
-                        SqlString = "INSERT INTO AnlKassenbuch (RelaID, Anlage) VALUES (" & dgridKBuch.Item(0, n).Value & ",'" & DateiZahl & "')"
+                If AnzBelege = 0 Then
+                    Dim BelegDatei As String = Dir(File1 & "\" & Year(dgridKBuch.Item(3, n).Value) & " " & Trim(Str(dgridKBuch.Item(0, n).Value)) & ".pdf")
+                    If BelegDatei <> "" Then
+                        SqlString = "INSERT INTO AnlKassenbuch (RelaID, Anlage) VALUES (" & dgridKBuch.Item(0, n).Value & ",'" & BelegDatei & "')"
                         GloADOConn.Execute(SqlString)
-                        Berleg = 1
+                        AnzBelege = 1
                         NeuAnlagen += 1
                     End If
                 End If
-                If Berleg > 0 Then
+                If AnzBelege > 0 Then
                     dgridKBuch.Rows(n).DefaultCellStyle.BackColor = Color.Yellow
                 End If
             Next
