@@ -145,7 +145,7 @@ Partial Module Module1
         Dim Zeile As String
         Dim Dialog As New OpenFileDialog
         Dim MyBIC As String
-        Dim sefo As Short
+        Dim TrennPos As Short
         Dim DES As String
 #End Region
 
@@ -201,16 +201,16 @@ Partial Module Module1
                 ' Text before "//" is the common purpose and goes into Header.Zweck from the first
                 ' debit only; the rest stays in Record.Zweck. "Spende//Sommerfest" gives header
                 ' "Spende" and record "Sommerfest".
-                sefo = InStr(Record.Zweck, "//")
+                TrennPos = InStr(Record.Zweck, "//")
                 If SEPAErsterDatensatz Then 'erster Datensatz
                     Header.Zweck = CStr(SEPA_GetNextElement(SEPALeser, "Ustrd", Zeile))
-                    If sefo > 0 Then
-                        Header.Zweck = Left(Header.Zweck, sefo - 1)
+                    If TrennPos > 0 Then
+                        Header.Zweck = Left(Header.Zweck, TrennPos - 1)
                     End If
                     SEPAErsterDatensatz = False
                 End If
-                If sefo > 0 Then
-                    Record.Zweck = Mid(Record.Zweck, sefo + 2)
+                If TrennPos > 0 Then
+                    Record.Zweck = Mid(Record.Zweck, TrennPos + 2)
                 End If
                 Record.BIC = CStr(SEPA_GetNextElement(SEPALeser, "BIC", Zeile))
                 Record.IBAN = CStr(SEPA_GetNextElement(SEPALeser, "IBAN", Zeile))
