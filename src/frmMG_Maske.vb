@@ -55,7 +55,7 @@ Public Class frmMG_Maske
     Private Sub Me_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
 
         'Zum raschen Blättern durch den Abfragesatz
-        Dim Step_Renamed As Short
+        Dim Schritt As Short
         Dim RecNr As Short
         Dim RecMax As Short
 
@@ -85,20 +85,20 @@ Public Class frmMG_Maske
                     ' and lands on the record after it. It only finds the first match when the
                     ' records are sorted by this field.
                     If UCase(adoRSet.Fields.Item(MaskKFlds(1)).Value) < KeyChar Then
-                        Step_Renamed = 1
+                        Schritt = 1
                     Else
-                        Step_Renamed = -1
+                        Schritt = -1
                     End If
 
                     Do
-                        RecNr = RecNr + Step_Renamed
+                        RecNr = RecNr + Schritt
                         ' Position RecMax is visited too; the loop ends when the counter reaches
                         ' 0 or RecMax.
                         If RecNr > 0 And RecNr <= RecMax Then
                             adoRSet.AbsolutePosition = RecNr
-                            If (Step_Renamed = 1) And (UCase(adoRSet.Fields.Item(MaskKFlds(1)).Value) > KeyChar) Then
+                            If (Schritt = 1) And (UCase(adoRSet.Fields.Item(MaskKFlds(1)).Value) > KeyChar) Then
                                 Exit Do
-                            ElseIf (Step_Renamed = -1) And (UCase(adoRSet.Fields.Item(MaskKFlds(1)).Value) < KeyChar) Then
+                            ElseIf (Schritt = -1) And (UCase(adoRSet.Fields.Item(MaskKFlds(1)).Value) < KeyChar) Then
                                 adoRSet.AbsolutePosition += 1
                                 Exit Do
                             End If
