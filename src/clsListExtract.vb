@@ -24,32 +24,32 @@ Public Class clsListExtract
         Set(ByVal value As String)
             'Druckausgabe übernehmen
             Dim ListStr As String
-            Dim ListPtr, DummyIn As Integer  'Zeiger
-            Dim DummyIn2 As Short
+            Dim ListPtr, ZeilenEnde As Integer  'Zeiger
+            Dim ZeilenNr As Short
             Dim Stop1 As Boolean
             ListStr = value
             ListPtr = 1
-            DummyIn2 = 0
+            ZeilenNr = 0
             Do
                 'Zeilenende ermitteln
-                DummyIn = InStr(ListPtr, ListStr, vbCr)
-                If DummyIn = 0 Then
+                ZeilenEnde = InStr(ListPtr, ListStr, vbCr)
+                If ZeilenEnde = 0 Then
                     ' Text after the last CR still becomes a line. Empty input gives one empty
                     ' line, and text ending in CR LF gives a trailing empty line.
-                    DummyIn = Len(ListStr) + 1 'zumindest Zeile aufnehmen
+                    ZeilenEnde = Len(ListStr) + 1 'zumindest Zeile aufnehmen
                     Stop1 = True
                 End If
 
-                DummyIn2 = DummyIn2 + 1
-                ReDim Preserve ListZeil(DummyIn2)
-                ListZeil(DummyIn2) = Mid$(ListStr, ListPtr, CInt(DummyIn - ListPtr))
+                ZeilenNr = ZeilenNr + 1
+                ReDim Preserve ListZeil(ZeilenNr)
+                ListZeil(ZeilenNr) = Mid$(ListStr, ListPtr, CInt(ZeilenEnde - ListPtr))
                 ' Skips the CR and the one character after it, so lines are expected to end in CR
                 ' LF.
-                ListPtr = DummyIn + 2
+                ListPtr = ZeilenEnde + 2
 
             Loop Until Stop1 = True
 
-            LineCount = DummyIn2
+            LineCount = ZeilenNr
             ' Restarts the GetNext cursor at the first line.
             LastLine = 0
         End Set
