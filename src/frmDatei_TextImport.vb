@@ -751,7 +751,7 @@ Handles Me.Closed
         '-------------------------------------------------------------
         ' zeichne alle Verbindungsstriche zw. den dgridLeft und dgridRight Grids.
 
-        Const HHH As Integer = 20
+        Const ZeilenHoehe As Integer = 20
         Dim myPen As Pen
         Dim g As System.Drawing.Graphics
         Dim X1 As Integer
@@ -784,11 +784,11 @@ Handles Me.Closed
                     ElseIf dgridLeft.FirstDisplayedScrollingRowIndex + dgridLeft.DisplayedRowCount(False) < i Then
                         Y1 = dgridLeft.Top + dgridLeft.Height 'ab unterer Kante der Zeile
                     Else
-                        ' HHH matches the row height of 20 set for both grids, and one row height
+                        ' ZeilenHoehe matches the row height of 20 set for both grids, and one row height
                         ' is left for the column header. Example: first visible row 0 and i = 3
                         ' give Top + 70. Links to rows scrolled out of view end at the grid's top
                         ' or bottom edge.
-                        Y1 = dgridLeft.Top + HHH * (i - dgridLeft.FirstDisplayedScrollingRowIndex) + HHH \ 2  'ab Zeilenmitte
+                        Y1 = dgridLeft.Top + ZeilenHoehe * (i - dgridLeft.FirstDisplayedScrollingRowIndex) + ZeilenHoehe \ 2  'ab Zeilenmitte
                     End If
                     X2 = dgridRight.Left
                     k = FieldLinks(i)
@@ -797,7 +797,7 @@ Handles Me.Closed
                     ElseIf dgridRight.FirstDisplayedScrollingRowIndex + dgridRight.DisplayedRowCount(False) < k Then
                         Y2 = dgridRight.Top + dgridRight.Height 'ab unterer Kante der Zeile
                     Else
-                        Y2 = dgridRight.Top + HHH * (k - dgridRight.FirstDisplayedScrollingRowIndex) + HHH \ 2  'ab Zeilenmitte
+                        Y2 = dgridRight.Top + ZeilenHoehe * (k - dgridRight.FirstDisplayedScrollingRowIndex) + ZeilenHoehe \ 2  'ab Zeilenmitte
                     End If
                     g.DrawLine(myPen, X1, Y1, X2, Y2)
 
