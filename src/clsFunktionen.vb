@@ -238,7 +238,7 @@ Public Class clsFunktionen
         End If
 
         Dim Result_str As String = ""
-        Dim grx As String = PathNameLong(OptionGet("Ordner_Bilder"))
+        Dim BilderOrdner As String = PathNameLong(OptionGet("Ordner_Bilder"))
 
         '** empty-string?
         If Funktion = "" Then
@@ -315,7 +315,7 @@ Public Class clsFunktionen
                             '** Bilder-Ordner festhalten
                             '** möglicherweise Bildanzeige über die Funktion aufgerufen??
                             If F_int = GloKeyF(18) Then
-                                If Dir(grx & Result_str) = "" Then
+                                If Dir(BilderOrdner & Result_str) = "" Then
                                     Result_str = "nicht gefunden"
                                 End If
                             End If
@@ -372,7 +372,7 @@ Public Class clsFunktionen
 
                                         '** Bilder-Pfad korrigieren
                                         If F_int = GloKeyF(18) Then
-                                            If Dir(grx & Result_str) = "" Then
+                                            If Dir(BilderOrdner & Result_str) = "" Then
                                                 MitRSet.Fields(F_int).Value = "nicht gefunden"
                                             End If
                                         End If
