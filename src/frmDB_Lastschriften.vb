@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 
 Public Class frmDB_Lastschriften
-    Private Sub frm_RecordsGrid_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmDB_Lastschriften_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Call OptionGetLocation(Me, "")
 
         ' Runs are filled first so ShowEinzüge reads their current row.

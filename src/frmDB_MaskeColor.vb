@@ -4,7 +4,7 @@ Public Class frmDB_MaskeColor
         OptionGetLocation(Me, "")
         SetHelpTopic(Me, "MenuMitglieder_MaskColor")
     End Sub
-    Private Sub frmDB_Maske_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmDB_MaskeColor_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         OptionPutLocation(Me, "")
     End Sub
 #End Region

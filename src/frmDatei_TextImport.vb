@@ -58,7 +58,7 @@ Public Class frmDatei_TextImport
     Dim adoImportRecSet As Recordset = New RecordsetClass
     Dim adoZielRecSet As Recordset = New RecordsetClass
 
-    Private Sub frmDatei_TextInport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDatei_TextImport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '----------------------------------------------------------------------------------------------------
 
         Dim i, k, Z, ZZ, FieldCount As Short

@@ -10,14 +10,14 @@ Public Class frmKB_Jahresübersicht
     ''' <summary>
     ''' KeyPreview lets Escape close the form even while the grid has focus.
     ''' </summary>
-    Private Sub frmKB_Statistik_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub frmKB_Jahresübersicht_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         '*** ESC ***
         If Asc(e.KeyChar) = System.Windows.Forms.Keys.Escape Then
             Me.Close()
         End If
     End Sub
 
-    Private Sub frmKB_Statistik_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmKB_Jahresübersicht_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         OptionPutLocation(Me, "")
 
         ' Load restores these by comparing the stored text with "True".

@@ -6,7 +6,7 @@ Public Class frmSEPA_Print
     Dim PrintFile As System.IO.StreamWriter
     Dim HeaderLastY As Single
 
-    Private Sub frmDTAUS_Print_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSEPA_Print_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Call SetHelpTopic(Me, "MenuAllgemein_SEPAdrucken")
         Call SetControlFont(Me)
 
@@ -14,7 +14,7 @@ Public Class frmSEPA_Print
         Call OptionGetDoc(PrintDocument1, "SEPA")
     End Sub
 
-    Private Sub frmDTAUS_Print_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmSEPA_Print_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Call MyPrint.MyFontPut("SEPA")
         Call OptionPutDoc(PrintDocument1, "SEPA")
     End Sub

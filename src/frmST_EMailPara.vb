@@ -4,13 +4,13 @@ Public Class frmST_EMailPara
     ''' 0 until the body is clicked, so the tag then goes at the start.
     ''' </summary>
     Dim BodytextSelStart As Integer
-    Private Sub frmST_EMail_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub frmST_EMailPara_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         ' This works only because KeyPreview is True, so the form sees keys before the focused
         ' control does.
         If Asc(e.KeyChar) = Keys.Escape Then Close()
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmST_EMailPara_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         SetHelpTopic(Me, "MenuStamm_EMail")
         Dim hint As New ToolTip
         hint.SetToolTip(checkSSL, "Server unterstützt sichere SSL-Verbindung")
