@@ -563,7 +563,7 @@ Partial Module Module1
             ' With Curr set, only currency columns are listed: on the server these are DECIMAL,
             ' which ADO reports as adNumeric (131), as frmKB_Maske also counts them.
             If Curr Then
-                If rs.Fields(I).Type = ADODB.DataTypeEnum.adCurrency Or rs.Fields(I).Type = 131 Then CoBox.Items.Add(rs.Fields(I).Name)
+                If rs.Fields(I).Type = ADODB.DataTypeEnum.adCurrency Or rs.Fields(I).Type = ADODB.DataTypeEnum.adNumeric Then CoBox.Items.Add(rs.Fields(I).Name)
             Else
                 CoBox.Items.Add(rs.Fields(I).Name)
             End If

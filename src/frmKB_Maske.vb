@@ -458,7 +458,7 @@ Public Class frmKB_Maske
         coxKonten.Items.Clear()
         For I As Integer = 0 To rsKonten.Fields.Count - 1
             ' Type 131 is adNumeric, so both currency and numeric columns count as accounts.
-            If rsKonten.Fields(I).Type = DataTypeEnum.adCurrency Or rsKonten.Fields(I).Type = 131 Then
+            If rsKonten.Fields(I).Type = DataTypeEnum.adCurrency Or rsKonten.Fields(I).Type = DataTypeEnum.adNumeric Then
                 KontoStr = rsKonten.Fields(I).Name
                 ' Names longer than four characters are skipped when they end in KEYBTG. Shorter
                 ' names are always listed.
