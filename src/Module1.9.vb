@@ -555,7 +555,7 @@ DBOpenMyADODBConn_1:
     End Sub
     Friend Sub DBOpenMyOleDBConn(ByRef Conn As OleDbConnection, ByVal FName As String)
         'Dient dem Systemweiten Zugriff auf eine OleDB.Connection
-        If Conn.State = 0 Then
+        If Conn.State = ConnectionState.Closed Then
             Conn.ConnectionString = DBGetConnectionString(FName)
             Conn.Open()
         End If

@@ -65,7 +65,7 @@ Partial Public Class Programm_Start
 
     ' A state of 0 means the connection did not open. Menus are disabled and no error message is
     ' shown.
-    If GloADOConn.State = 0 Then
+    If GloADOConn.State = ADODB.ObjectStateEnum.adStateClosed Then
       SetMenueEnabled(False)
       GoTo DBaseOpen_END
     End If
