@@ -419,11 +419,11 @@ L0:
         ' From here on errors are skipped, so a failed lookup leaves its slot at -1.
         On Error Resume Next
         ' 27 slots, 0 to 26; -1 means the key field does not exist in the table.
-        For j = 0 To 26
+        For j = 0 To KEYFIELD_UBOUND
             GloKeyF(j) = -1
         Next j
         For i = 0 To adoRSet.Fields.Count - 1
-            For j = 0 To 26
+            For j = 0 To KEYFIELD_UBOUND
                 If adoRSet.Fields(i).Name = KEYFIELDNAMES(j) Then
                     GloKeyF(j) = i
                 End If
@@ -435,11 +435,11 @@ L0:
         If Not myfrmMain_Start.GruppenMenu.Visible Then GoTo fkey_no_groups
 
         DBOpenADODBRecordSet(True, GloADOConn, adoRSet, "SELECT * FROM Gruppen", False)
-        For j = 0 To 26
+        For j = 0 To KEYFIELD_UBOUND
             GloKeyFBz(j) = -1
         Next j
         For i = 0 To adoRSet.Fields.Count - 1
-            For j = 0 To 26
+            For j = 0 To KEYFIELD_UBOUND
                 If adoRSet.Fields(i).Name = KEYFIELDNAMES(j) Then
                     GloKeyFBz(j) = i
                 End If

@@ -140,7 +140,7 @@ Partial Module Module1
         Dim l As Short
         DBIsKeyField = False
         ' No early exit, so all 27 entries are checked on every call.
-        For l = 0 To 26
+        For l = 0 To KEYFIELD_UBOUND
             If KEYFIELDNAMES(l) = FName Then DBIsKeyField = True
         Next l
         Exit Function

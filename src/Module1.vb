@@ -121,15 +121,15 @@ Partial Module Module1
 
     Friend GloManipuliert As Boolean = False
 
-    Friend GloKeyF(26) As Short
-    Friend GloKeyFBz(26) As Short
+    Friend GloKeyF(KEYFIELD_UBOUND) As Short
+    Friend GloKeyFBz(KEYFIELD_UBOUND) As Short
 
     Friend KEYBTG As String = "BTG"
     Friend KEYKTO As String = "KTO"
 
     ''' <summary>
-    ''' Must equal the highest KF_ value and the bound used for GloKeyF and GloKeyFBz; adding a key
-    ''' field means raising all three.
+    ''' Must equal the highest KF_ value; GloKeyF and GloKeyFBz are sized by it, so adding a key field
+    ''' means raising it.
     ''' </summary>
     Friend Const KEYFIELD_UBOUND As Short = 26
     Friend Const KF_ANR As Short = 0
