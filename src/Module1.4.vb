@@ -163,7 +163,7 @@ Partial Module Module1
         ' Line breaks are replaced first so the result is exactly L characters on one line.
         S = StripCrLf(S)
         If Len(S) > L Then
-            SS = CStr(Left(S, L))
+            SS = Left(S, L)
         Else
             SS = S & Space(L - Len(S))
         End If

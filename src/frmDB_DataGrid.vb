@@ -239,9 +239,7 @@ Public Class frmDB_DataGrid
         'Nummer der letzten geänderten Zeile speichern
         '20150524
         Get
-            Dim XX As Integer
-            XX = myItemRow + 1
-            Return XX
+            Return myItemRow + 1
         End Get
 
         Set(ByVal NewValue As Integer)
@@ -265,10 +263,7 @@ Public Class frmDB_DataGrid
         'rückmeldung von RowCount
         '20150524
         Get
-            Dim XX As Integer
-            XX = RowCount
-
-            Return XX
+            Return RowCount
         End Get
 
     End Property

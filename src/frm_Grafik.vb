@@ -101,7 +101,7 @@ Public Class frm_Grafik
     '--- Initialisieren des Formulars ---
     Private Sub frmGrafik_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        SetHelpTopic(Me, CType("Grafische Darstellung", String))
+        SetHelpTopic(Me, "Grafische Darstellung")
 
         ' An interval of 1 shows every point's label rather than letting the axis skip some.
         MSChart.ChartAreas(0).AxisX.Interval = 1
