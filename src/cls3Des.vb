@@ -1,7 +1,7 @@
 Imports System.Security.Cryptography
 
 ''' <summary>
-''' Triple-DES for the strings the program keeps hidden (Module1.3 Encrypt/Decrypt). How the key
+''' Triple-DES for the strings the program keeps hidden (Module1's Encrypt/Decrypt). How the key
 ''' text becomes the cipher's key is not part of this source, so no text is encrypted or decoded
 ''' here: both directions fail as a wrong key does, with a CryptographicException, which Decrypt
 ''' catches and turns into "".

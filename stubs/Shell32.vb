@@ -1,5 +1,5 @@
 ' Stands in for Shell32.dll's ShellExecuteA, the Windows call that opens a document, a web link or
-' a mail address with the program the desktop has for it (SendLink in src/Module1.2.vb calls it
+' a mail address with the program the desktop has for it (SendLink in Module1 calls it
 ' as shellex). Here the desktop's opener is xdg-open (Debian's xdg-utils), which gets the link or
 ' file. Returns a value above 32 on success and 2 (file not found) when xdg-open cannot be
 ' started, as the Windows call does.

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The reference database TaltaNoKENNZ.accdb that the build puts beside the exe: the search of
-''' Allgemein > "BLZ, BIC, PLZ, ONKZ, Länder" and the member mask's bank look-up (Module1.14).
+''' Allgemein > "BLZ, BIC, PLZ, ONKZ, Länder" and the member mask's bank look-up (Module1).
 ''' </summary>
 Public Class KennzTests
     ''' <summary>What Start_Load sets after its check: the file beside the exe.</summary>
