@@ -442,9 +442,9 @@ Partial Module Module1
                     Dim MyKey As String
                     MyKey = ""
                     If DataTable = "Mitglieder" Then
-                        ' GloKeyF(1) and GloKeyF(2) are column indices whose values are joined
+                        ' GloKeyF(KF_NAC) and GloKeyF(KF_VOR) are column indices whose values are joined
                         ' into the log key.
-                        MyKey = MyKey & (DGView.SelectedRows(0).Cells(GloKeyF(1)).Value & DGView.SelectedRows(0).Cells(GloKeyF(2)).Value)
+                        MyKey = MyKey & (DGView.SelectedRows(0).Cells(GloKeyF(KF_NAC)).Value & DGView.SelectedRows(0).Cells(GloKeyF(KF_VOR)).Value)
                     End If
                     If DataTable = "Gruppen" Then
                         MyKey = MyKey & DGView.SelectedRows(0).Cells("Gruppe").Value

@@ -46,9 +46,9 @@ Partial Module Module1
             If QArt = 2 Then QArt = 4
         End If
 
-        Dim MyQuery As String = "SELECT * FROM " & TableName & " WHERE ([" & KEYFIELDNAMES(21) & "] <= REFDATE " _
-                              & " AND ([" & KEYFIELDNAMES(22) & "] >= REFDATE " _
-                              & " OR [" & KEYFIELDNAMES(22) & "] IS NULL))"
+        Dim MyQuery As String = "SELECT * FROM " & TableName & " WHERE ([" & KEYFIELDNAMES(KF_EIN) & "] <= REFDATE " _
+                              & " AND ([" & KEYFIELDNAMES(KF_AUS) & "] >= REFDATE " _
+                              & " OR [" & KEYFIELDNAMES(KF_AUS) & "] IS NULL))"
 
         '-- Art der Zahlung
         Dim ZahlenKriterium As String
@@ -62,43 +62,43 @@ Partial Module Module1
         ZahlenKriterium = "'" & ZahlenKriterium & "%'"
 
         FNameExpr = "[IBAN] IS NOT NULL AND [BIC] IS NOT NULL"
-        If GloKeyF(16) > 0 Then
-            FNameExpr = "(" & FNameExpr & " OR [" & KEYFIELDNAMES(16) & "] IS NOT NULL)"
+        If GloKeyF(KF_ZHL) > 0 Then
+            FNameExpr = "(" & FNameExpr & " OR [" & KEYFIELDNAMES(KF_ZHL) & "] IS NOT NULL)"
         End If
 
         Select Case QArt
             Case 0
-                MitgliedszahlungArt = "([" & KEYFIELDNAMES(7) & "] LIKE '[ ,1-9]%')"
+                MitgliedszahlungArt = "([" & KEYFIELDNAMES(KF_ZAH) & "] LIKE '[ ,1-9]%')"
             Case 1
-                MitgliedszahlungArt = "(([" & KEYFIELDNAMES(7) & "] IS NULL) " &
-                    "OR ([" & KEYFIELDNAMES(7) & "] LIKE '[! ,1-9]%'))"
+                MitgliedszahlungArt = "(([" & KEYFIELDNAMES(KF_ZAH) & "] IS NULL) " &
+                    "OR ([" & KEYFIELDNAMES(KF_ZAH) & "] LIKE '[! ,1-9]%'))"
             Case 2      'SEPA-Bankeinzug New Dec13: ohne Onetimid-Change
                 MitgliedszahlungArt = "(" & FNameBetrag & " > 0 AND " & FNameAnzahl _
-                    & " < 0 AND [" & KEYFIELDNAMES(7) & "] LIKE " & ZahlenKriterium & ")"
+                    & " < 0 AND [" & KEYFIELDNAMES(KF_ZAH) & "] LIKE " & ZahlenKriterium & ")"
             Case 3      'Bankeinzug keinesepa-Mitglied New Dec13
-                MitgliedszahlungArt = "(" & FNameAnzahl & " < 0 AND (([" & KEYFIELDNAMES(7) _
-                                      & "] IS NULL) OR ([" & KEYFIELDNAMES(7) & "] LIKE '[! ,1-9]%')))"
+                MitgliedszahlungArt = "(" & FNameAnzahl & " < 0 AND (([" & KEYFIELDNAMES(KF_ZAH) _
+                                      & "] IS NULL) OR ([" & KEYFIELDNAMES(KF_ZAH) & "] LIKE '[! ,1-9]%')))"
             Case 4      'SEPA-Bankeinzug New Dec13
-                MitgliedszahlungArt = "(" & FNameAnzahl & " < 0 AND [" & KEYFIELDNAMES(7) _
+                MitgliedszahlungArt = "(" & FNameAnzahl & " < 0 AND [" & KEYFIELDNAMES(KF_ZAH) _
                                 & "] LIKE  " & ZahlenKriterium & ")"
 
             Case 5
-                If GloKeyF(16) > 0 Then MitgliedszahlungArt = "NOT " & KEYFIELDNAMES(16) & " IS NULL"
+                If GloKeyF(KF_ZHL) > 0 Then MitgliedszahlungArt = "NOT " & KEYFIELDNAMES(KF_ZHL) & " IS NULL"
         End Select
 
         If MitgliedszahlungArt <> "" Then MyQuery = MyQuery & " AND " & MitgliedszahlungArt
 
-        MyQuery = MyQuery & " ORDER BY [" & KEYFIELDNAMES(1) & "],[" & KEYFIELDNAMES(2) & "];"
+        MyQuery = MyQuery & " ORDER BY [" & KEYFIELDNAMES(KF_NAC) & "],[" & KEYFIELDNAMES(KF_VOR) & "];"
         Return MyQuery
     End Function
 
     Friend Function GetQueryZähler(ByVal PlusMglFields As String) As String
         Dim Q As String = "SELECT "
-        Dim FieldlisteMgl As String = "MNr, " & KEYFIELDNAMES(1) & ", " & KEYFIELDNAMES(2)
+        Dim FieldlisteMgl As String = "MNr, " & KEYFIELDNAMES(KF_NAC) & ", " & KEYFIELDNAMES(KF_VOR)
         Dim QMgl As String = ""
 
-        If DBFieldNumFromName(KEYFIELDNAMES(0)) > 0 Then QMgl = ", " & KEYFIELDNAMES(0)
-        QMgl = QMgl & ", " & KEYFIELDNAMES(3) & ", " & KEYFIELDNAMES(4) & ", " & KEYFIELDNAMES(5)
+        If DBFieldNumFromName(KEYFIELDNAMES(KF_ANR)) > 0 Then QMgl = ", " & KEYFIELDNAMES(KF_ANR)
+        QMgl = QMgl & ", " & KEYFIELDNAMES(KF_STR) & ", " & KEYFIELDNAMES(KF_PLZ) & ", " & KEYFIELDNAMES(KF_ORT)
         If GloAbrechnungsdatum = "" Then
             MessageBox.Show("Bitte wählen Sie eine gespeicherte Abrechnung aus.",
                 "Zählerabrechnung drucken", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -117,7 +117,7 @@ Partial Module Module1
         Q = Q & ", Zählerabrechnung.* " _
                 & "FROM Zählerabrechnung LEFT JOIN Mitglieder ON Zählerabrechnung.ZMNr = Mitglieder.MNr " _
                 & "WHERE Zählerabrechnung.Datum = '" & Replace(GloAbrechnungsdatum, "'", "''") _
-                & "' ORDER BY " & KEYFIELDNAMES(1) & "," & KEYFIELDNAMES(2) & ", Zählertyp, StandNeu;"
+                & "' ORDER BY " & KEYFIELDNAMES(KF_NAC) & "," & KEYFIELDNAMES(KF_VOR) & ", Zählertyp, StandNeu;"
 
         Return Q
     End Function

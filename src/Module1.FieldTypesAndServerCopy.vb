@@ -100,13 +100,13 @@ Partial Module Module1
         StrArr(l, 3) = 0
         StrArr(l, 4) = 0
         l = 1
-        StrArr(l, 0) = KEYFIELDNAMES(21)
+        StrArr(l, 0) = KEYFIELDNAMES(KF_EIN)
         StrArr(l, 1) = "Date"
         StrArr(l, 2) = 0
         StrArr(l, 3) = 0
         StrArr(l, 4) = 0
         l = 2
-        StrArr(l, 0) = KEYFIELDNAMES(22)
+        StrArr(l, 0) = KEYFIELDNAMES(KF_AUS)
         StrArr(l, 1) = "Date"
         StrArr(l, 2) = 0
         StrArr(l, 3) = 1
@@ -151,14 +151,14 @@ Partial Module Module1
     Friend Function DBIsKeyFieldsMust(ByVal FName As String) As Boolean
         DBIsKeyFieldsMust = False
         If "MNr" = FName Then DBIsKeyFieldsMust = True
-        If KEYFIELDNAMES(21) = FName Then DBIsKeyFieldsMust = True
-        If KEYFIELDNAMES(22) = FName Then DBIsKeyFieldsMust = True
+        If KEYFIELDNAMES(KF_EIN) = FName Then DBIsKeyFieldsMust = True
+        If KEYFIELDNAMES(KF_AUS) = FName Then DBIsKeyFieldsMust = True
 
-        If KEYFIELDNAMES(1) = FName Then DBIsKeyFieldsMust = True
-        If KEYFIELDNAMES(2) = FName Then DBIsKeyFieldsMust = True
-        If KEYFIELDNAMES(3) = FName Then DBIsKeyFieldsMust = True
-        If KEYFIELDNAMES(4) = FName Then DBIsKeyFieldsMust = True
-        If KEYFIELDNAMES(5) = FName Then DBIsKeyFieldsMust = True
+        If KEYFIELDNAMES(KF_NAC) = FName Then DBIsKeyFieldsMust = True
+        If KEYFIELDNAMES(KF_VOR) = FName Then DBIsKeyFieldsMust = True
+        If KEYFIELDNAMES(KF_STR) = FName Then DBIsKeyFieldsMust = True
+        If KEYFIELDNAMES(KF_PLZ) = FName Then DBIsKeyFieldsMust = True
+        If KEYFIELDNAMES(KF_ORT) = FName Then DBIsKeyFieldsMust = True
         Exit Function
     End Function
 

@@ -11,28 +11,28 @@ Partial Module Module1
     ' Globale Variablen
 
     Private Function MitgliederDaten() As String
-        ' The data section uses current members, sorted by KEYFIELDNAMES(1) and KEYFIELDNAMES(2).
+        ' The data section uses current members, sorted by KEYFIELDNAMES(KF_NAC) and KEYFIELDNAMES(KF_VOR).
         Return "[Daten]" & vbNewLine & GetMGSelectedQuery(1, True) & vbNewLine & "[PSetup]"
     End Function
 
     Private Function MitgliederNameGebEin() As String
         ' Conte is the last key of each element line, so the appended field name ends the line.
-        Return vbNewLine & "FFix;OPosX=12;OPosY=4;OWidt=153;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(1) &
-                vbNewLine & "FVar;OPosX=96;OPosY=4;OWidt=146;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(2) &
-                vbNewLine & "FFix;OPosX=12;OPosY=28;OWidt=135;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(6) &
-                vbNewLine & "FFix;OPosX=12;OPosY=52;OWidt=136;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(21)
+        Return vbNewLine & "FFix;OPosX=12;OPosY=4;OWidt=153;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_NAC) &
+                vbNewLine & "FVar;OPosX=96;OPosY=4;OWidt=146;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VOR) &
+                vbNewLine & "FFix;OPosX=12;OPosY=28;OWidt=135;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_GEB) &
+                vbNewLine & "FFix;OPosX=12;OPosY=52;OWidt=136;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_EIN)
     End Function
 
     Private Function MitgliederStraOrtZus() As String
         Dim StrOrtZus As String
 
-        StrOrtZus = vbNewLine & "FFix;OPosX=252;OPosY=4;OWidt=196;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(3)
-        StrOrtZus = StrOrtZus & vbNewLine & "FFix;OPosX=252;OPosY=28;OWidt=87;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(4)
-        StrOrtZus = StrOrtZus & vbNewLine & "FVar;OPosX=264;OPosY=28;OWidt=184;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(5)
+        StrOrtZus = vbNewLine & "FFix;OPosX=252;OPosY=4;OWidt=196;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_STR)
+        StrOrtZus = StrOrtZus & vbNewLine & "FFix;OPosX=252;OPosY=28;OWidt=87;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_PLZ)
+        StrOrtZus = StrOrtZus & vbNewLine & "FVar;OPosX=264;OPosY=28;OWidt=184;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_ORT)
         ' The extra address line is added only when DBFieldNumFromName reports the field
         ' Zusatzadresse.
         If DBFieldNumFromName("Zusatzadresse") > 0 Then  'Seit V3.8.1 entfernt -> bei Server aktuell noch nicht API-mäßig möglich
-            StrOrtZus = StrOrtZus & vbNewLine & "FFix;OPosX=252;OPosY=52;OWidt=196;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(12)
+            StrOrtZus = StrOrtZus & vbNewLine & "FFix;OPosX=252;OPosY=52;OWidt=196;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_ZUS)
         End If
         Return StrOrtZus
     End Function
@@ -96,18 +96,18 @@ Partial Module Module1
         Dim Sort As String
 
         Q = "SELECT * FROM Mitglieder WHERE "
-        Sort = " ORDER BY " & KEYFIELDNAMES(1) & "," & KEYFIELDNAMES(2) & ";"
+        Sort = " ORDER BY " & KEYFIELDNAMES(KF_NAC) & "," & KEYFIELDNAMES(KF_VOR) & ";"
         ' A positive number is taken as a member number, and that search has no ORDER BY.
         If InValue(Name) > 0 Then
             Q = Q & "MNr =" & Str(InValue(Name))
         Else
-            ' Splits on spaces. The first word is a prefix for KEYFIELDNAMES(1) and the second for
-            ' KEYFIELDNAMES(2); further words are ignored. Single quotes are doubled for the SQL
+            ' Splits on spaces. The first word is a prefix for KEYFIELDNAMES(KF_NAC) and the second for
+            ' KEYFIELDNAMES(KF_VOR); further words are ignored. Single quotes are doubled for the SQL
             ' literal.
             part = Microsoft.VisualBasic.Split(Name)
-            Part2 = "(" & KEYFIELDNAMES(1) & " LIKE '" & Replace(part(0), "'", "''") & "%')"
+            Part2 = "(" & KEYFIELDNAMES(KF_NAC) & " LIKE '" & Replace(part(0), "'", "''") & "%')"
             If UBound(part) > 0 Then
-                Part2 = Part2 & " AND (" & KEYFIELDNAMES(2) & " LIKE '" & Replace(part(1), "'", "''") & "%')"
+                Part2 = Part2 & " AND (" & KEYFIELDNAMES(KF_VOR) & " LIKE '" & Replace(part(1), "'", "''") & "%')"
             End If
             Q = Q & Part2 & Sort
         End If
@@ -159,11 +159,11 @@ Partial Module Module1
             End If
             If SetOrder = True Then
                 Query = Query & " ORDER BY "
-                ' Groups sort by KEYFIELDNAMES(26) only when GloKeyFBz(26) is positive.
-                If TableName = "Gruppen" And GloKeyFBz(26) > 0 Then
-                    Query = Query & "[" & KEYFIELDNAMES(26) & "]"
+                ' Groups sort by KEYFIELDNAMES(KF_GNA) only when GloKeyFBz(KF_GNA) is positive.
+                If TableName = "Gruppen" And GloKeyFBz(KF_GNA) > 0 Then
+                    Query = Query & "[" & KEYFIELDNAMES(KF_GNA) & "]"
                 Else
-                    Query = Query & "[" & KEYFIELDNAMES(1) & "],[" & KEYFIELDNAMES(2) & "]"
+                    Query = Query & "[" & KEYFIELDNAMES(KF_NAC) & "],[" & KEYFIELDNAMES(KF_VOR) & "]"
                 End If
             End If
         End If
@@ -306,11 +306,11 @@ Partial Module Module1
             Case 1
                 ' A member whose exit date equals the reference date still counts as current, not
                 ' former. A row with an empty entry date is never current or future.
-                retString = "(([" & KEYFIELDNAMES(21) & "]<=REFDATE) AND ([" & KEYFIELDNAMES(22) & "]>=REFDATE OR [" & KEYFIELDNAMES(22) & "] IS NULL))"
+                retString = "(([" & KEYFIELDNAMES(KF_EIN) & "]<=REFDATE) AND ([" & KEYFIELDNAMES(KF_AUS) & "]>=REFDATE OR [" & KEYFIELDNAMES(KF_AUS) & "] IS NULL))"
             Case 2
-                retString = "([" & KEYFIELDNAMES(22) & "]<REFDATE)"
+                retString = "([" & KEYFIELDNAMES(KF_AUS) & "]<REFDATE)"
             Case 3
-                retString = "([" & KEYFIELDNAMES(21) & "]>REFDATE)"
+                retString = "([" & KEYFIELDNAMES(KF_EIN) & "]>REFDATE)"
         End Select
         ' Returns an empty string for 0 and any other value. For Access, REFDATE stays a
         ' placeholder until QueryReplaceRefdate replaces it.

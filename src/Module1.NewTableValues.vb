@@ -108,17 +108,17 @@ Partial Module Module1
                               {2, 1,
                                "AlterJubilar := (Geburtstag # 0) * YEAR(DATE) - YEAR(Geburtstag)"},
                               {3, 1, "Land := LAND(LCode)"},
-                              {4, 1, KEYFIELDNAMES(18) + " := " + KEYFIELDNAMES(1) + " + ' ' + " + KEYFIELDNAMES(2) + " + '.jpg'"}}
+                              {4, 1, KEYFIELDNAMES(KF_BIL) + " := " + KEYFIELDNAMES(KF_NAC) + " + ' ' + " + KEYFIELDNAMES(KF_VOR) + " + '.jpg'"}}
                 Else
                     Inhalt = {{1, 1, "Alter := (Geburtstag # 0) * (DATE - Geburtstag) / 365 - 0,5"},
-                              {2, 1, KEYFIELDNAMES(18) + " := " + KEYFIELDNAMES(1) + " + ' ' + " + KEYFIELDNAMES(2) + " + '.jpg'"},
+                              {2, 1, KEYFIELDNAMES(KF_BIL) + " := " + KEYFIELDNAMES(KF_NAC) + " + ' ' + " + KEYFIELDNAMES(KF_VOR) + " + '.jpg'"},
                               {3, 0, "Beitrag SOLL := WERT(Normalbeitrag) - Ermäßigung"}}
                 End If
             Case "Combotexte"
                 ' The first column is the field number from GloKeyF. The second numbers the
                 ' entries from 1, and entry 1 is blank.
-                Dim Feld As Short = GloKeyF(0)
-                Dim Land As Short = GloKeyF(15)
+                Dim Feld As Short = GloKeyF(KF_ANR)
+                Dim Land As Short = GloKeyF(KF_LCD)
                 Inhalt = {{Feld, 1, ""}, {Feld, 2, "Herrn"}, {Feld, 3, "Frau"}, {Feld, 4, "Firma"},
                           {Land, 1, ""}, {Land, 2, "DE"}, {Land, 3, "FR"}, {Land, 4, "DK"}, {Land, 5, "BE"}, {Land, 6, "NL"},
                           {Land, 7, "SE"}, {Land, 8, "CH"}, {Land, 9, "AT"}}

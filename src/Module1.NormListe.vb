@@ -32,14 +32,14 @@ Partial Module Module1
                 ' Conte takes KEYFIELDNAMES(n) rather than a literal column name, so these layouts
                 ' follow whatever names KEYFIELDNAMES holds. Indices 1 to 5 appear together, in
                 ' the same order and font pattern, in the member lists, labels and cards.
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=12;OPosY=4;OWidt=153;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(1)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=12;OPosY=4;OWidt=153;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_NAC)
                 ' FVar starts at 96, inside the FFix box before it, which ends at 12 + 153 = 165.
                 ' The same FFix/FVar overlap recurs on other rows and layouts, so moving one side
                 ' of such a pair means checking the other.
-                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=96;OPosY=4;OWidt=146;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(2)
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=252;OPosY=4;OWidt=196;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(3)
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=464;OPosY=4;OWidt=87;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(4)
-                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=472;OPosY=4;OWidt=184;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(5)
+                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=96;OPosY=4;OWidt=146;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VOR)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=252;OPosY=4;OWidt=196;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_STR)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=464;OPosY=4;OWidt=87;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_PLZ)
+                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=472;OPosY=4;OWidt=184;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_ORT)
                 ' MitgliederBlatt's text is appended with no vbCrLf in front, unlike every entry
                 ' above, so it is joined directly onto the last [Liste] entry.
                 GetNormListe = GetNormListe & MitgliederBlatt("Mitgliederliste")
@@ -75,7 +75,7 @@ Partial Module Module1
                 GetNormListe = GetNormListe + MitgliederStraOrtZus()
                 ' The 80-unit BiRe box starts at Y=1 and ends at 81, exactly the RecH=81 of this
                 ' layout, so a taller box or a lower start would exceed the record height.
-                GetNormListe = GetNormListe & vbCrLf & "BiRe;OPosX=560;OPosY=1;OWidt=80;OHeig=80;FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=1;PColr=-16777216;Conte=" & KEYFIELDNAMES(18)
+                GetNormListe = GetNormListe & vbCrLf & "BiRe;OPosX=560;OPosY=1;OWidt=80;OHeig=80;FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=1;PColr=-16777216;Conte=" & KEYFIELDNAMES(KF_BIL)
                 GetNormListe = GetNormListe & MitgliederBlatt("Mitglieder mit Bildern")
             Case "Bilder2"
 
@@ -85,7 +85,7 @@ Partial Module Module1
                 GetNormListe = GetNormListe & MitgliederNameGebEin()
                 ' With Spal=2 two records share the width, so only the name block and the picture
                 ' at x=250 are placed. The street and place block used by Bilder1 is left out.
-                GetNormListe = GetNormListe & vbCrLf & "BiRe;OPosX=250;OPosY=1;OWidt=80;OHeig=80;FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=1;PColr=-16777216;Conte=" & KEYFIELDNAMES(18)
+                GetNormListe = GetNormListe & vbCrLf & "BiRe;OPosX=250;OPosY=1;OWidt=80;OHeig=80;FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=1;PColr=-16777216;Conte=" & KEYFIELDNAMES(KF_BIL)
                 GetNormListe = GetNormListe & MitgliederBlatt("Mitglieder mit Bildern")
 
 
@@ -103,19 +103,19 @@ Partial Module Module1
                               "Conte=Absenderfeld (bitte den Text anpassen)"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=16;OPosY=35;OWidt=240;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(1)
+                              "Conte=" & KEYFIELDNAMES(KF_NAC)
                 GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=96;OPosY=35;OWidt=240;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(2)
+                              "Conte=" & KEYFIELDNAMES(KF_VOR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=16;OPosY=60;OWidt=240;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(3)
+                              "Conte=" & KEYFIELDNAMES(KF_STR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=16;OPosY=85;OWidt=87;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(4)
+                              "Conte=" & KEYFIELDNAMES(KF_PLZ)
                 GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=96;OPosY=85;OWidt=240;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(5)
+                              "Conte=" & KEYFIELDNAMES(KF_ORT)
                 ' [Blatt] is written with no entries, so label layouts have no page header or
                 ' footer.
                 GetNormListe = GetNormListe & vbCrLf & "[Blatt]"
@@ -132,19 +132,19 @@ Partial Module Module1
                               "Conte=Absenderfeld (bitte anpassen)"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=35;OWidt=121;OHeig=25;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(1)
+                              "Conte=" & KEYFIELDNAMES(KF_NAC)
                 GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=48;OPosY=35;OWidt=160;OHeig=25;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(2)
+                              "Conte=" & KEYFIELDNAMES(KF_VOR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=60;OWidt=204;OHeig=25;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(3)
+                              "Conte=" & KEYFIELDNAMES(KF_STR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=85;OWidt=67;OHeig=25;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(4)
+                              "Conte=" & KEYFIELDNAMES(KF_PLZ)
                 GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=48;OPosY=85;OWidt=152;OHeig=25;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(5)
+                              "Conte=" & KEYFIELDNAMES(KF_ORT)
                 GetNormListe = GetNormListe & vbCrLf & "[Blatt]"
 
             Case "Ausweis2"
@@ -158,19 +158,19 @@ Partial Module Module1
                               "Conte=Mein Lieblingsverein"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=20;OPosY=57;OWidt=224;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(1)
+                              "Conte=" & KEYFIELDNAMES(KF_NAC)
                 GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=90;OPosY=57;OWidt=173;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(2)
+                              "Conte=" & KEYFIELDNAMES(KF_VOR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=20;OPosY=87;OWidt=240;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(3)
+                              "Conte=" & KEYFIELDNAMES(KF_STR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=20;OPosY=117;OWidt=87;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(4)
+                              "Conte=" & KEYFIELDNAMES(KF_PLZ)
                 GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=100;OPosY=117;OWidt=172;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(5)
+                              "Conte=" & KEYFIELDNAMES(KF_ORT)
                 ' MNr is used twice on each card: as printed text here and as the content of the
                 ' BiQD entry below, so both show the same record value.
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=330;OPosY=11;OWidt=50;OHeig=30;" &
@@ -192,19 +192,19 @@ Partial Module Module1
                               "Conte=Mein Lieblingsverein"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=57;OWidt=112;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(1)
+                              "Conte=" & KEYFIELDNAMES(KF_NAC)
                 GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=32;OPosY=57;OWidt=146;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(2)
+                              "Conte=" & KEYFIELDNAMES(KF_VOR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=89;OWidt=168;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(3)
+                              "Conte=" & KEYFIELDNAMES(KF_STR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=121;OWidt=87;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(4)
+                              "Conte=" & KEYFIELDNAMES(KF_PLZ)
                 GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=48;OPosY=121;OWidt=130;OHeig=24;" &
                               "FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
-                              "Conte=" & KEYFIELDNAMES(5)
+                              "Conte=" & KEYFIELDNAMES(KF_ORT)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=216;OPosY=11;OWidt=50;OHeig=30;" &
                               "FName=Arial;FAlig=3;FSize=14,25;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;" &
                               "Conte=MNr"
@@ -219,11 +219,11 @@ Partial Module Module1
                 GetNormListe = MitgliederDaten()
                 GetNormListe = GetNormListe & vbCrLf & "Landscape=False;Top=39;Bottom=39;Left=118;Right=39;Kopf=80;RecH=31;Fuss=49;Spal=1;Rahm=2;Tren=1"
                 GetNormListe = GetNormListe & vbCrLf & "[Liste]"
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=4;OWidt=107;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(1)
-                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=88;OPosY=4;OWidt=80;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(2)
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=176;OPosY=4;OWidt=125;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(3)
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=304;OPosY=4;OWidt=53;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(4)
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=360;OPosY=4;OWidt=123;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(5)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=4;OWidt=107;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_NAC)
+                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=88;OPosY=4;OWidt=80;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VOR)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=176;OPosY=4;OWidt=125;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_STR)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=304;OPosY=4;OWidt=53;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_PLZ)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=360;OPosY=4;OWidt=123;OHeig=21;FName=Arial;FAlig=0;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_ORT)
                 ' The field name is built as "Beitrag" plus KEYBTG, and in the next entry
                 ' "Beitrag" plus KEYKTO. These composed names are the fields the entries look up,
                 ' so both suffixes must name columns the member query returns.
@@ -235,8 +235,8 @@ Partial Module Module1
                 GetNormListe = MitgliederDaten()
                 GetNormListe = GetNormListe & vbCrLf & "Landscape=False;Top=39;Bottom=39;Left=118;Right=39;Kopf=80;RecH=31;Fuss=49;Spal=2;Rahm=2;Tren=1"
                 GetNormListe = GetNormListe & vbCrLf & "[Liste]"
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=4;OWidt=107;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(1)
-                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=88;OPosY=4;OWidt=80;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(2)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=8;OPosY=4;OWidt=107;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_NAC)
+                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=88;OPosY=4;OWidt=80;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VOR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=176;OPosY=4;OWidt=77;OHeig=21;FName=Arial;FAlig=4;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Beitrag" & KEYBTG
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=256;OPosY=4;OWidt=77;OHeig=21;FName=Arial;FAlig=4;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Beitrag" & KEYKTO
                 GetNormListe = GetNormListe & MitgliederBlatt("Beitragsübersicht")
@@ -246,8 +246,8 @@ Partial Module Module1
                 ' each entry shrinks to 70 or 30 units wide.
                 GetNormListe = GetNormListe & vbCrLf & "Landscape=False;Top=39;Bottom=39;Left=60;Right=30;Kopf=80;RecH=25;Fuss=40;Spal=3;Rahm=2;Tren=1"
                 GetNormListe = GetNormListe & vbCrLf & "[Liste]"
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=0;OPosY=2;OWidt=70;OHeig=23;FName=Arial;FAlig=0;FSize=9;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(1)
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=70;OPosY=2;OWidt=30;OHeig=23;FName=Arial;FAlig=0;FSize=9;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(2)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=0;OPosY=2;OWidt=70;OHeig=23;FName=Arial;FAlig=0;FSize=9;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_NAC)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=70;OPosY=2;OWidt=30;OHeig=23;FName=Arial;FAlig=0;FSize=9;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VOR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=100;OPosY=2;OWidt=70;OHeig=23;FName=Arial;FAlig=4;FSize=9;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Beitrag" & KEYBTG
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=170;OPosY=2;OWidt=70;OHeig=23;FName=Arial;FAlig=4;FSize=9;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Beitrag" & KEYKTO
                 GetNormListe = GetNormListe & MitgliederBlatt("Beitragsübersicht")
@@ -258,8 +258,8 @@ Partial Module Module1
                 ' no frame and no separator.
                 GetNormListe = GetNormListe & vbCrLf & "Landscape=False;Top=39;Bottom=39;Left=35;Right=20;Kopf=50;RecH=21;Fuss=50;Spal=4;Rahm=0;Tren=0"
                 GetNormListe = GetNormListe & vbCrLf & "[Liste]"
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=0;OPosY=0;OWidt=50;OHeig=20;FName=Arial;FAlig=0;FSize=8;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(1)
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=50;OPosY=0;OWidt=30;OHeig=20;FName=Arial;FAlig=0;FSize=8;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(2)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=0;OPosY=0;OWidt=50;OHeig=20;FName=Arial;FAlig=0;FSize=8;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_NAC)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=50;OPosY=0;OWidt=30;OHeig=20;FName=Arial;FAlig=0;FSize=8;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VOR)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=75;OPosY=0;OWidt=55;OHeig=20;FName=Arial;FAlig=4;FSize=8;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Beitrag" & KEYBTG
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=130;OPosY=0;OWidt=60;OHeig=20;FName=Arial;FAlig=4;FSize=8;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Beitrag" & KEYKTO
                 GetNormListe = GetNormListe & vbCrLf & "[Blatt]"
@@ -323,10 +323,10 @@ Partial Module Module1
                     ' pair spans 0 to 748 in one column and 0 to 374 in two.
                     GetNormListe = GetNormListe & ";OWidt=" & Str(MyH \ nOfCol) & ";OHeig=24;" & "FName=Arial;FAlig=0;FSize=" & Str(FontH) & ";FBold="
                     ' j is the zero-based column ordinal in "Select * from Mitglieder", so
-                    ' GloKeyF(1) and GloKeyF(5) are matched as ordinals in that table's column
+                    ' GloKeyF(KF_NAC) and GloKeyF(KF_ORT) are matched as ordinals in that table's column
                     ' order. Only those two rows print bold, in both the label and the value
                     ' entry.
-                    If j = GloKeyF(1) Or j = GloKeyF(5) Then
+                    If j = GloKeyF(KF_NAC) Or j = GloKeyF(KF_ORT) Then
                         GetNormListe = GetNormListe & "True"
                     Else
                         GetNormListe = GetNormListe & "False"
@@ -338,7 +338,7 @@ Partial Module Module1
                     GetNormListe = GetNormListe & ";Conte=" & LocRecordSet.Fields(j).Name
                     GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=" & Str(MyH \ nOfCol) & ";OPosY=" & Str(j * FontH * 2)
                     GetNormListe = GetNormListe & ";OWidt=" & Str(MyH \ nOfCol) & ";OHeig=24;" & "FName=Arial;FAlig=0;FSize=" & Str(FontH) & ";FBold="
-                    If j = GloKeyF(1) Or j = GloKeyF(5) Then
+                    If j = GloKeyF(KF_NAC) Or j = GloKeyF(KF_ORT) Then
                         GetNormListe = GetNormListe & "True"
                     Else
                         GetNormListe = GetNormListe & "False"
@@ -356,7 +356,7 @@ Partial Module Module1
 
             Case "Kassenbuch"
                 ' The cash book query comes from GetKBSelectedQuery(1, True). Every Conte below
-                ' except KEYFIELDNAMES(11) is a literal column name that the query must return.
+                ' except KEYFIELDNAMES(KF_VER) is a literal column name that the query must return.
                 GetNormListe = "[Daten]"
                 GetNormListe = GetNormListe & vbCrLf & GetKBSelectedQuery(1, True)
 
@@ -365,7 +365,7 @@ Partial Module Module1
                 GetNormListe = GetNormListe & vbCrLf & "[Liste]"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=0;OPosY=4;OWidt=79;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Datum"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=568;OPosY=4;OWidt=76;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Konto"
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=204;OPosY=4;OWidt=126;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(11)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=204;OPosY=4;OWidt=126;OHeig=21;FName=Arial;FAlig=0;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VER)
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=396;OPosY=4;OWidt=82;OHeig=21;FName=Arial;FAlig=4;FSize=9,75;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Betrag"
                 ' This FSum on Betrag sits in the column headed "Summe", next to the plain FFix
                 ' Betrag column. The footer places a second FSum on Betrag.
@@ -383,7 +383,7 @@ Partial Module Module1
                 ' its heading too.
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=0;OPosY=40;OWidt=59;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Datum"
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=568;OPosY=40;OWidt=55;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Konto"
-                GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=160;OPosY=40;OWidt=164;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(11)
+                GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=160;OPosY=40;OWidt=164;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VER)
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=416;OPosY=40;OWidt=60;OHeig=25;FName=Arial;FAlig=2;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Betrag"
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=488;OPosY=40;OWidt=67;OHeig=25;FName=Arial;FAlig=1;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Summe"
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=80;OPosY=40;OWidt=73;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Position"
@@ -435,17 +435,17 @@ Partial Module Module1
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=5;OPosY=9;OWidt=172;OHeig=24;FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Konto"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=176;OPosY=9;OWidt=61;OHeig=24;FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Anzahl"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=240;OPosY=9;OWidt=124;OHeig=24;FName=Arial;FAlig=4;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Summe"
-                ' The last two columns take their names from KEYFIELDNAMES(9) and then (8), and
+                ' The last two columns take their names from KEYFIELDNAMES(KF_BLZ) and then (8), and
                 ' the [Blatt] headings use the same two indices in the same order.
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=390;OPosY=7;OWidt=117;OHeig=26;FName=Arial;FAlig=2;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(9)
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=520;OPosY=7;OWidt=115;OHeig=26;FName=Arial;FAlig=2;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(8)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=390;OPosY=7;OWidt=117;OHeig=26;FName=Arial;FAlig=2;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_BLZ)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=520;OPosY=7;OWidt=115;OHeig=26;FName=Arial;FAlig=2;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_KON)
                 GetNormListe = GetNormListe & vbCrLf & "[Blatt]"
 
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=5;OPosY=60;OWidt=151;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Konto"
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=150;OPosY=60;OWidt=62;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Anzahl"
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=295;OPosY=60;OWidt=100;OHeig=25;FName=Arial;FAlig=1;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Summe"
-                GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=405;OPosY=60;OWidt=120;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(9)
-                GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=530;OPosY=60;OWidt=120;OHeig=25;FName=Arial;FAlig=1;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(8)
+                GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=405;OPosY=60;OWidt=120;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_BLZ)
+                GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=530;OPosY=60;OWidt=120;OHeig=25;FName=Arial;FAlig=1;FSize=12;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_KON)
 
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=20;OPosY=1055;OWidt=200;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Stand: {Datum }"
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=545;OPosY=1055;OWidt=161;OHeig=25;FName=Arial;FAlig=0;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Seite {Seite}/{Seiten}"
@@ -462,8 +462,8 @@ Partial Module Module1
                 GetNormListe = GetNormListe & vbCrLf & "Landscape=False;Width=850;Height=1100;Top=31;Bottom=0;Left=98;Right=20;Kopf=39;RecH=111;Fuss=23;Spal=1;Rahm=0;Tren=1"
                 GetNormListe = GetNormListe & vbCrLf & "[Liste]"
 
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=16;OPosY=8;OWidt=141;OHeig=25;FName=Arial;FAlig=0;FSize=11,25;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(1)
-                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=120;OPosY=8;OWidt=122;OHeig=25;FName=Arial;FAlig=0;FSize=11,25;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(2)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=16;OPosY=8;OWidt=141;OHeig=25;FName=Arial;FAlig=0;FSize=11,25;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_NAC)
+                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=120;OPosY=8;OWidt=122;OHeig=25;FName=Arial;FAlig=0;FSize=11,25;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VOR)
                 ' The Text entries are fixed captions. The FFix entries beside them name the
                 ' columns GetQueryZähler must return: PreisProTag, DatumAlt, StandAlt,
                 ' PreisProEinheit, Zählername, DatumNeu, StandNeu, Steuer, Tage, Verbrauch and
@@ -515,8 +515,8 @@ Partial Module Module1
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=540;OPosY=8;OWidt=70;OHeig=23;FName=Arial;FAlig=1;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Preis/Tag:"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=630;OPosY=8;OWidt=96;OHeig=23;FName=Arial;FAlig=4;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=PreisProTag"
 
-                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=18;OPosY=20;OWidt=141;OHeig=23;FName=Arial;FAlig=0;FSize=11,25;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(1)
-                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=120;OPosY=20;OWidt=122;OHeig=23;FName=Arial;FAlig=0;FSize=11,25;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(2)
+                GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=18;OPosY=20;OWidt=141;OHeig=23;FName=Arial;FAlig=0;FSize=11,25;FBold=True;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_NAC)
+                GetNormListe = GetNormListe & vbCrLf & "FVar;OPosX=120;OPosY=20;OWidt=122;OHeig=23;FName=Arial;FAlig=0;FSize=11,25;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=" & KEYFIELDNAMES(KF_VOR)
 
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=300;OPosY=32;OWidt=25;OHeig=23;FName=Arial;FAlig=1;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=alt:"
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=348;OPosY=32;OWidt=82;OHeig=23;FName=Arial;FAlig=3;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=DatumAlt"
@@ -593,7 +593,7 @@ Partial Module Module1
                 GetNormListe = GetNormListe & vbCrLf & "FFix;OPosX=333;OPosY=122;OWidt=290;OHeig=23;FName=Arial;FAlig=0;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=Position"
 
                 ' The picture comes from the literal column Bilddatei here, while the photo lists
-                ' take it from KEYFIELDNAMES(18).
+                ' take it from KEYFIELDNAMES(KF_BIL).
                 GetNormListe = GetNormListe & vbCrLf & "BiRe;OPosX=616;OPosY=4;OWidt=120;OHeig=160;FName=Arial;FAlig=1;FSize=12;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=-16777216;Conte=Bilddatei"
 
                 GetNormListe = GetNormListe & vbCrLf & "Text;OPosX=4;OPosY=142;OWidt=25;OHeig=23;FName=Arial;FAlig=1;FSize=10;FBold=False;FItal=False;FLine=False;FSOut=False;FColr=-16777216;PWidt=0;PColr=0;Conte=W:"

@@ -97,7 +97,7 @@ Partial Module Module1
 
         ' The country code is read before any change. When the country field itself is being
         ' edited, the lookups in this call still get the old code.
-        If KeyFuse(15) > 0 Then LNr = LNr & RSet.Fields(KeyFuse(15)).Value
+        If KeyFuse(KF_LCD) > 0 Then LNr = LNr & RSet.Fields(KeyFuse(KF_LCD)).Value
 
         ' Any conversion or write error below jumps to L1. L1 either shortens an over-long text or
         ' reports the error and stores Null.
@@ -126,11 +126,11 @@ Partial Module Module1
             Case ADODB.DataTypeEnum.adDate, ADODB.DataTypeEnum.adDBTimeStamp
                 RSet.Fields(FNum).Value = CDate(FValue)
             Case Else
-                If FNum = KeyFuse(15) Then FValue = UCase(FValue) 'Landeskürzel in Großbuchstaben gewandelt
-                If FNum = KeyFuse(8) Then FValue = KontoFormat(FValue, False, LNr)
-                If FNum = KeyFuse(9) Then
+                If FNum = KeyFuse(KF_LCD) Then FValue = UCase(FValue) 'Landeskürzel in Großbuchstaben gewandelt
+                If FNum = KeyFuse(KF_KON) Then FValue = KontoFormat(FValue, False, LNr)
+                If FNum = KeyFuse(KF_BLZ) Then
                     FValue = KontoFormat(FValue, True, LNr)
-                    If KeyFuse(10) > 0 Then BankLeitzahl = BankLeitzahl & RSet.Fields(KeyFuse(10)).Value
+                    If KeyFuse(KF_BAN) > 0 Then BankLeitzahl = BankLeitzahl & RSet.Fields(KeyFuse(KF_BAN)).Value
                     BankLeitzahl = BerechnePostBank("Bank", FValue, BankLeitzahl, LNr)
                     ' The result "*LCode*" skips both the not-found message and every write. An
                     ' empty result means not found.
@@ -140,60 +140,60 @@ Partial Module Module1
                         If Not BankLeitzahl = "" Then
                             ' This is written without asking, unlike fields set through
                             ' DBSetFieldValue_Overwrite, and cut to the field's size.
-                            If KeyFuse(10) > 0 Then RSet.Fields(KeyFuse(10)).Value = Left(BankLeitzahl, RSet.Fields(KeyFuse(10)).DefinedSize)
-                            If KeyFuse(20) > 0 Then
+                            If KeyFuse(KF_BAN) > 0 Then RSet.Fields(KeyFuse(KF_BAN)).Value = Left(BankLeitzahl, RSet.Fields(KeyFuse(KF_BAN)).DefinedSize)
+                            If KeyFuse(KF_BIC) > 0 Then
                                 BankLeitzahl = BerechneBIC(FValue, True, LNr)
-                                DBSetFieldValue_Overwrite(RSet, KeyFuse(20), BankLeitzahl)
+                                DBSetFieldValue_Overwrite(RSet, KeyFuse(KF_BIC), BankLeitzahl)
                             End If
                         End If
                     End If
                 End If
                 ' When either account part changes, and both parts and the IBAN field exist, the
                 ' IBAN is built from the new value and the other stored part.
-                If (FNum = KeyFuse(9) Or FNum = KeyFuse(8)) And KeyFuse(9) > 0 And KeyFuse(8) > 0 And KeyFuse(19) > 0 Then
+                If (FNum = KeyFuse(KF_BLZ) Or FNum = KeyFuse(KF_KON)) And KeyFuse(KF_BLZ) > 0 And KeyFuse(KF_KON) > 0 And KeyFuse(KF_IBA) > 0 Then
                     BankLeitzahl = ""
-                    If FNum = KeyFuse(9) Then
-                        If Not IsDBNull(RSet.Fields(KeyFuse(8)).Value) Then BankLeitzahl = IBAN(FValue, RSet.Fields(KeyFuse(8)).Value, LNr)
+                    If FNum = KeyFuse(KF_BLZ) Then
+                        If Not IsDBNull(RSet.Fields(KeyFuse(KF_KON)).Value) Then BankLeitzahl = IBAN(FValue, RSet.Fields(KeyFuse(KF_KON)).Value, LNr)
                     Else
-                        If Not IsDBNull(RSet.Fields(KeyFuse(9)).Value) Then BankLeitzahl = IBAN(RSet.Fields(KeyFuse(9)).Value, FValue, LNr)
+                        If Not IsDBNull(RSet.Fields(KeyFuse(KF_BLZ)).Value) Then BankLeitzahl = IBAN(RSet.Fields(KeyFuse(KF_BLZ)).Value, FValue, LNr)
                     End If
-                    DBSetFieldValue_Overwrite(RSet, KeyFuse(19), BankLeitzahl)
+                    DBSetFieldValue_Overwrite(RSet, KeyFuse(KF_IBA), BankLeitzahl)
                 End If
-                If FNum = KeyFuse(19) Then 'IBAN-Feld
+                If FNum = KeyFuse(KF_IBA) Then 'IBAN-Feld
                     ' A failed check only warns. The value is still formatted and stored.
                     If Not IBAN_Check(FValue) Then
                         MessageBox.Show("IBAN: " & FValue, "IBAN ist fehlerhaft", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Else
-                        If KeyFuse(10) > 0 Then
-                            BankLeitzahl = BankLeitzahl & RSet.Fields(KeyFuse(10)).Value
+                        If KeyFuse(KF_BAN) > 0 Then
+                            BankLeitzahl = BankLeitzahl & RSet.Fields(KeyFuse(KF_BAN)).Value
                             BankLeitzahl = BerechnePostBank("Bank", FValue, BankLeitzahl, "IBAN")
-                            If BankLeitzahl <> "*LCode*" Then DBSetFieldValue_Overwrite(RSet, KeyFuse(10), BankLeitzahl)
+                            If BankLeitzahl <> "*LCode*" Then DBSetFieldValue_Overwrite(RSet, KeyFuse(KF_BAN), BankLeitzahl)
                         End If
-                        If KeyFuse(20) > 0 Then
+                        If KeyFuse(KF_BIC) > 0 Then
                             BankLeitzahl = BerechneBIC(FValue, True, LNr)
-                            DBSetFieldValue_Overwrite(RSet, KeyFuse(20), BankLeitzahl)
+                            DBSetFieldValue_Overwrite(RSet, KeyFuse(KF_BIC), BankLeitzahl)
                         End If
                     End If
                     ' Formatting comes after the check, so IBAN_Check sees the raw input.
                     FValue = IBAN_TextFormat(FValue)
                 End If
-                If FNum = KeyFuse(4) Then 'Postleitzahl geändert
-                    If KeyFuse(5) > 0 Then PostLeitzahl = PostLeitzahl & RSet.Fields(KeyFuse(5)).Value
+                If FNum = KeyFuse(KF_PLZ) Then 'Postleitzahl geändert
+                    If KeyFuse(KF_ORT) > 0 Then PostLeitzahl = PostLeitzahl & RSet.Fields(KeyFuse(KF_ORT)).Value
                     PostLeitzahl = BerechnePostBank("Post", FValue, PostLeitzahl, LNr)
                     If PostLeitzahl <> "*LCode*" Then
                         If PostLeitzahl = "" Then
                             MessageBox.Show("Nicht gefunden!", "Postleitzahl", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                        ElseIf KeyFuse(5) > 0 Then
-                            RSet.Fields(KeyFuse(5)).Value = Left(PostLeitzahl, RSet.Fields(KeyFuse(5)).DefinedSize)
+                        ElseIf KeyFuse(KF_ORT) > 0 Then
+                            RSet.Fields(KeyFuse(KF_ORT)).Value = Left(PostLeitzahl, RSet.Fields(KeyFuse(KF_ORT)).DefinedSize)
                         End If
                     End If
                 End If
-                If FNum = KeyFuse(15) Then 'Landeskürzel
+                If FNum = KeyFuse(KF_LCD) Then 'Landeskürzel
                     If BerechneLand(FValue) = "" Then MessageBox.Show("Nicht gefunden!", "Landeskürzel", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
-                If FNum = KeyFuse(24) Then
+                If FNum = KeyFuse(KF_DOS) Then
                     ' DateValue drops any time part before the text is stored.
                     FValue = DateValue(FValue)
                 End If
@@ -386,9 +386,9 @@ L0:
         'Relation RelTable:RelCol (Mitlieder:GNr) sind die Private KEy 
         Dim Rel As ADOX.Key
 
-        ' The relation on the KEYFIELDNAMES(16) column is skipped when that field is absent
-        ' (GloKeyF(16) < 0).
-        If KEYFIELDNAMES IsNot Nothing Then If Col = KEYFIELDNAMES(16) And GloKeyF(16) < 0 Then Exit Sub
+        ' The relation on the KEYFIELDNAMES(KF_ZHL) column is skipped when that field is absent
+        ' (GloKeyF(KF_ZHL) < 0).
+        If KEYFIELDNAMES IsNot Nothing Then If Col = KEYFIELDNAMES(KF_ZHL) And GloKeyF(KF_ZHL) < 0 Then Exit Sub
 
         Rel = New ADOX.Key
         ' The key name is RelTable & AppTable, so there is one relation per pair of tables. The
@@ -408,8 +408,8 @@ L0:
         Try
             Cat.Tables(AppTable).Keys.Append(Rel, ADOX.KeyTypeEnum.adKeyPrimary)
         Catch e As Exception
-            ' Failures on the KEYFIELDNAMES(16) and GNr columns are never reported.
-            If (KEYFIELDNAMES Is Nothing OrElse Col <> KEYFIELDNAMES(16)) And Col <> "GNr" Then
+            ' Failures on the KEYFIELDNAMES(KF_ZHL) and GNr columns are never reported.
+            If (KEYFIELDNAMES Is Nothing OrElse Col <> KEYFIELDNAMES(KF_ZHL)) And Col <> "GNr" Then
                 Dim RelText As String = "Relation " & RelTable & ":" & RelCol & " <> " & AppTable & ":" & Col
                 If e.HResult <> -2147467259 Then 'Dieser Schlüssel existiert bereits.
                     Dim ErrCode As String = ""
@@ -427,13 +427,13 @@ L0:
         Dim rs As New ADODB.Recordset
         Dim KBNeedsRefresh As Boolean = False
 
-        If GloKeyF(16) > 0 Then
-            DBOpenADODBRecordSet(False, Module1.GloADOConn, rs, "SELECT * FROM Mitglieder WHERE " & KEYFIELDNAMES(16) & "=" & ID)
+        If GloKeyF(KF_ZHL) > 0 Then
+            DBOpenADODBRecordSet(False, Module1.GloADOConn, rs, "SELECT * FROM Mitglieder WHERE " & KEYFIELDNAMES(KF_ZHL) & "=" & ID)
             If rs.RecordCount > 0 Then
                 ' Do ... Loop Until tests EOF only after the first pass, so the RecordCount check
                 ' above is what keeps an empty result from being written.
                 Do
-                    rs.Fields(GloKeyF(16)).Value = DBNull.Value
+                    rs.Fields(GloKeyF(KF_ZHL)).Value = DBNull.Value
                     rs.MoveNext()
                 Loop Until rs.EOF
                 rs.UpdateBatch()
@@ -483,10 +483,10 @@ L0:
         Dim rs As New ADODB.Recordset
 
         DBOpenADODBRecordSet(False, Module1.GloADOConn, rs, "SELECT * FROM Mitglieder WHERE " & _
-                KEYFIELDNAMES(25) & "=" & ID)
+                KEYFIELDNAMES(KF_GNU) & "=" & ID)
         If rs.RecordCount > 0 Then
             Do
-                rs.Fields(GloKeyF(25)).Value = DBNull.Value
+                rs.Fields(GloKeyF(KF_GNU)).Value = DBNull.Value
                 rs.MoveNext()
             Loop Until rs.EOF
             rs.UpdateBatch()

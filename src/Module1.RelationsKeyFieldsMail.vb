@@ -266,8 +266,8 @@ L0:
         Else
             ' Relies on GloKeyF being filled by KeyFieldsSet. Field 0 is the number, placed before
             ' or after the name depending on revers.
-            MitgliedPlusID = adoRSet.Fields(GloKeyF(1)).Value & " " &
-                             adoRSet.Fields(GloKeyF(2)).Value
+            MitgliedPlusID = adoRSet.Fields(GloKeyF(KF_NAC)).Value & " " &
+                             adoRSet.Fields(GloKeyF(KF_VOR)).Value
             If revers Then
                 MitgliedPlusID = adoRSet.Fields(0).Value & " " & MitgliedPlusID
             Else

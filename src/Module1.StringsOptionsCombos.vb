@@ -474,9 +474,9 @@ Partial Module Module1
         If Not all Then
             WhereClause = " WHERE " & DBRefDate(1)
         End If
-        ' KEYFIELDNAMES(1) and (2) must be filled before this is called.
-        KF1 = KEYFIELDNAMES(1)
-        KF2 = KEYFIELDNAMES(2)
+        ' KEYFIELDNAMES(KF_NAC) and (2) must be filled before this is called.
+        KF1 = KEYFIELDNAMES(KF_NAC)
+        KF2 = KEYFIELDNAMES(KF_VOR)
         If Not Gruppen Then
             Sele = "SELECT MNr, " & KF1 & ", " & KF2 & " FROM Mitglieder" & WhereClause & " ORDER BY " & KF1 & "," & KF2
         Else

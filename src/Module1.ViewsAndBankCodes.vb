@@ -202,7 +202,7 @@ Partial Module Module1
         ' MySQLViewsCreateSample and DBViewsAddSample start at 1. The member samples use the
         ' reference filter as DBRefDate builds it, so GetQueryPart finds it again. The SQL is
         ' written for Access and converted when a server is selected.
-        Dim Sortierung As String = " ORDER BY [" & KEYFIELDNAMES(1) & "], [" & KEYFIELDNAMES(2) & "]"
+        Dim Sortierung As String = " ORDER BY [" & KEYFIELDNAMES(KF_NAC) & "], [" & KEYFIELDNAMES(KF_VOR) & "]"
         Dim Muster(,) As String = {{"", "", "", "", ""},
             {"", "BeispielMitgliederAktuell", "BeispielMitgliederEhemalig", "BeispielGruppen", "BeispielKassenbuchEinnahmen"},
             {"", "SELECT * FROM Mitglieder WHERE " & DBRefDate(1) & Sortierung,

@@ -227,12 +227,12 @@ Public Class MyDatagrid
                             Angezeigter = "gelöscht"
                             Verknüpfter = "?"
                         Else
-                            DBOpenADODBRecordSet(True, GloADOConn, RS2, "SELECT " & KEYFIELDNAMES(1) & ", " & KEYFIELDNAMES(2) & " FROM Mitglieder WHERE MNr=" & RS1.Fields("MNr").Value, False)
+                            DBOpenADODBRecordSet(True, GloADOConn, RS2, "SELECT " & KEYFIELDNAMES(KF_NAC) & ", " & KEYFIELDNAMES(KF_VOR) & " FROM Mitglieder WHERE MNr=" & RS1.Fields("MNr").Value, False)
                             ' Only an exact single match is taken as the member; no match or
                             ' several matches show as unknown.
                             If RS2.RecordCount = 1 Then
-                                Angezeigter = RS2.Fields(KEYFIELDNAMES(1)).Value                      'Name
-                                Verknüpfter = "" & RS2.Fields(KEYFIELDNAMES(2)).Value                 'Vorname
+                                Angezeigter = RS2.Fields(KEYFIELDNAMES(KF_NAC)).Value                      'Name
+                                Verknüpfter = "" & RS2.Fields(KEYFIELDNAMES(KF_VOR)).Value                 'Vorname
                             Else
                                 ' Str puts a leading space before positive numbers, giving e.g.
                                 ' "unbekannt  42".

@@ -176,10 +176,10 @@ Partial Public Class Programm_Start
         DBExecuteCommand("DELETE FROM Logbuch")
 
         'Mitgliederdaten insb. wg. Testdaten
-        If GloKeyF(16) > 0 Then
+        If GloKeyF(KF_ZHL) > 0 Then
             ' Only runs when key 16 is configured. The column is set to NULL before the Mitglieder
             ' rows are deleted.
-            Dim strQuery As String = "UPDATE Mitglieder SET " & KEYFIELDNAMES(16) & " = NULL"
+            Dim strQuery As String = "UPDATE Mitglieder SET " & KEYFIELDNAMES(KF_ZHL) & " = NULL"
             GloADOConn.Execute(strQuery)
         End If
 

@@ -314,7 +314,7 @@ Public Class clsFunktionen
                             On Error Resume Next
                             '** Bilder-Ordner festhalten
                             '** möglicherweise Bildanzeige über die Funktion aufgerufen??
-                            If F_int = GloKeyF(18) Then
+                            If F_int = GloKeyF(KF_BIL) Then
                                 If Dir(BilderOrdner & Result_str) = "" Then
                                     Result_str = "nicht gefunden"
                                 End If
@@ -371,14 +371,14 @@ Public Class clsFunktionen
                                         End Select
 
                                         '** Bilder-Pfad korrigieren
-                                        If F_int = GloKeyF(18) Then
+                                        If F_int = GloKeyF(KF_BIL) Then
                                             If Dir(BilderOrdner & Result_str) = "" Then
                                                 MitRSet.Fields(F_int).Value = "nicht gefunden"
                                             End If
                                         End If
-                                        If F_int = GloKeyF(24) Then
+                                        If F_int = GloKeyF(KF_DOS) Then
                                             ' Only the date part is kept for the field at
-                                            ' GloKeyF(24).
+                                            ' GloKeyF(KF_DOS).
                                             MitRSet.Fields(F_int).Value = DateValue(Result_str)
                                         End If
                                     End If
@@ -908,22 +908,22 @@ ERGEBNIS:
                 If Operand <> "" Then
                     TOKENS = Split(Operand, ",")
                     If TOKENS(0) = "Bankleitzahl" Then
-                        Operand = "" & R.Fields(GloKeyF(9)).Value
+                        Operand = "" & R.Fields(GloKeyF(KF_BLZ)).Value
                     End If
                     If TOKENS(0) = "Postleitzahl" Then
-                        Operand = "" & R.Fields(GloKeyF(4)).Value
+                        Operand = "" & R.Fields(GloKeyF(KF_PLZ)).Value
                     End If
                     If UBound(TOKENS) > 0 Then
                         If TOKENS(1) = "Kontonummer" Then
-                            Operand = Operand & "," & R.Fields(GloKeyF(8)).Value
+                            Operand = Operand & "," & R.Fields(GloKeyF(KF_KON)).Value
                         End If
-                        If TOKENS(1) = "LCode" And GloKeyF(15) > 0 Then
-                            Operand = Operand & "," & R.Fields(GloKeyF(15)).Value
+                        If TOKENS(1) = "LCode" And GloKeyF(KF_LCD) > 0 Then
+                            Operand = Operand & "," & R.Fields(GloKeyF(KF_LCD)).Value
                         End If
                     End If
                     If UBound(TOKENS) > 1 Then
-                        If TOKENS(2) = "LCode" And GloKeyF(15) > 0 Then
-                            Operand = Operand & "," & R.Fields(GloKeyF(15)).Value
+                        If TOKENS(2) = "LCode" And GloKeyF(KF_LCD) > 0 Then
+                            Operand = Operand & "," & R.Fields(GloKeyF(KF_LCD)).Value
                         End If
                     End If
                 End If
