@@ -119,13 +119,13 @@ L0:
         For Col = 0 To FCountOrg - 1
             datgridOrg.Rows.Add(adoRSetOrg.Fields(Col).Name, DBFTypeConv("ADOType", "Klartext", CStr(adoRSetOrg.Fields(Col).Type)), adoRSetOrg.Fields(Col).DefinedSize, "")
             ' If a key field name is not found, its index stays 0.
-            If adoRSetOrg.Fields(Col).Name = KEYFIELDNAMES(1) Then FNumNNOrg = Col
-            If adoRSetOrg.Fields(Col).Name = KEYFIELDNAMES(2) Then FNumVNOrg = Col
+            If adoRSetOrg.Fields(Col).Name = KEYFIELDNAMES(KF_NAC) Then FNumNNOrg = Col
+            If adoRSetOrg.Fields(Col).Name = KEYFIELDNAMES(KF_VOR) Then FNumVNOrg = Col
         Next Col
         For Col = 0 To FCountCmp - 1
             datgridCmp.Rows.Add(adoRSetCmp.Fields(Col).Name, DBFTypeConv("ADOType", "Klartext", CStr(adoRSetCmp.Fields(Col).Type)), adoRSetCmp.Fields(Col).DefinedSize, "")
-            If adoRSetCmp.Fields(Col).Name = KEYFIELDNAMES(1) Then FNumNNCmp = Col
-            If adoRSetCmp.Fields(Col).Name = KEYFIELDNAMES(2) Then FNumVNCmp = Col
+            If adoRSetCmp.Fields(Col).Name = KEYFIELDNAMES(KF_NAC) Then FNumNNCmp = Col
+            If adoRSetCmp.Fields(Col).Name = KEYFIELDNAMES(KF_VOR) Then FNumVNCmp = Col
         Next Col
 
         datgridOrg.Item(3, 0).Style.Font = GloFontBold
@@ -247,7 +247,7 @@ L0:
             If adoRSetOrg.Fields(2).Value = Today Then DatNew = True
         End If
         If DatNew = False Then
-            Call LogbuchWrite("Mitglieder", "K", adoRSetOrg.Fields(0).Value, adoRSetOrg.Fields(GloKeyF(1)).Value & ", " & adoRSetOrg.Fields(GloKeyF(2)).Value, adoRSetOrg.Fields(2).Name, "" & datgridOrg.Item(3, 2).Value, Today)
+            Call LogbuchWrite("Mitglieder", "K", adoRSetOrg.Fields(0).Value, adoRSetOrg.Fields(GloKeyF(KF_NAC)).Value & ", " & adoRSetOrg.Fields(GloKeyF(KF_VOR)).Value, adoRSetOrg.Fields(2).Name, "" & datgridOrg.Item(3, 2).Value, Today)
             MessageBox.Show("Es wurde das Austrittsdatum eingetragen." + vbCrLf + "Bei erneutem Aufruf wird gelöscht.", "Datensatz löschen", MessageBoxButtons.OK, MessageBoxIcon.Information)
             datgridOrg.Item(3, 2).Value = Today
             ' This change stays pending in the recordset until the next UpdateBatch on it.
@@ -258,7 +258,7 @@ L0:
                 Try
                     ' The delete is keyed on MNr taken from field 0.
                     GloADOConn.Execute("DELETE FROM Mitglieder WHERE MNr =" & CLng(adoRSetOrg.Fields(0).Value))
-                    Call LogbuchWrite("Mitglieder", "D", adoRSetOrg.Fields(0).Value, adoRSetOrg.Fields(GloKeyF(1)).Value & ", " & adoRSetOrg.Fields(GloKeyF(2)).Value, "", "", "")
+                    Call LogbuchWrite("Mitglieder", "D", adoRSetOrg.Fields(0).Value, adoRSetOrg.Fields(GloKeyF(KF_NAC)).Value & ", " & adoRSetOrg.Fields(GloKeyF(KF_VOR)).Value, "", "", "")
                     ' Requery returns to the first record. Stepping forward RNumOrg-1 times puts
                     ' the cursor back at the same position, which now shows the following member.
                     RCountOrg -= 1 : adoRSetOrg.Requery() : If RNumOrg > RCountOrg Then RNumOrg = RCountOrg
@@ -361,17 +361,17 @@ L0:
                     End If
                 End If
             Next ICmp
-            ' The entry date field (KEYFIELDNAMES(21)) must not be empty on the left side, so
+            ' The entry date field (KEYFIELDNAMES(KF_EIN)) must not be empty on the left side, so
             ' today's date is used when the copy left it empty.
-            If adoRSetOrg.Fields(KEYFIELDNAMES(21)).Value Is System.DBNull.Value Then
+            If adoRSetOrg.Fields(KEYFIELDNAMES(KF_EIN)).Value Is System.DBNull.Value Then
                 MessageBox.Show("Es fehlt das Eintrittsdatum." + vbCrLf + "Es wird der " + CStr(Date.Today) + " eingetragen.", "Datensatz hinzufügen", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                adoRSetOrg.Fields(KEYFIELDNAMES(21)).Value = Date.Today
+                adoRSetOrg.Fields(KEYFIELDNAMES(KF_EIN)).Value = Date.Today
             End If
             Try
                 adoRSetOrg.UpdateBatch()
-                Call LogbuchWrite("Mitglieder", "N", adoRSetOrg.Fields(0).Value, adoRSetOrg.Fields(GloKeyF(1)).Value & ", " & adoRSetOrg.Fields(GloKeyF(2)).Value, "", "", "")
+                Call LogbuchWrite("Mitglieder", "N", adoRSetOrg.Fields(0).Value, adoRSetOrg.Fields(GloKeyF(KF_NAC)).Value & ", " & adoRSetOrg.Fields(GloKeyF(KF_VOR)).Value, "", "", "")
             Catch ex As Exception
-                msgres = MessageBox.Show("Die MNr ist schon vorhanden für:" & vbCrLf & vbCrLf & adoRSetOrg.Fields(GloKeyF(2)).Value & " " & adoRSetOrg.Fields(GloKeyF(1)).Value & vbCrLf & vbCrLf & "Soll das Mitglied mit neuer MNr eingetragen werden?", "Datensatz hinzufügen", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                msgres = MessageBox.Show("Die MNr ist schon vorhanden für:" & vbCrLf & vbCrLf & adoRSetOrg.Fields(GloKeyF(KF_VOR)).Value & " " & adoRSetOrg.Fields(GloKeyF(KF_NAC)).Value & vbCrLf & vbCrLf & "Soll das Mitglied mit neuer MNr eingetragen werden?", "Datensatz hinzufügen", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If msgres = DialogResult.Yes Then
                     adoRSetOrg.Fields(0).Value = GetNextGMNr(GloADOConn, False)
                     adoRSetOrg.UpdateBatch()
@@ -500,7 +500,7 @@ L0:
                     ' Prepending "" keeps a Null field from reaching the grid cell.
                     datgridOrg.Item(3, IOrg).Value = "" & adoRSetOrg.Fields(IOrg).Value
 
-                    Call LogbuchWrite("Mitglieder", "K", adoRSetOrg.Fields(0).Value, adoRSetOrg.Fields(GloKeyF(1)).Value & ", " & adoRSetOrg.Fields(GloKeyF(2)).Value, adoRSetOrg.Fields(IOrg).Name, EMessage, "" & adoRSetCmp.Fields(ICmp).Value)
+                    Call LogbuchWrite("Mitglieder", "K", adoRSetOrg.Fields(0).Value, adoRSetOrg.Fields(GloKeyF(KF_NAC)).Value & ", " & adoRSetOrg.Fields(GloKeyF(KF_VOR)).Value, adoRSetOrg.Fields(IOrg).Name, EMessage, "" & adoRSetCmp.Fields(ICmp).Value)
                 End If
                 datgridCmp.Rows(ICmp).Selected = False
                 datgridOrg.Rows(IOrg).Selected = False

@@ -202,7 +202,7 @@ Public Class frmDB_DataGrid
             ' order would log the new value twice.
             If WriteLogbuch Then
 
-                Dim K As String = CStr(DGridDB.Item(GridKFlds(1), myItemRow).Value & ", " & DGridDB.Item(GridKFlds(2), myItemRow).Value)
+                Dim K As String = CStr(DGridDB.Item(GridKFlds(KF_NAC), myItemRow).Value & ", " & DGridDB.Item(GridKFlds(KF_VOR), myItemRow).Value)
 
                 LogbuchWrite(TableName, "K", CInt(DGridDB.Item(0, myItemRow).Value), K, DGridDB.Columns(myItemCol).HeaderText, CStr("" & DGridDB.Item(
                 myItemCol, myItemRow).Value), NewValue)
@@ -565,9 +565,9 @@ ConcurrencyVerletzung:
         'RowEnter wird hier nur für RSetIsNew benötigt
         If MyQSelection.MyRefValue = 4 Then Exit Sub
 
-        If DGridDB.Item(GridKFlds(1), e.RowIndex).Value Is DBNull.Value Then
+        If DGridDB.Item(GridKFlds(KF_NAC), e.RowIndex).Value Is DBNull.Value Then
             RSetIsNew = True
-        ElseIf DGridDB.Item(GridKFlds(1), e.RowIndex).Value = "* NEU *" Then
+        ElseIf DGridDB.Item(GridKFlds(KF_NAC), e.RowIndex).Value = "* NEU *" Then
             RSetIsNew = True
         Else
             RSetIsNew = False
@@ -580,7 +580,7 @@ ConcurrencyVerletzung:
         ' because CellEndEdit skips them.
         If RSetIsNew Then
             Dim K As String = ""
-            K = K & DGridDB.Item(GridKFlds(1), e.RowIndex).Value & ", " & DGridDB.Item(GridKFlds(2), e.RowIndex).Value
+            K = K & DGridDB.Item(GridKFlds(KF_NAC), e.RowIndex).Value & ", " & DGridDB.Item(GridKFlds(KF_VOR), e.RowIndex).Value
             LogbuchWrite(TableName, "N", CInt(DGridDB.Item(0, e.RowIndex).Value), K, "", "", "")
         End If
     End Sub
@@ -597,7 +597,7 @@ ConcurrencyVerletzung:
         If Not RSetIsNew Then
 
             Dim K As String = ""
-            K = K & DGridDB.Item(GridKFlds(1), e.RowIndex).Value & ", " & DGridDB.Item(GridKFlds(2), e.RowIndex).Value
+            K = K & DGridDB.Item(GridKFlds(KF_NAC), e.RowIndex).Value & ", " & DGridDB.Item(GridKFlds(KF_VOR), e.RowIndex).Value
             LogbuchWrite(TableName, "K", CInt(DGridDB.Item(0, e.RowIndex).Value), K, DGridDB.Columns(e.ColumnIndex).HeaderText, CellValueOld, CStr("" & DGridDB.Item(e.ColumnIndex, e.RowIndex).Value))
 
             CellValueOld = ""
@@ -847,9 +847,9 @@ ConcurrencyVerletzung:
 
         If GloServerSelected Then
             ' The column-value form receives the current select statement and reruns it itself.
-            FrmMy.Start(MySqlAdapter.SelectCommand.CommandText, KEYFIELDNAMES(1))
+            FrmMy.Start(MySqlAdapter.SelectCommand.CommandText, KEYFIELDNAMES(KF_NAC))
         Else
-            FrmMy.Start(OleDbAdapter.SelectCommand.CommandText, KEYFIELDNAMES(1))
+            FrmMy.Start(OleDbAdapter.SelectCommand.CommandText, KEYFIELDNAMES(KF_NAC))
         End If
     End Sub
 

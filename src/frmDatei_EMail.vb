@@ -377,7 +377,7 @@ Public Class frmDatei_EMail
                 myCheck = Strings.Left(EMailTo, rsetEMailsLog.Fields(2).DefinedSize)
                 rsetEMailsLog.Fields(2).Value = myCheck
                 ' Name und Vorname
-                myCheck = Strings.Left(adoRSetMitgl.Fields(GloKeyF(1)).Value & ", " & adoRSetMitgl.Fields(GloKeyF(2)).Value, rsetEMailsLog.Fields(3).DefinedSize)
+                myCheck = Strings.Left(adoRSetMitgl.Fields(GloKeyF(KF_NAC)).Value & ", " & adoRSetMitgl.Fields(GloKeyF(KF_VOR)).Value, rsetEMailsLog.Fields(3).DefinedSize)
                 rsetEMailsLog.Fields(3).Value = myCheck
                 If EMailSent Then
                     ' Field 4 holds the template name for a sent mail and "nicht gesendet" for a

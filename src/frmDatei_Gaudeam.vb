@@ -545,7 +545,7 @@ Public Class frmDatei_Gaudeam
 						Try
 							myDatum = CDate(myCell)
 						Catch ex As Exception
-                            myMsg = "Bei " & adoRSet.Fields(GloKeyF(1)).Value & ", " & adoRSet.Fields(GloKeyF(2)).Value
+                            myMsg = "Bei " & adoRSet.Fields(GloKeyF(KF_NAC)).Value & ", " & adoRSet.Fields(GloKeyF(KF_VOR)).Value
                             myfrmProgress.MyText = myMsg
                             myMsg = adoRSet.Fields(adoCol).Name & "=" & myCell & " FEHLER"
                             myfrmProgress.MyText = myMsg
@@ -600,7 +600,7 @@ Public Class frmDatei_Gaudeam
                                 End If
 
                                 If checkFieldLength.Checked = True Then
-                                    myMsg = "Bei " & adoRSet.Fields(GloKeyF(1)).Value & ", " & adoRSet.Fields(GloKeyF(2)).Value & " Feld: "
+                                    myMsg = "Bei " & adoRSet.Fields(GloKeyF(KF_NAC)).Value & ", " & adoRSet.Fields(GloKeyF(KF_VOR)).Value & " Feld: "
                                     Hinweise &= myMsg & adoRSet.Fields(adoCol).Name & " " & CStr(Zu_Lang) & ">" & CStr(FieldLen) & "=" & myData & Sonderfall & "<#>" & Mid(myCell, FieldLen + 1) & vbCrLf
                                 End If
                             End If
@@ -750,7 +750,7 @@ Public Class frmDatei_Gaudeam
                 ' Quotes are doubled for SQL, so O'Neil becomes O''Neil. The MNr branch puts the
                 ' value unquoted and numeric into the SQL.
                 If MNrSetOnStart Then 'Wennn GloMNR<10000, MNr völlig neu vergeben >> Test über Vor- und Nachnahme.
-                    mySql = "SELECT * FROM Mitglieder WHERE Nachname='" & Replace("" & rstDBGaude.Fields(KEYFIELDNAMES(1)).Value, "'", "''") & "' AND Vorname='" & Replace("" & rstDBGaude.Fields(KEYFIELDNAMES(2)).Value, "'", "''") & "'"
+                    mySql = "SELECT * FROM Mitglieder WHERE Nachname='" & Replace("" & rstDBGaude.Fields(KEYFIELDNAMES(KF_NAC)).Value, "'", "''") & "' AND Vorname='" & Replace("" & rstDBGaude.Fields(KEYFIELDNAMES(KF_VOR)).Value, "'", "''") & "'"
                 Else 'gleiche MNr >> update oder neuer Satz
                     mySql = "SELECT * FROM Mitglieder WHERE MNr=" & rstDBGaude.Fields(0).Value
                 End If
@@ -765,7 +765,7 @@ Public Class frmDatei_Gaudeam
                     rstDBMit.AddNew()
                     rstDBMit.Fields(0).Value = rstDBGaude.Fields(0).Value
                     copyWhat = 1 'neuer Satz
-                    LogbuchWrite("Mitglieder", "N", rstDBGaude.Fields(0).Value, rstDBGaude.Fields(KEYFIELDNAMES(1)).Value & ", " & rstDBGaude.Fields(KEYFIELDNAMES(2)).Value, "", "", "")
+                    LogbuchWrite("Mitglieder", "N", rstDBGaude.Fields(0).Value, rstDBGaude.Fields(KEYFIELDNAMES(KF_NAC)).Value & ", " & rstDBGaude.Fields(KEYFIELDNAMES(KF_VOR)).Value, "", "", "")
                     'für neue Sätze werden die Spalten ohne KopfIDs kopiert
                 End If
                 'MNr kann mehrfach in einem Jahr vergeben sein
@@ -783,7 +783,7 @@ Public Class frmDatei_Gaudeam
                         '=======================================
                         'Feld in Kopie = Feld in 'Mitglieder'
                         If "" & rstDBMit.Fields(NewField(i)).Value <> "" & rstDBGaude.Fields(i).Value Then
-                            myData = rstDBMit.Fields(GloKeyF(1)).Value & ", " & rstDBMit.Fields(GloKeyF(2)).Value
+                            myData = rstDBMit.Fields(GloKeyF(KF_NAC)).Value & ", " & rstDBMit.Fields(GloKeyF(KF_VOR)).Value
                             If copyWhat <> 1 Then LogbuchWrite("Mitglieder", "K", rstDBGaude.Fields(0).Value, myData, rstDBGaude.Fields(i).Name, "" & rstDBMit.Fields(NewField(i)).Value, "" & rstDBGaude.Fields(i).Value)
                             rstDBMit.Fields(NewField(i)).Value = rstDBGaude.Fields(i).Value
                             If copyWhat <> 1 Then copyWhat = 3 'Korrektur
@@ -838,7 +838,7 @@ Public Class frmDatei_Gaudeam
             'gestorbene/ausgetretene Mitglieder ausgeben:
             Do
 
-                myfrmProgress.MyText = rstDBGaude.Fields(GloKeyF(1)).Value & ", " & rstDBGaude.Fields(GloKeyF(2)).Value
+                myfrmProgress.MyText = rstDBGaude.Fields(GloKeyF(KF_NAC)).Value & ", " & rstDBGaude.Fields(GloKeyF(KF_VOR)).Value
                 rstDBGaude.MoveNext()
             Loop Until rstDBGaude.EOF
         End If

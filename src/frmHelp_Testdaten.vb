@@ -41,9 +41,9 @@ Public Class frmHelp_Testdaten
             ' Laufende Nummer dem neuen Test-Mitglied zuweisen
             RSet(0).Value = Str(e)
             ' Erster und letzter Beitragstag 
-            RSet(KEYFIELDNAMES(21)).Value = Date.Today
+            RSet(KEYFIELDNAMES(KF_EIN)).Value = Date.Today
             ' The last fee day is set 100 years after today.
-            RSet(KEYFIELDNAMES(22)).Value = DateAdd(DateInterval.Year, 100, Date.Today)
+            RSet(KEYFIELDNAMES(KF_AUS)).Value = DateAdd(DateInterval.Year, 100, Date.Today)
 
             CreateTestStammRec(RSet, e)
             ' Datensatz einfügen
@@ -64,53 +64,53 @@ Public Class frmHelp_Testdaten
         RSet(1).Value = Date.Today
         RSet(2).Value = DateAdd(DateInterval.Year, 100, Date.Today)
 
-        If GloKeyF(0) > 0 Then
+        If GloKeyF(KF_ANR) > 0 Then
             ' Even numbers are "Frau" and odd numbers "Herr".
             If RecNum Mod 2 = 0 Then
-                RSet(GloKeyF(0)).Value = "Frau"
+                RSet(GloKeyF(KF_ANR)).Value = "Frau"
             Else
-                RSet(GloKeyF(0)).Value = "Herr"
+                RSet(GloKeyF(KF_ANR)).Value = "Herr"
             End If
         End If
-        If GloKeyF(1) > 0 Then
+        If GloKeyF(KF_NAC) > 0 Then
             i = NumToChr(RecNum) & "_"
             ii = RecNum Mod 10
             ' Last digit 0–5 gives "Musterfrau" and 6–9 gives "Mustermann".
             Select Case ii
                 Case 0 To 5
-                    RSet(GloKeyF(1)).Value = i & "Musterfrau"
+                    RSet(GloKeyF(KF_NAC)).Value = i & "Musterfrau"
                 Case Else
-                    RSet(GloKeyF(1)).Value = i & "Mustermann"
+                    RSet(GloKeyF(KF_NAC)).Value = i & "Mustermann"
             End Select
         End If
-        If GloKeyF(2) > 0 Then
+        If GloKeyF(KF_VOR) > 0 Then
             If RecNum Mod 2 = 0 Then
-                RSet(GloKeyF(2)).Value = "Barbara"
+                RSet(GloKeyF(KF_VOR)).Value = "Barbara"
             Else
-                RSet(GloKeyF(2)).Value = "Bruno"
+                RSet(GloKeyF(KF_VOR)).Value = "Bruno"
             End If
         End If
-        If GloKeyF(3) > 0 Then
-            RSet(GloKeyF(3)).Value = "Bergstr. 9"
+        If GloKeyF(KF_STR) > 0 Then
+            RSet(GloKeyF(KF_STR)).Value = "Bergstr. 9"
         End If
-        If GloKeyF(4) > 0 Then
-            RSet(GloKeyF(4)).Value = "34131"
+        If GloKeyF(KF_PLZ) > 0 Then
+            RSet(GloKeyF(KF_PLZ)).Value = "34131"
         End If
-        If GloKeyF(5) > 0 Then
-            RSet(GloKeyF(5)).Value = "Kassel"
+        If GloKeyF(KF_ORT) > 0 Then
+            RSet(GloKeyF(KF_ORT)).Value = "Kassel"
         End If
-        If GloKeyF(6) > 0 Then
-            RSet(GloKeyF(6)).Value = #4/27/1944#
+        If GloKeyF(KF_GEB) > 0 Then
+            RSet(GloKeyF(KF_GEB)).Value = #4/27/1944#
         End If
-        If GloKeyF(7) > 0 Then
+        If GloKeyF(KF_ZAH) > 0 Then
             ii = RecNum Mod 10
             ' Last digit 1, 3 or 5 gives "1" and 7–9 gives "2". Other digits leave the field
             ' empty.
             Select Case ii
                 Case 1, 3, 5
-                    RSet(GloKeyF(7)).Value = "1"
+                    RSet(GloKeyF(KF_ZAH)).Value = "1"
                 Case 7 To 9
-                    RSet(GloKeyF(7)).Value = "2"
+                    RSet(GloKeyF(KF_ZAH)).Value = "2"
             End Select
         End If
         ' Row 1 is always 120. Row 2 is -120 for last digit 0, 2 or 8, -60 for 1, 3 or 7, and 0
@@ -127,29 +127,29 @@ Public Class frmHelp_Testdaten
                     RSet(GloSollIstFields(2, 1)).Value = 0
             End Select
         End If
-        If GloKeyF(8) > 0 Then
-            RSet(GloKeyF(8)).Value = "1234567890"
+        If GloKeyF(KF_KON) > 0 Then
+            RSet(GloKeyF(KF_KON)).Value = "1234567890"
         End If
-        If GloKeyF(9) > 0 Then
-            RSet(GloKeyF(9)).Value = "50010060"
+        If GloKeyF(KF_BLZ) > 0 Then
+            RSet(GloKeyF(KF_BLZ)).Value = "50010060"
         End If
         ' The fee text is set only when field 7 was filled above with a value over 0.
-        If GloKeyF(11) > 0 Then
-            If Not IsDBNull(RSet(GloKeyF(7)).Value) Then
-                If Val(RSet(GloKeyF(7)).Value) > 0 Then
+        If GloKeyF(KF_VER) > 0 Then
+            If Not IsDBNull(RSet(GloKeyF(KF_ZAH)).Value) Then
+                If Val(RSet(GloKeyF(KF_ZAH)).Value) > 0 Then
                     ' Left cuts the text to the column's defined size so the update does not
                     ' overflow.
-                    RSet(GloKeyF(11)).Value = Strings.Left("Mitgliedsbeitrag", RSet(GloKeyF(11)).DefinedSize)
+                    RSet(GloKeyF(KF_VER)).Value = Strings.Left("Mitgliedsbeitrag", RSet(GloKeyF(KF_VER)).DefinedSize)
                 End If
             End If
         End If
-        If GloKeyF(13) > 0 Then
+        If GloKeyF(KF_TIT) > 0 Then
             ii = RecNum Mod 10
             Select Case ii
                 Case 3
-                    RSet(GloKeyF(13)).Value = "Dr."
+                    RSet(GloKeyF(KF_TIT)).Value = "Dr."
                 Case 8
-                    RSet(GloKeyF(13)).Value = Strings.Left("Dipl.-Ing.", RSet(GloKeyF(13)).DefinedSize)
+                    RSet(GloKeyF(KF_TIT)).Value = Strings.Left("Dipl.-Ing.", RSet(GloKeyF(KF_TIT)).DefinedSize)
             End Select
         End If
     End Sub

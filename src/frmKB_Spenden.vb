@@ -65,8 +65,8 @@ Public Class frmKB_Spenden
         Dim adoRSetPos As New ADODB.Recordset             'RecordSet Positionen
         ' Key fields 1 to 5 index FieldsMarker below, so the form stays unfilled if any of them is
         ' unmapped.
-        If GloKeyF(1) < 0 Or GloKeyF(2) < 0 Or GloKeyF(3) < 0 _
-        Or GloKeyF(4) < 0 Or GloKeyF(5) < 0 Then Exit Sub
+        If GloKeyF(KF_NAC) < 0 Or GloKeyF(KF_VOR) < 0 Or GloKeyF(KF_STR) < 0 _
+        Or GloKeyF(KF_PLZ) < 0 Or GloKeyF(KF_ORT) < 0 Then Exit Sub
 
 
         'Abschnitte----------------------------------------------------------------
@@ -127,17 +127,17 @@ Ende:
             If Val(Fields(I)) > 0 And Val(Fields(I)) <= UBound(FieldsMarker) Then FieldsMarker(Fields(I)) = 1
         Next I
 
-        If GloKeyF(0) > 0 Then FieldsMarker(GloKeyF(0)) = 1
-        If GloKeyF(13) > 0 Then FieldsMarker(GloKeyF(13)) = 1
+        If GloKeyF(KF_ANR) > 0 Then FieldsMarker(GloKeyF(KF_ANR)) = 1
+        If GloKeyF(KF_TIT) > 0 Then FieldsMarker(GloKeyF(KF_TIT)) = 1
 
 
         ' The five key fields are always in the output list. Their indices were checked to be
         ' non-negative at the start of Load.
-        FieldsMarker(GloKeyF(1)) = 1
-        FieldsMarker(GloKeyF(2)) = 1
-        FieldsMarker(GloKeyF(3)) = 1
-        FieldsMarker(GloKeyF(4)) = 1
-        FieldsMarker(GloKeyF(5)) = 1
+        FieldsMarker(GloKeyF(KF_NAC)) = 1
+        FieldsMarker(GloKeyF(KF_VOR)) = 1
+        FieldsMarker(GloKeyF(KF_STR)) = 1
+        FieldsMarker(GloKeyF(KF_PLZ)) = 1
+        FieldsMarker(GloKeyF(KF_ORT)) = 1
         FillFieldLists(liDBFields)
 
         ' Zuwendungen is emptied on every load, so collected entries last only while this form is
@@ -591,19 +591,19 @@ Nextds:
             DTAUS_GetRec("READ", DTAusgabe)
             ' Without both bank key fields a record is only read to advance the file. Nothing is
             ' looked up or inserted, and it is not counted as missing.
-            If GloKeyF(8) > 0 And GloKeyF(9) > 0 Then
+            If GloKeyF(KF_KON) > 0 And GloKeyF(KF_BLZ) > 0 Then
                 If checkGenau.Checked Then
                     ' The condition ends in AND so the name condition appended below completes it;
                     ' without checkGenau the string still ends in WHERE.
-                    SQLRecord = SQLString + " " + KEYFIELDNAMES(9) + "='" + Replace(DTAusgabe.CBLZ, "'", "''") _
-                    + "' AND " + KEYFIELDNAMES(8) + "='" + Replace(DTAusgabe.CKto, "'", "''") + "' AND"
+                    SQLRecord = SQLString + " " + KEYFIELDNAMES(KF_BLZ) + "='" + Replace(DTAusgabe.CBLZ, "'", "''") _
+                    + "' AND " + KEYFIELDNAMES(KF_KON) + "='" + Replace(DTAusgabe.CKto, "'", "''") + "' AND"
                 Else
                     SQLRecord = SQLString
                 End If
 
                 'DTAUS.CName sollte jetzt das Kontoinhaberfeld sein. Prüfen ob Kontofeld
                 'die Bedingung erfüllt, dass es mit "FÜR" beginnt
-                If GloKeyF(14) > 0 Then
+                If GloKeyF(KF_INH) > 0 Then
                     ' A purpose starting with "FÜR" replaces the name from its fifth character on.
                     ' A leading number there is cut off up to the first blank, so "FÜR 12
                     ' Nachname, Vorname" leaves "Nachname, Vorname".
@@ -628,8 +628,8 @@ Nextds:
                 Name1 = LCaseDTAUS(Trim(Name1))
                 Name2 = LCaseDTAUS(Trim(Name2))
                 '------------------------------------------------------------
-                SQLRecord = SQLRecord & " " & KEYFIELDNAMES(1) + " LIKE '" + Replace(Name1, "'", "''") + "%'"
-                If Name2 <> "" Then SQLRecord = SQLRecord + " AND " + KEYFIELDNAMES(2) + " LIKE '" + Replace(Name2, "'", "''") + "%'"
+                SQLRecord = SQLRecord & " " & KEYFIELDNAMES(KF_NAC) + " LIKE '" + Replace(Name1, "'", "''") + "%'"
+                If Name2 <> "" Then SQLRecord = SQLRecord + " AND " + KEYFIELDNAMES(KF_VOR) + " LIKE '" + Replace(Name2, "'", "''") + "%'"
                 DBOpenADODBRecordSet(True, GloADOConn, adoRSet, SQLRecord, False)
                 If adoRSet.BOF Then
                     If MessageBox.Show(DTAusgabe.CName & vbCrLf & vbCrLf _

@@ -138,9 +138,9 @@ Partial Public Class frmMG_ColVal
         With myfrmDB_DataGrid
             .ItemCol = 0
             labMitglied.Text = .ItemValue & " "
-            .ItemCol = GloKeyF(1)
+            .ItemCol = GloKeyF(KF_NAC)
             labMitglied.Text &= .ItemValue & ","
-            .ItemCol = GloKeyF(2)
+            .ItemCol = GloKeyF(KF_VOR)
             labMitglied.Text &= .ItemValue
         End With
 

@@ -84,7 +84,7 @@ Public Class frmMG_Maske
                     ' with M: from ADAM it runs forward to MAIER; from ZAHN it runs back to LANG
                     ' and lands on the record after it. It only finds the first match when the
                     ' records are sorted by this field.
-                    If UCase(adoRSet.Fields.Item(MaskKFlds(1)).Value) < KeyChar Then
+                    If UCase(adoRSet.Fields.Item(MaskKFlds(KF_NAC)).Value) < KeyChar Then
                         Schritt = 1
                     Else
                         Schritt = -1
@@ -96,9 +96,9 @@ Public Class frmMG_Maske
                         ' 0 or RecMax.
                         If RecNr > 0 And RecNr <= RecMax Then
                             adoRSet.AbsolutePosition = RecNr
-                            If (Schritt = 1) And (UCase(adoRSet.Fields.Item(MaskKFlds(1)).Value) > KeyChar) Then
+                            If (Schritt = 1) And (UCase(adoRSet.Fields.Item(MaskKFlds(KF_NAC)).Value) > KeyChar) Then
                                 Exit Do
-                            ElseIf (Schritt = -1) And (UCase(adoRSet.Fields.Item(MaskKFlds(1)).Value) < KeyChar) Then
+                            ElseIf (Schritt = -1) And (UCase(adoRSet.Fields.Item(MaskKFlds(KF_NAC)).Value) < KeyChar) Then
                                 adoRSet.AbsolutePosition += 1
                                 Exit Do
                             End If
@@ -159,7 +159,7 @@ Public Class frmMG_Maske
         SQL = GetMGSelectedQuery(RefValue, True, TableName)
         PicDir = PathNameLong(OptionGet("Ordner_Bilder"))
 
-        If MaskKFlds(18) > 0 Then LastPicFNum = MaskKFlds(18)
+        If MaskKFlds(KF_BIL) > 0 Then LastPicFNum = MaskKFlds(KF_BIL)
         'Textboxen und Recordset für die Maske erzeugen
         OpenRecordsetIntern(SQL, MNr)
 
@@ -291,10 +291,10 @@ Public Class frmMG_Maske
         ' Column 0 is the primary key. It gets the next free number for members, or for groups
         ' when TableName is Gruppen.
         adoRSet.Fields(0).Value = GetNextGMNr(GloADOConn, (TableName = "Gruppen"))
-        adoRSet.Fields(MaskKFlds(21)).Value = Today
+        adoRSet.Fields(MaskKFlds(KF_EIN)).Value = Today
         ' The marker * NEU * lets SetFieldValues recognise the record as new and lets
         ' btnPaste_Click overwrite it without asking.
-        adoRSet.Fields(MaskKFlds(1)).Value = "* NEU *"
+        adoRSet.Fields(MaskKFlds(KF_NAC)).Value = "* NEU *"
         adoRSet.Update()
         adoRSet.Requery()
         SetScroll()
@@ -306,8 +306,8 @@ Public Class frmMG_Maske
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim MNr As Integer
-        Dim arg As String = "" & adoRSet.Fields.Item(MaskKFlds(1)).Value
-        Dim arg2 As String = "" & adoRSet.Fields.Item(MaskKFlds(2)).Value
+        Dim arg As String = "" & adoRSet.Fields.Item(MaskKFlds(KF_NAC)).Value
+        Dim arg2 As String = "" & adoRSet.Fields.Item(MaskKFlds(KF_VOR)).Value
 
         If MessageBox.Show("Wollen Sie wirklich" & vbCrLf & vbCrLf & arg2 & " " & arg & vbCrLf & vbCrLf & "löschen?", "Datensatz löschen", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             MNr = adoRSet.Fields(0).Value
@@ -359,7 +359,7 @@ Public Class frmMG_Maske
         Dim adoToRSet As New ADODB.Recordset
         ' No question is asked when the current record is a new one. Otherwise overwriting needs
         ' Yes, and No is the default button.
-        If (Not (adoRSet.Fields.Item(MaskKFlds(1)).Value <> "* NEU *")) OrElse (MessageBox.Show("Die Daten von MNr: " & adoRSet.Fields(0).Value & " werden mit" & vbCrLf & "den Daten von MNr: " & Str(CopyMNr) & " überschrieben." & vbCrLf & vbCrLf & "Wollen Sie das?", "Mitgliedsdaten kopieren", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.No) Then
+        If (Not (adoRSet.Fields.Item(MaskKFlds(KF_NAC)).Value <> "* NEU *")) OrElse (MessageBox.Show("Die Daten von MNr: " & adoRSet.Fields(0).Value & " werden mit" & vbCrLf & "den Daten von MNr: " & Str(CopyMNr) & " überschrieben." & vbCrLf & vbCrLf & "Wollen Sie das?", "Mitgliedsdaten kopieren", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.No) Then
             DBOpenADODBRecordSet(True, GloADOConn, adoToRSet, "SELECT * FROM " & TableName & " WHERE " & PKey & "=" & Str(CopyMNr), False)
             ' The loop starts at 1 so the primary key in column 0 is kept. Both record sets read
             ' the same table, so their columns match by position.
@@ -509,7 +509,7 @@ Public Class frmMG_Maske
         ReDim TBox(fi)
         For i = 0 To fi - 1
             FieldName = adoTempRSet.Fields.Item(i).Name
-            If (i = MaskKFlds(26)) Or (i = MaskKFlds(1)) Then
+            If (i = MaskKFlds(KF_GNA)) Or (i = MaskKFlds(KF_NAC)) Then
                 LaFont = GloFontBold
             Else
                 LaFont = GloFontRegular
@@ -580,7 +580,7 @@ Public Class frmMG_Maske
             End Select
             ' Fields 8 and 9 always get the Integer format; SetFieldValues may switch field 8 to
             ' KontoCH.
-            If (i = MaskKFlds(9)) Or (i = MaskKFlds(8)) Then
+            If (i = MaskKFlds(KF_BLZ)) Or (i = MaskKFlds(KF_KON)) Then
                 TempDateType = "Integer"
             End If
             ' About 8 pixels per character plus 40, capped at 400. An adInteger field (11) gives
@@ -630,7 +630,7 @@ Public Class frmMG_Maske
                 TBox(i).MyHide = adoTempRSet2.Fields.Item("Hide").Value
                 Label(i).Visible = Not adoTempRSet2.Fields.Item("Hide").Value
             End If
-            If i = MaskKFlds(17) Then TBox(i).MyReadOnlyTag = True
+            If i = MaskKFlds(KF_STD) Then TBox(i).MyReadOnlyTag = True
 
             'Tag "MNr" festlegen bzw. Abschneiden
             FieldName = adoTempRSet.Fields.Item(i).Name
@@ -738,7 +738,7 @@ Public Class frmMG_Maske
         End If
         FieldsAreSet = True
         On Error Resume Next
-        Me.ActiveControl = TBox(MaskKFlds(1))
+        Me.ActiveControl = TBox(MaskKFlds(KF_NAC))
 
     End Sub
 
@@ -786,18 +786,18 @@ Public Class frmMG_Maske
 
         If adoRSet.RecordCount = 0 Then Exit Sub 'Sonst wird in FillFunktionen noch der Wert zurückgeschrieben
         FirstText = True
-        ' The account field MaskKFlds(8) is formatted KontoCH for country code CH. The code comes
+        ' The account field MaskKFlds(KF_KON) is formatted KontoCH for country code CH. The code comes
         ' from the record's field 15 when that exists, otherwise from the program option.
-        If MaskKFlds(8) > 0 Then
-            If MaskKFlds(15) > 0 Then
-                opCHLNo = "" & adoRSet.Fields(MaskKFlds(15)).Value
+        If MaskKFlds(KF_KON) > 0 Then
+            If MaskKFlds(KF_LCD) > 0 Then
+                opCHLNo = "" & adoRSet.Fields(MaskKFlds(KF_LCD)).Value
             Else
                 opCHLNo = OptionGet("Landescode")
             End If
             If opCHLNo = "CH" Then
-                TBox(MaskKFlds(8)).MyFormat = "KontoCH"
+                TBox(MaskKFlds(KF_KON)).MyFormat = "KontoCH"
             Else
-                TBox(MaskKFlds(8)).MyFormat = "Integer"
+                TBox(MaskKFlds(KF_KON)).MyFormat = "Integer"
             End If
         End If
 
@@ -814,7 +814,7 @@ Public Class frmMG_Maske
                 End If
             End If
             ' Field 0 is never shown as a picture. LastPicFNum is the picture field from
-            ' MaskKFlds(18) or the last picture field shown.
+            ' MaskKFlds(KF_BIL) or the last picture field shown.
             If FNum > 0 And FNum = LastPicFNum Then ShowPicInTBox(FNum)
             'TBox values  ==> CoBox values
             CoNR = Val(TBox(FNum).Tag)
@@ -840,9 +840,9 @@ Public Class frmMG_Maske
 
         ' A record counts as new while its key field is empty or still holds the marker * NEU *
         ' set by NewRecord. FieldUpdate uses this for its log entries.
-        If (adoRSet.Fields(MaskKFlds(1)).Value Is System.DBNull.Value) Then
+        If (adoRSet.Fields(MaskKFlds(KF_NAC)).Value Is System.DBNull.Value) Then
             RSetIsNew = True
-        ElseIf adoRSet.Fields.Item(MaskKFlds(1)).Value = "* NEU *" Then
+        ElseIf adoRSet.Fields.Item(MaskKFlds(KF_NAC)).Value = "* NEU *" Then
             RSetIsNew = True
         Else
             RSetIsNew = False
@@ -935,9 +935,9 @@ Public Class frmMG_Maske
                             TBox(i).MyBackColor = myfrmMaskeColor.MyBackColor
                         End If
                         ' Every bulk action resets bold on all fields and keeps only the key field
-                        ' MaskKFlds(1) bold, unless all fields are set bold.
+                        ' MaskKFlds(KF_NAC) bold, unless all fields are set bold.
                         TBox(i).MyFontBold = False
-                        If i = MaskKFlds(1) Then TBox(i).MyFontBold = True
+                        If i = MaskKFlds(KF_NAC) Then TBox(i).MyFontBold = True
                         If myfrmMaskeColor.MyFontBoldAll Then TBox(i).MyFontBold = True
                         If myfrmMaskeColor.MyShowAll Then
                             TBox(i).MyHide = False
@@ -983,7 +983,7 @@ Public Class frmMG_Maske
                         TBox(FNum).MyToolTip = newToolTipInfo
                     End If
                     ' Field 17 receives the change time in FieldUpdate and is never editable.
-                    If FNum = MaskKFlds(17) Then TBox(FNum).MyReadOnly = True
+                    If FNum = MaskKFlds(KF_STD) Then TBox(FNum).MyReadOnly = True
                 End If
 
             Next FNum
@@ -1003,7 +1003,7 @@ Public Class frmMG_Maske
             Next FNum
 
             ' Pictures appear only in read mode; otherwise ShowPicInTBox shows the text box again.
-            ShowPicInTBox(MaskKFlds(18))
+            ShowPicInTBox(MaskKFlds(KF_BIL))
 
         End If
     End Sub
@@ -1235,38 +1235,38 @@ ExitSub:
             Exit Sub
         End If
 
-        If LastFNum = MaskKFlds(20) Then TBox(MaskKFlds(20)).MyText = UCase(TBox(MaskKFlds(20)).MyText)
+        If LastFNum = MaskKFlds(KF_BIC) Then TBox(MaskKFlds(KF_BIC)).MyText = UCase(TBox(MaskKFlds(KF_BIC)).MyText)
         DBSetFieldValue_TypeChecked(TableName, adoRSet, LastFNum, TBox(LastFNum).MyText)
         ' After writing field 4, 8, 9 or 19, the boxes of fields 5, 10, 19 and 20 are refilled
         ' from the record so they show what it now holds.
-        If (LastFNum = MaskKFlds(4)) And (MaskKFlds(5) > 0) Then TBox(MaskKFlds(5)).MyText = "" & adoRSet.Fields(MaskKFlds(5)).Value
-        If LastFNum = MaskKFlds(9) Then
-            If MaskKFlds(10) > 0 Then TBox(MaskKFlds(10)).MyText = "" & adoRSet.Fields(MaskKFlds(10)).Value
-            If MaskKFlds(20) > 0 Then TBox(MaskKFlds(20)).MyText = "" & adoRSet.Fields(MaskKFlds(20)).Value
+        If (LastFNum = MaskKFlds(KF_PLZ)) And (MaskKFlds(KF_ORT) > 0) Then TBox(MaskKFlds(KF_ORT)).MyText = "" & adoRSet.Fields(MaskKFlds(KF_ORT)).Value
+        If LastFNum = MaskKFlds(KF_BLZ) Then
+            If MaskKFlds(KF_BAN) > 0 Then TBox(MaskKFlds(KF_BAN)).MyText = "" & adoRSet.Fields(MaskKFlds(KF_BAN)).Value
+            If MaskKFlds(KF_BIC) > 0 Then TBox(MaskKFlds(KF_BIC)).MyText = "" & adoRSet.Fields(MaskKFlds(KF_BIC)).Value
         End If
-        If (LastFNum = MaskKFlds(9) Or LastFNum = MaskKFlds(8)) AndAlso MaskKFlds(19) > 0 Then TBox(MaskKFlds(19)).MyText = "" & adoRSet.Fields(MaskKFlds(19)).Value
-        If LastFNum = MaskKFlds(19) Then
-            If MaskKFlds(19) > 0 Then TBox(MaskKFlds(19)).MyText = "" & adoRSet.Fields(MaskKFlds(19)).Value
-            If MaskKFlds(10) > 0 Then TBox(MaskKFlds(10)).MyText = "" & adoRSet.Fields(MaskKFlds(10)).Value
-            If MaskKFlds(20) > 0 Then TBox(MaskKFlds(20)).MyText = "" & adoRSet.Fields(MaskKFlds(20)).Value
+        If (LastFNum = MaskKFlds(KF_BLZ) Or LastFNum = MaskKFlds(KF_KON)) AndAlso MaskKFlds(KF_IBA) > 0 Then TBox(MaskKFlds(KF_IBA)).MyText = "" & adoRSet.Fields(MaskKFlds(KF_IBA)).Value
+        If LastFNum = MaskKFlds(KF_IBA) Then
+            If MaskKFlds(KF_IBA) > 0 Then TBox(MaskKFlds(KF_IBA)).MyText = "" & adoRSet.Fields(MaskKFlds(KF_IBA)).Value
+            If MaskKFlds(KF_BAN) > 0 Then TBox(MaskKFlds(KF_BAN)).MyText = "" & adoRSet.Fields(MaskKFlds(KF_BAN)).Value
+            If MaskKFlds(KF_BIC) > 0 Then TBox(MaskKFlds(KF_BIC)).MyText = "" & adoRSet.Fields(MaskKFlds(KF_BIC)).Value
         End If
 
         ' Field 17 gets the current time on every saved change, unless its number is -1.
-        If MaskKFlds(17) <> -1 Then DBSetFieldValue_TypeChecked(TableName, adoRSet, MaskKFlds(17), CStr(Date.Now))
+        If MaskKFlds(KF_STD) <> -1 Then DBSetFieldValue_TypeChecked(TableName, adoRSet, MaskKFlds(KF_STD), CStr(Date.Now))
         adoRSet.UpdateBatch()
         'Logbuch: Mitgliedsnummer - Mitgliedsname
         Dim LogbuchName As String
         If TableName = "Mitglieder" Then
-            LogbuchName = adoRSet.Fields.Item(MaskKFlds(1)).Value & ", " & adoRSet.Fields.Item(MaskKFlds(2)).Value   'für MNr: Verein, Name & Vorname
+            LogbuchName = adoRSet.Fields.Item(MaskKFlds(KF_NAC)).Value & ", " & adoRSet.Fields.Item(MaskKFlds(KF_VOR)).Value   'für MNr: Verein, Name & Vorname
         Else
-            LogbuchName = "" & adoRSet.Fields.Item(MaskKFlds(26)).Value                                                    'für GNr: Bezeichnung ("" &: a new group has none yet)
+            LogbuchName = "" & adoRSet.Fields.Item(MaskKFlds(KF_GNA)).Value                                                    'für GNr: Bezeichnung ("" &: a new group has none yet)
         End If
         ' Existing records log each change (K) with the old and new value. A new record is logged
         ' once (N) when field 2 is saved.
         If Not RSetIsNew Then
             LogbuchWrite(TableName, "K", adoRSet.Fields.Item(0).Value, LogbuchName, adoRSet.Fields.Item(LastFNum).Name, LastValue, "" & adoRSet.Fields.Item(LastFNum).Value)
         End If
-        If RSetIsNew And LastFNum = MaskKFlds(2) Then
+        If RSetIsNew And LastFNum = MaskKFlds(KF_VOR) Then
             LogbuchWrite(TableName, "N", adoRSet.Fields.Item(0).Value, LogbuchName, "", "", "")
         End If
 
@@ -1376,9 +1376,9 @@ F_Fehler:
             TabControl1.TabPages("TabEinzüge").Text = "-"
         End If
 
-        NewName = "" & adoRSet.Fields.Item(MaskKFlds(1)).Value
-        If MaskKFlds(2) > 0 Then
-            NewName = NewName & ", " & adoRSet.Fields.Item(MaskKFlds(2)).Value & " "
+        NewName = "" & adoRSet.Fields.Item(MaskKFlds(KF_NAC)).Value
+        If MaskKFlds(KF_VOR) > 0 Then
+            NewName = NewName & ", " & adoRSet.Fields.Item(MaskKFlds(KF_VOR)).Value & " "
         End If
         TabControl1.TabPages.Item("TabMember").Text = NewName
 

@@ -24,9 +24,9 @@ Public Class frmMG_NoteFields
         texFName.Text = OptionGet("DB_Notizen_Dateiname")
         MyQSelection.MyTable = "Mitglieder"
         Call radAuswahlSet()
-        ' This runs after ReadMarker because ReadMarker clears every marker. The GloKeyF(1) and
-        ' GloKeyF(2) columns therefore always start out selected.
-        FieldsMarker(GloKeyF(1)) = 1 : FieldsMarker(GloKeyF(2)) = 1
+        ' This runs after ReadMarker because ReadMarker clears every marker. The GloKeyF(KF_NAC) and
+        ' GloKeyF(KF_VOR) columns therefore always start out selected.
+        FieldsMarker(GloKeyF(KF_NAC)) = 1 : FieldsMarker(GloKeyF(KF_VOR)) = 1
         Call FillFieldLists(liDBFields, 0)
 
     End Sub

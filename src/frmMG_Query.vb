@@ -72,7 +72,7 @@ Public Class frmMG_Query
         ' Referenz-Datum setzen
         Me.dtpDatum.Value = CDate(DBAccessDateToDatum(GloRefDateAccess))
         ' Buttons für Sonder-Auswahl und Formeln
-        Me.btnKto5.Enabled = (GloKeyF(16) > 0)
+        Me.btnKto5.Enabled = (GloKeyF(KF_ZHL) > 0)
         ' This must follow the texSQL assignment, because it reads the status code from the query
         ' just loaded. Setting Checked in code raises no Click, so the query is not rebuilt.
         radMitgl_Set()

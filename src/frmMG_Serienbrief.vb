@@ -178,9 +178,9 @@ Public Class frmMG_Serienbrief
 
         ADORecSet.Close()
         If Buch = "Mitglieder" Then
-            lisFields.SelectedIndex = GloKeyF(1)
+            lisFields.SelectedIndex = GloKeyF(KF_NAC)
         Else
-            lisFields.SelectedIndex = GloKeyFBz(26)
+            lisFields.SelectedIndex = GloKeyFBz(KF_GNA)
         End If
     End Sub
 
@@ -646,7 +646,7 @@ Public Class frmMG_Serienbrief
         Dim AusgebenData As String = "MNr.MNr|MNr.Anrede|MNr.Titel|MNr.Vorname|MNr.Nachname|MNr.Straße|MNr.Postleitzahl|MNr.Ort|MNr.Zusatzadresse"
         Dim Zahler As String = "MNr_Zahler.MNr|MNr_Zahler.Vorname|MNr_Zahler.Nachname"
 
-        If GloKeyF(16) > 0 Then
+        If GloKeyF(KF_ZHL) > 0 Then
             ' The Booleans are concatenated into the SQL as the text True or False.
             txt2 = "('Bsp: Rechnung mit Zahlerangabe', 'Mitglieder', '" & AusgebenData & GetSollIstPart("|MNr.") & "|" & Zahler & "'," & False & "," & False & ")"
             DBExecuteCommand(txt1 & txt2, False, False)

@@ -659,8 +659,8 @@ Public Class frmSEPA_Anlegen
         Dim TypKorr As Int16
 
         'Erforderliche Eintragungen feststellen!
-        If GloKeyF(19) < 0 Then TF = KEYFIELDNAMES(19)
-        If GloKeyF(24) < 0 Then TF = KEYFIELDNAMES(24)
+        If GloKeyF(KF_IBA) < 0 Then TF = KEYFIELDNAMES(KF_IBA)
+        If GloKeyF(KF_DOS) < 0 Then TF = KEYFIELDNAMES(KF_DOS)
 
         If TF <> "" Then
             MessageBox.Show("Es fehlt das Schlüsselfeld: " & TF, "Lastschrift ist nicht möglich",
@@ -729,7 +729,7 @@ Public Class frmSEPA_Anlegen
             If SEPAEinzD.DOS = "" Then TypKorr = 5
 
             If TypKorr > 0 Then
-                TText = "Beim Mitglied " & ADORSet.Fields(KEYFIELDNAMES(1)).Value & ", " & ADORSet.Fields(KEYFIELDNAMES(2)).Value & vbCrLf
+                TText = "Beim Mitglied " & ADORSet.Fields(KEYFIELDNAMES(KF_NAC)).Value & ", " & ADORSet.Fields(KEYFIELDNAMES(KF_VOR)).Value & vbCrLf
                 If TypKorr = 1 Then TText = TText & "ist die IBAN falsch oder fehlt."
                 If TypKorr = 2 Then TText = TText & "ist die BIC falsch oder fehlt."
                 If TypKorr = 4 Then TText = TText & "wurde der Zahler nicht gefunden."
@@ -739,13 +739,13 @@ Public Class frmSEPA_Anlegen
                     TText = TText & vbCrLf & vbCrLf & "Als DtOfSgntr wird " & SEPAEinzD.DOS & " eingetragen"
                     MessageBox.Show(TText, "Korrektur des Mitgliederdatensatzes",
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    ADORSet.Fields(GloKeyF(24)).Value = SEPAEinzD.DOS
+                    ADORSet.Fields(GloKeyF(KF_DOS)).Value = SEPAEinzD.DOS
                 Else    ' IBAN fehlt oder BIC falsch!
                     TText = TText & vbCrLf & vbCrLf & "Als Zahlungsart wird 'X' eingetragen"
                     If MessageBox.Show(TText, "Fehler im Mitgliederdatensatz",
                                      MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation
                                    ) = Windows.Forms.DialogResult.OK Then
-                        ADORSet.Fields(GloKeyF(7)).Value = "X"
+                        ADORSet.Fields(GloKeyF(KF_ZAH)).Value = "X"
                         Loeschung = Loeschung + 1
                     Else
                         Abbruch = -1
@@ -858,8 +858,8 @@ MyError1:
             .MNrZahler = -1
 
             .MitglNr = adoRSet.Fields(0).Value
-            .NNMitgl = adoRSet.Fields(GloKeyF(1)).Value
-            .VNMitgl = "" & adoRSet.Fields(GloKeyF(2)).Value
+            .NNMitgl = adoRSet.Fields(GloKeyF(KF_NAC)).Value
+            .VNMitgl = "" & adoRSet.Fields(GloKeyF(KF_VOR)).Value
             If SOLLF <> "" Then
                 If Not IsDBNull(adoRSet.Fields(SOLLF).Value) Then .BTG = .BTG + adoRSet.Fields(SOLLF).Value
 
@@ -868,21 +868,21 @@ MyError1:
 
             .Kontoinhaber = ""
             .VerwZweck = ""
-            If GloKeyF(16) > 0 Then If Not IsDBNull(adoRSet.Fields(GloKeyF(16)).Value) Then .MNrZahler = adoRSet.Fields(GloKeyF(16)).Value 'Abweichender Zahler
-            If GloKeyF(14) > 0 Then .Kontoinhaber = .Kontoinhaber & adoRSet.Fields(GloKeyF(14)).Value 'Kontoinhaber
-            If GloKeyF(11) > 0 Then .VerwZweck = .VerwZweck & adoRSet.Fields(GloKeyF(11)).Value
+            If GloKeyF(KF_ZHL) > 0 Then If Not IsDBNull(adoRSet.Fields(GloKeyF(KF_ZHL)).Value) Then .MNrZahler = adoRSet.Fields(GloKeyF(KF_ZHL)).Value 'Abweichender Zahler
+            If GloKeyF(KF_INH) > 0 Then .Kontoinhaber = .Kontoinhaber & adoRSet.Fields(GloKeyF(KF_INH)).Value 'Kontoinhaber
+            If GloKeyF(KF_VER) > 0 Then .VerwZweck = .VerwZweck & adoRSet.Fields(GloKeyF(KF_VER)).Value
             If .MNrZahler <= 0 Then
-                .IBAN = .IBAN & adoRSet.Fields(GloKeyF(19)).Value
-                .BIC = .BIC & adoRSet.Fields(GloKeyF(20)).Value
-                .DOS = .DOS & adoRSet.Fields(GloKeyF(24)).Value
+                .IBAN = .IBAN & adoRSet.Fields(GloKeyF(KF_IBA)).Value
+                .BIC = .BIC & adoRSet.Fields(GloKeyF(KF_BIC)).Value
+                .DOS = .DOS & adoRSet.Fields(GloKeyF(KF_DOS)).Value
             Else
                 Call DBOpenADODBRecordSet(True, GloADOConn, adoRSetc, "SELECT * FROM Mitglieder WHERE MNr=" & .MNrZahler, False)
                 If adoRSetc.RecordCount = 1 Then
-                    .NNZahler = adoRSetc.Fields(GloKeyF(1)).Value
-                    .VNZahler = "" & adoRSetc.Fields(GloKeyF(2)).Value
-                    .IBAN = .IBAN & adoRSetc.Fields(GloKeyF(19)).Value
-                    .BIC = .BIC & adoRSetc.Fields(GloKeyF(20)).Value
-                    .DOS = .DOS & adoRSetc.Fields(GloKeyF(24)).Value
+                    .NNZahler = adoRSetc.Fields(GloKeyF(KF_NAC)).Value
+                    .VNZahler = "" & adoRSetc.Fields(GloKeyF(KF_VOR)).Value
+                    .IBAN = .IBAN & adoRSetc.Fields(GloKeyF(KF_IBA)).Value
+                    .BIC = .BIC & adoRSetc.Fields(GloKeyF(KF_BIC)).Value
+                    .DOS = .DOS & adoRSetc.Fields(GloKeyF(KF_DOS)).Value
                 Else    ' MNr existiert nicht
                     .MNrZahler = -2
                 End If
@@ -890,9 +890,9 @@ MyError1:
             End If
             If .DOS <> "" Then .DOS = DateValue(.DOS)
 
-            If GloKeyF(15) > 0 Then
-                If Not IsDBNull(adoRSet.Fields(GloKeyF(15)).Value) Then ' Verwendungs- oder Buchungstext
-                    Dim Buchungstext As String = CStr(adoRSet.Fields(GloKeyF(15)).Value)
+            If GloKeyF(KF_LCD) > 0 Then
+                If Not IsDBNull(adoRSet.Fields(GloKeyF(KF_LCD)).Value) Then ' Verwendungs- oder Buchungstext
+                    Dim Buchungstext As String = CStr(adoRSet.Fields(GloKeyF(KF_LCD)).Value)
                 End If
             End If
 
@@ -929,7 +929,7 @@ MyError1:
                                                    MessageBoxButtons.YesNo,
                                                    MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                                     .BIC = SBIC
-                                    adoRSet.Fields(GloKeyF(20)).Value = SBIC
+                                    adoRSet.Fields(GloKeyF(KF_BIC)).Value = SBIC
                                     adoRSet.Update()
                                 Else
                                     .BIC = ""

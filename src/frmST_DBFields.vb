@@ -446,8 +446,8 @@ fehler1:	  'Sprungziel, wenn bereits angelegt'
 
     Private Function IsKeyFieldsFixLength(ByVal FName As String) As Boolean
         IsKeyFieldsFixLength = False
-        If KEYFIELDNAMES(14) = FName Then IsKeyFieldsFixLength = True
-        If KEYFIELDNAMES(15) = FName Then IsKeyFieldsFixLength = True
+        If KEYFIELDNAMES(KF_INH) = FName Then IsKeyFieldsFixLength = True
+        If KEYFIELDNAMES(KF_LCD) = FName Then IsKeyFieldsFixLength = True
     End Function
 
     Private Sub SetAllFieldProps()
@@ -477,23 +477,23 @@ fehler1:	  'Sprungziel, wenn bereits angelegt'
         End If
 
         '###########Schlüsselfelder in der Datenbanktabelle #############
-        If KEYFIELDNAMES(8) = F Then
+        If KEYFIELDNAMES(KF_KON) = F Then
             T.Item(2, FRow).Value = "Text"
             If T.Item(3, FRow).Value < 10 Then T.Item(3, FRow).Value = 10
         End If
-        If KEYFIELDNAMES(9) = F Then
+        If KEYFIELDNAMES(KF_BLZ) = F Then
             T.Item(2, FRow).Value = "Text"
             If T.Item(3, FRow).Value < 8 Then T.Item(3, FRow).Value = 8
         End If
-        If KEYFIELDNAMES(11) = F Then
+        If KEYFIELDNAMES(KF_VER) = F Then
             T.Item(2, FRow).Value = "Text"
             If T.Item(3, FRow).Value > 40 Then MessageBox.Show("Um Platz für Zusätze zu haben, sollten" & vbCrLf & "40 Zeichen nicht überschritten werden.", "Verwendungszweck", MessageBoxButtons.OK)
         End If
-        If KEYFIELDNAMES(14) = F Then
+        If KEYFIELDNAMES(KF_INH) = F Then
             T.Item(2, FRow).Value = "Text"
             T.Item(3, FRow).Value = 27
         End If
-        If KEYFIELDNAMES(15) = F Then
+        If KEYFIELDNAMES(KF_LCD) = F Then
             T.Item(2, FRow).Value = "Text"
             T.Item(3, FRow).Value = 2
         End If

@@ -98,10 +98,10 @@ Public Class frmST_Datenbankart
         If checkHaushaltsbuch.Enabled And checkHaushaltsbuch.Checked Then GloDatenbankart = GloDatenbankart & "H"
 
         If checkBezirk.Enabled And checkBezirk.Checked Then
-            If Not bezirkAngelegt OrElse GloKeyF(25) = -1 Then
+            If Not bezirkAngelegt OrElse GloKeyF(KF_GNU) = -1 Then
             Dim cat As ADOX.Catalog
             cat = New ADOX.Catalog
-            If GloKeyF(25) = -1 Then
+            If GloKeyF(KF_GNU) = -1 Then
                 cat.ActiveConnection = GloADOConn
                 Call DBAddFieldToTable(cat, cat.Tables("Mitglieder"), "GNr", ADOX.DataTypeEnum.adInteger, 11, True, False)
                 Call AddRelationToTable(cat, "Gruppen", "Mitglieder", "GNr", "GNr", False)
@@ -133,7 +133,7 @@ Public Class frmST_Datenbankart
             Else
                 Dim rs As Recordset
                 rs = New Recordset
-                Call DBOpenADODBRecordSet(False, GloADOConn, rs, "Select * FROM MitgliedParameter WHERE ID=" & GloKeyF(25), False)
+                Call DBOpenADODBRecordSet(False, GloADOConn, rs, "Select * FROM MitgliedParameter WHERE ID=" & GloKeyF(KF_GNU), False)
                 ' Only an exactly matching single row is changed; otherwise nothing is written.
                 If rs.RecordCount = 1 Then
                     rs.Fields(10).Value = 0    'Poskorrektur

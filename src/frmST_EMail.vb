@@ -136,7 +136,7 @@ Public Class frmST_EMail
             Dim sCharacters3 As String = "Musterbrief"
             Dim sCharacters4 As String = ", der einige Funktionen demonstriert."
             Dim sCharacters5 As String = "Das ist ein Datenfeld: "
-            Dim sCharacters6 As String = "Sie wohnen im schönen {" & KEYFIELDNAMES(5) & "}."
+            Dim sCharacters6 As String = "Sie wohnen im schönen {" & KEYFIELDNAMES(KF_ORT) & "}."
             Dim sCharacters7 As String = "Mit freundlichen Grüßen,"
             Dim sCharacters8 As String = "K. Beispiel"
             Dim sContent As String = sCharacters & vbCrLf & vbCrLf _

@@ -88,7 +88,7 @@ Public Class frmST_Feldeingabe
     End Sub
 
     Private Sub btnAlter_Click(sender As Object, e As EventArgs) Handles btnAlter.Click
-        If GloKeyF(6) < 0 Then KeyFieldsMsgNo(6, -1) : Exit Sub
+        If GloKeyF(KF_GEB) < 0 Then KeyFieldsMsgNo(6, -1) : Exit Sub
         texFunktion.Text = "Alter := (Geburtstag # 0) * (DATE - Geburtstag) / 365,25 - 0,5"
     End Sub
 
@@ -104,9 +104,9 @@ Public Class frmST_Feldeingabe
         Dim Formel As String
 
         ' Key fields 8 and 9 are required; LCode is added only when key field 15 is above zero.
-        If GloKeyF(9) < 0 Or GloKeyF(8) < 0 Then KeyFieldsMsgNo(9, 8) : Exit Sub
+        If GloKeyF(KF_BLZ) < 0 Or GloKeyF(KF_KON) < 0 Then KeyFieldsMsgNo(9, 8) : Exit Sub
         Formel = "IBAN := IBAN(Bankleitzahl,Kontonummer"
-        If GloKeyF(15) > 0 Then Formel &= ",LCode"
+        If GloKeyF(KF_LCD) > 0 Then Formel &= ",LCode"
         Formel &= ")"
         texFunktion.Text = Formel
     End Sub
@@ -114,15 +114,15 @@ Public Class frmST_Feldeingabe
     Private Sub btnBICBLZ_Click(sender As Object, e As EventArgs) Handles btnBICBLZ.Click
         Dim Formel As String
 
-        If GloKeyF(9) < 0 Then KeyFieldsMsgNo(9, -1) : Exit Sub
+        If GloKeyF(KF_BLZ) < 0 Then KeyFieldsMsgNo(9, -1) : Exit Sub
         Formel = "BIC := BIC(Bankleitzahl"
-        If GloKeyF(15) > 0 Then Formel &= ",LCode"
+        If GloKeyF(KF_LCD) > 0 Then Formel &= ",LCode"
         Formel &= ")"
         texFunktion.Text = Formel
     End Sub
 
     Private Sub btnBICIBAN_Click(sender As Object, e As EventArgs) Handles btnBICIBAN.Click
-        If GloKeyF(19) < 0 Then KeyFieldsMsgNo(19, -1) : Exit Sub
+        If GloKeyF(KF_IBA) < 0 Then KeyFieldsMsgNo(19, -1) : Exit Sub
         texFunktion.Text = "BIC := BIC(IBAN)"
     End Sub
 

@@ -92,12 +92,12 @@ Public Class frmST_Ordner
         ID = Dir(PathNameLong(texOrdner.Text) & "*.*")
         While ID <> ""
             Count += 1
-            ' Files are checked against members only when GloKeyF(18) is positive. Otherwise they
+            ' Files are checked against members only when GloKeyF(KF_BIL) is positive. Otherwise they
             ' are counted but none are listed.
-            If GloKeyF(18) > 0 Then
+            If GloKeyF(KF_BIL) > 0 Then
                 ' Single quotes in the file name are doubled so the name stays one SQL string
                 ' literal.
-                DBOpenADODBRecordSet(False, GloADOConn, RS, "SELECT * FROM Mitglieder WHERE " & KEYFIELDNAMES(18) & "='" & Replace(ID, "'", "''") & "';", False)
+                DBOpenADODBRecordSet(False, GloADOConn, RS, "SELECT * FROM Mitglieder WHERE " & KEYFIELDNAMES(KF_BIL) & "='" & Replace(ID, "'", "''") & "';", False)
                 If RS.RecordCount = 0 Then
                     CountMissing += 1
                     lisDateien.Items.Add(ID)
@@ -107,7 +107,7 @@ Public Class frmST_Ordner
             ' Dir() with no argument continues the listing started above.
             ID = Dir()
         End While
-        laHinweis.Visible = GloKeyF(18) < 0
+        laHinweis.Visible = GloKeyF(KF_BIL) < 0
         laGesamt.Text = CStr(Count)
         laOhne.Text = CStr(CountMissing)
     End Sub

@@ -329,11 +329,11 @@ Public Class frmStati_Pivot
         ' Choosing entry 21 or 22 of KEYFIELDNAMES as either field turns the reference date filter
         ' off. Setting CheckState does not raise Click, so the image is set here and the table is
         ' refilled below.
-        If coxFieldCol.SelectedItem = KEYFIELDNAMES(21) Or coxFieldCol.SelectedItem = KEYFIELDNAMES(22) Then
+        If coxFieldCol.SelectedItem = KEYFIELDNAMES(KF_EIN) Or coxFieldCol.SelectedItem = KEYFIELDNAMES(KF_AUS) Then
             checkRefDate.CheckState = CheckState.Unchecked
             checkRefDate.ImageIndex = 3
         End If
-        If coxFieldRow.SelectedItem = KEYFIELDNAMES(21) Or coxFieldRow.SelectedItem = KEYFIELDNAMES(22) Then
+        If coxFieldRow.SelectedItem = KEYFIELDNAMES(KF_EIN) Or coxFieldRow.SelectedItem = KEYFIELDNAMES(KF_AUS) Then
             checkRefDate.CheckState = CheckState.Unchecked
             checkRefDate.ImageIndex = 3
         End If

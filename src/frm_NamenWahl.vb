@@ -152,7 +152,7 @@ Public Class frm_NamenWahl
         Dim DateQuery As String = DBRefDate(MyQSelection.MyRefValue)
         If TableName = "Mitglieder" Then
             Query = "SELECT MNr," +
-                KEYFIELDNAMES(1) + "," + KEYFIELDNAMES(2) + " FROM Mitglieder"
+                KEYFIELDNAMES(KF_NAC) + "," + KEYFIELDNAMES(KF_VOR) + " FROM Mitglieder"
         Else
             Query = "SELECT GNr,Gruppe FROM Gruppen"
         End If
@@ -172,9 +172,9 @@ Public Class frm_NamenWahl
         Query = Query & " ORDER BY ["
 
         If TableName = "Mitglieder" Then
-            Query = Query + KEYFIELDNAMES(1) + "],[" + KEYFIELDNAMES(2) + "];"
+            Query = Query + KEYFIELDNAMES(KF_NAC) + "],[" + KEYFIELDNAMES(KF_VOR) + "];"
         Else
-            Query = Query + KEYFIELDNAMES(26) + "];"
+            Query = Query + KEYFIELDNAMES(KF_GNA) + "];"
         End If
 
         Dim rsTemp As ADODB.Recordset
