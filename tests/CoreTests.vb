@@ -44,7 +44,7 @@ Public Class CoreTests
                                   String.Join(",", names.Where(Function(n) n <> "").OrderBy(Function(n) n)), "views")
                    Dim rs As New ADODB.Recordset
                    DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM BeispielMitgliederAktuell")
-                   Check.AreEqual("Mustermann", CStr(rs.Fields(KEYFIELDNAMES(1)).Value), "the sample member is current")
+                   Check.AreEqual("Mustermann", CStr(rs.Fields(KEYFIELDNAMES(KF_NAC)).Value), "the sample member is current")
                    rs.Close()
                    DBOpenADODBRecordSet(True, GloADOConn, rs, "SELECT * FROM BeispielMitgliederEhemalig")
                    Check.AreEqual(0, rs.RecordCount, "and not former")
@@ -167,7 +167,7 @@ Public Class CoreTests
                    f.coxFields.SelectedItem = "Ermäßigung"
                    f.TextBox1.Text = "5"
                    Check.AreEqual("5,00", f.laNew.Text, "currency is added and shown with cents")
-                   f.coxFields.SelectedItem = KEYFIELDNAMES(5)
+                   f.coxFields.SelectedItem = KEYFIELDNAMES(KF_ORT)
                    f.TextBox1.Text = "Muster"
                    Check.AreEqual("stadt", f.laNew.Text, "text is replaced, here by the empty text")
                End Sub)

@@ -716,7 +716,7 @@ Public Class DateiJobsTests
                        AsAfterOpen(externalTables:=False)
                        myfrmMain_Start.DBMaskeMenu.PerformClick()
                        Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
-                       Dim anrede = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) Val(c.Tag) = GloKeyF(0))
+                       Dim anrede = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) Val(c.Tag) = GloKeyF(KF_ANR))
                        Check.AreEqual("|Herrn|Frau|Firma", If(anrede Is Nothing, "", String.Join("|", anrede.Items.Cast(Of Object)())), "Anrede, server " & server)
                        Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
                    Next

@@ -65,7 +65,7 @@ Public Class KennzTests
                    Dim keep = CType(GloKeyF.Clone(), Short())
                    Try
                        For i = 0 To UBound(GloKeyF) : GloKeyF(i) = -1 : Next
-                       GloKeyF(9) = 1 : GloKeyF(10) = 2 : GloKeyF(20) = 3 : GloKeyF(15) = 4
+                       GloKeyF(KF_BLZ) = 1 : GloKeyF(KF_BAN) = 2 : GloKeyF(KF_BIC) = 3 : GloKeyF(KF_LCD) = 4
                        ' As the member mask stores a typed bank code: padded for the member's country.
                        DBSetFieldValue_TypeChecked("Mitglieder", rs, 1, "1000")
                    Finally
@@ -95,7 +95,7 @@ Public Class KennzTests
                    Dim keep = CType(GloKeyF.Clone(), Short())
                    Try
                        For i = 0 To UBound(GloKeyF) : GloKeyF(i) = -1 : Next
-                       GloKeyF(9) = 1 : GloKeyF(10) = 2 : GloKeyF(20) = 3 : GloKeyF(15) = 4 : GloKeyF(8) = 5 : GloKeyF(19) = 6
+                       GloKeyF(KF_BLZ) = 1 : GloKeyF(KF_BAN) = 2 : GloKeyF(KF_BIC) = 3 : GloKeyF(KF_LCD) = 4 : GloKeyF(KF_KON) = 5 : GloKeyF(KF_IBA) = 6
                        DBSetFieldValue_TypeChecked("Mitglieder", rs, 1, "1000")
                    Finally
                        Array.Copy(keep, GloKeyF, keep.Length)

@@ -135,9 +135,9 @@ Public Class MailTests
                                      Dim v = Split(m, "|")
                                      rs.AddNew()
                                      rs.Fields("MNr").Value = CInt(v(0))
-                                     rs.Fields(KEYFIELDNAMES(21)).Value = #1/1/2020#
-                                     rs.Fields(KEYFIELDNAMES(1)).Value = v(1)
-                                     rs.Fields(KEYFIELDNAMES(2)).Value = v(2)
+                                     rs.Fields(KEYFIELDNAMES(KF_EIN)).Value = #1/1/2020#
+                                     rs.Fields(KEYFIELDNAMES(KF_NAC)).Value = v(1)
+                                     rs.Fields(KEYFIELDNAMES(KF_VOR)).Value = v(2)
                                      rs.Fields("Merker").Value = False
                                      If v(3) <> "" Then rs.Fields("EMail1").Value = v(3)
                                      rs.Update()

@@ -63,16 +63,16 @@ Public Class StammdatenJobsTests
                         k.dgridKeyfields.Rows(16).Selected = True
                         k.myOK.Button1.PerformClick()
                     End Sub)
-                Check.AreEqual(KEYFIELDNAMES(15) & "|Text|2", String.Join("|", Enumerable.Range(1, 3).Select(Function(c) CStr(f.dgridFields(c, last + 1).Value))), "key field row")
+                Check.AreEqual(KEYFIELDNAMES(KF_LCD) & "|Text|2", String.Join("|", Enumerable.Range(1, 3).Select(Function(c) CStr(f.dgridFields(c, last + 1).Value))), "key field row")
                 f.myOK.Button1.PerformClick()
             End Sub)
         Check.AreEqual("Datenbankstruktur ändern", Captions(msgs), String.Join(vbLf, msgs))
         Click(myfrmMain_Start.DBTabelleMenu)
         Dim g = Application.OpenForms.OfType(Of frmDB_DataGrid)().Single().DGridDB
         Check.IsTrue(g.Columns.Contains("Hobby"), "column in the table")
-        Check.IsTrue(g.Columns.Contains(KEYFIELDNAMES(15)), "key field in the table")
-        Check.IsTrue(GloKeyF(15) > 0, "known as key field")
-        Check.AreEqual("Mustermann", CStr(g(g.Columns(KEYFIELDNAMES(1)).Index, 0).Value), "data kept")
+        Check.IsTrue(g.Columns.Contains(KEYFIELDNAMES(KF_LCD)), "key field in the table")
+        Check.IsTrue(GloKeyF(KF_LCD) > 0, "known as key field")
+        Check.AreEqual("Mustermann", CStr(g(g.Columns(KEYFIELDNAMES(KF_NAC)).Index, 0).Value), "data kept")
     End Sub
 
     Public Sub TestDatenfelderAddsAFieldShownInTheTableOnFile()
@@ -271,7 +271,7 @@ Public Class StammdatenJobsTests
         f.myOK.Button1.PerformClick()
         Check.AreEqual(members + 5, CInt(Scalar("SELECT count(*) FROM Mitglieder")), "members")
         Check.AreEqual(bookings + 3, CInt(Scalar("SELECT count(*) FROM Kassenbuch")), "bookings")
-        Check.IsTrue(CStr(Scalar("SELECT " & KEYFIELDNAMES(1) & " FROM Mitglieder WHERE MNr = " & (members + 5))) <> "", "named")
+        Check.IsTrue(CStr(Scalar("SELECT " & KEYFIELDNAMES(KF_NAC) & " FROM Mitglieder WHERE MNr = " & (members + 5))) <> "", "named")
         f.Close()
     End Sub
 
