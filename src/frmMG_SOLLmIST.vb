@@ -62,27 +62,27 @@ Public Class frmMG_SOLLmIST
         DBOpenMyADODBConn(GloADOConn, GloDBLocalOrServer)
         DBOpenADODBRecordSet(False, GloADOConn, myRS, GetMGSelectedQuery(1, True, TableName), False)
         Try
-        Do Until myRS.EOF
-            If Not IsDBNull(myRS.Fields(cBTG).Value) Then
-                cSoll = myRS.Fields(cBTG).Value
-                If IsDBNull(myRS.Fields(cKTO).Value) Then
-                    cIst = 0
-                Else
-                    cIst = myRS.Fields(cKTO).Value
+            Do Until myRS.EOF
+                If Not IsDBNull(myRS.Fields(cBTG).Value) Then
+                    cSoll = myRS.Fields(cBTG).Value
+                    If IsDBNull(myRS.Fields(cKTO).Value) Then
+                        cIst = 0
+                    Else
+                        cIst = myRS.Fields(cKTO).Value
+                    End If
+                    If Me.chBack.Checked Then
+                        cErg = cIst + cSoll
+                    Else
+                        cErg = cIst - cSoll
+                    End If
+                    Dim MGNr As String = "MNr"
+                    If TableName = "Gruppen" Then MGNr = "GNr"
+                    Dim CmdS As String
+                    CmdS = "UPDATE " & TableName & " SET [" & cKTO & "]=" & Str(cErg) & " WHERE [" & MGNr & "]=" & myRS.Fields(0).Value
+                    DBExecuteCommand(CmdS, False, False)
                 End If
-                If Me.chBack.Checked Then
-                    cErg = cIst + cSoll
-                Else
-                    cErg = cIst - cSoll
-                End If
-                Dim MGNr As String = "MNr"
-                If TableName = "Gruppen" Then MGNr = "GNr"
-                Dim CmdS As String
-                CmdS = "UPDATE " & TableName & " SET [" & cKTO & "]=" & Str(cErg) & " WHERE [" & MGNr & "]=" & myRS.Fields(0).Value
-                DBExecuteCommand(CmdS, False, False)
-            End If
-            myRS.MoveNext()
-        Loop
+                myRS.MoveNext()
+            Loop
         Finally
             myRS.Close()
         End Try

@@ -418,66 +418,66 @@ Public Class frmSEPA_Anlegen
 
         Dim ExportFileDSSEPA As New StreamWriter(ExportFileDateiname, False, New UTF8Encoding(False))
         Try
-        Call WriteExportFile_Head(ExportFileDSSEPA, "RCUR", AnzRCUR, RCURSum)
-        teZwck.Text = Microsoft.VisualBasic.Left(teZwck.Text, 69)
-        ProgressBar1.Visible = True
+            Call WriteExportFile_Head(ExportFileDSSEPA, "RCUR", AnzRCUR, RCURSum)
+            teZwck.Text = Microsoft.VisualBasic.Left(teZwck.Text, 69)
+            ProgressBar1.Visible = True
 
-        For AssRow = 0 To II - 1
-            FileDRow = DTable.Rows(AssRow)
-            If FileDRow(3) > 0 Then
-                'Erwartete Spalten in Reihenfolge (DataGridWidth%(1 To 7))
-                '0 Name (Konto), 1 ID (MNr), 2 Datum, 3 Betrag, 4 Verwendungszweck,
-                '5 BIC, 6 IBAN
-                'Array-Index           0      1     2     3     4      5    6
-                FileDName = Microsoft.VisualBasic.Left(FileDRow(0), 70)
-                FileDAdr = Microsoft.VisualBasic.Left(FileDRow(1), 35)
-                FileDDOS = SEPA_DateNormToISO(FileDRow(2), False)
-                FileDBet = Format(CDec(FileDRow(3)), "#####0.00").Replace(",", ".")
-                If IsDBNull(FileDRow(4)) Then
-                    FileDBuch = ""
-                Else
-                    FileDBuch = Microsoft.VisualBasic.Left(SEPA_Codierung(FileDRow(4), False), 69)
+            For AssRow = 0 To II - 1
+                FileDRow = DTable.Rows(AssRow)
+                If FileDRow(3) > 0 Then
+                    'Erwartete Spalten in Reihenfolge (DataGridWidth%(1 To 7))
+                    '0 Name (Konto), 1 ID (MNr), 2 Datum, 3 Betrag, 4 Verwendungszweck,
+                    '5 BIC, 6 IBAN
+                    'Array-Index           0      1     2     3     4      5    6
+                    FileDName = Microsoft.VisualBasic.Left(FileDRow(0), 70)
+                    FileDAdr = Microsoft.VisualBasic.Left(FileDRow(1), 35)
+                    FileDDOS = SEPA_DateNormToISO(FileDRow(2), False)
+                    FileDBet = Format(CDec(FileDRow(3)), "#####0.00").Replace(",", ".")
+                    If IsDBNull(FileDRow(4)) Then
+                        FileDBuch = ""
+                    Else
+                        FileDBuch = Microsoft.VisualBasic.Left(SEPA_Codierung(FileDRow(4), False), 69)
+                    End If
+                    FileDBIC = FileDRow(5)
+                    FileDIBAN = FileDRow(6).Replace(" ", "")
+                    ExportFileDSSEPA.WriteLine("   <DrctDbtTxInf>")
+                    ExportFileDSSEPA.WriteLine("      <PmtId>")
+                    ExportFileDSSEPA.WriteLine("         <EndToEndId>" & CurDate & "/" & FileDAdr & "</EndToEndId>") '<!-- Eindeutige Identfikation der Lastschrift -->
+                    ExportFileDSSEPA.WriteLine("      </PmtId>")
+                    ExportFileDSSEPA.WriteLine("      <InstdAmt Ccy=""EUR"">" & FileDBet & "</InstdAmt>") '<!-- Betrag (es wird nicht auf den Kontostand reduziert) -->
+                    ExportFileDSSEPA.WriteLine("      <DrctDbtTx>")
+                    ExportFileDSSEPA.WriteLine("         <MndtRltdInf>")
+                    ExportFileDSSEPA.WriteLine("         <MndtId>" & FileDAdr & "</MndtId>") '<!-- eindeutige MNr. -->
+                    ExportFileDSSEPA.WriteLine("         <DtOfSgntr>" & FileDDOS & "</DtOfSgntr>") '<!-- Datum des Mandats -->
+                    ExportFileDSSEPA.WriteLine("         <AmdmntInd>false</AmdmntInd>") '<!-- Fester Code -->
+                    ExportFileDSSEPA.WriteLine("         </MndtRltdInf>")
+                    ExportFileDSSEPA.WriteLine("      </DrctDbtTx>")
+                    ExportFileDSSEPA.WriteLine("      <DbtrAgt>")
+                    ExportFileDSSEPA.WriteLine("         <FinInstnId>")
+                    ExportFileDSSEPA.WriteLine("         <BIC>" & FileDBIC & "</BIC>") ' <!-- BIC der Kontoverbindung -->
+                    ExportFileDSSEPA.WriteLine("         </FinInstnId>")
+                    ExportFileDSSEPA.WriteLine("      </DbtrAgt>")
+                    ExportFileDSSEPA.WriteLine("      <Dbtr>")
+                    ExportFileDSSEPA.WriteLine("         <Nm>" & SEPA_Codierung(FileDName, False) & "</Nm>") '<!-- Name d. Kontoinhabers -->
+                    ExportFileDSSEPA.WriteLine("      </Dbtr>")
+                    ExportFileDSSEPA.WriteLine("      <DbtrAcct>")
+                    ExportFileDSSEPA.WriteLine("         <Id>")
+                    ExportFileDSSEPA.WriteLine("         <IBAN>" & FileDIBAN & "</IBAN>") '<!-- IBAN der Kontoverbindung -->
+                    ExportFileDSSEPA.WriteLine("         </Id>")
+                    ExportFileDSSEPA.WriteLine("      </DbtrAcct>")
+                    ExportFileDSSEPA.WriteLine("      <RmtInf>")
+                    CodeAbs = SEPA_Codierung(teZwck.Text & "//" & FileDBuch, False)
+                    ExportFileDSSEPA.WriteLine("      <Ustrd>" & CodeAbs & "</Ustrd>")
+                    ExportFileDSSEPA.WriteLine("      </RmtInf>")
+                    ExportFileDSSEPA.WriteLine("   </DrctDbtTxInf>")
+
                 End If
-                FileDBIC = FileDRow(5)
-                FileDIBAN = FileDRow(6).Replace(" ", "")
-                ExportFileDSSEPA.WriteLine("   <DrctDbtTxInf>")
-                ExportFileDSSEPA.WriteLine("      <PmtId>")
-                ExportFileDSSEPA.WriteLine("         <EndToEndId>" & CurDate & "/" & FileDAdr & "</EndToEndId>") '<!-- Eindeutige Identfikation der Lastschrift -->
-                ExportFileDSSEPA.WriteLine("      </PmtId>")
-                ExportFileDSSEPA.WriteLine("      <InstdAmt Ccy=""EUR"">" & FileDBet & "</InstdAmt>") '<!-- Betrag (es wird nicht auf den Kontostand reduziert) -->
-                ExportFileDSSEPA.WriteLine("      <DrctDbtTx>")
-                ExportFileDSSEPA.WriteLine("         <MndtRltdInf>")
-                ExportFileDSSEPA.WriteLine("         <MndtId>" & FileDAdr & "</MndtId>") '<!-- eindeutige MNr. -->
-                ExportFileDSSEPA.WriteLine("         <DtOfSgntr>" & FileDDOS & "</DtOfSgntr>") '<!-- Datum des Mandats -->
-                ExportFileDSSEPA.WriteLine("         <AmdmntInd>false</AmdmntInd>") '<!-- Fester Code -->
-                ExportFileDSSEPA.WriteLine("         </MndtRltdInf>")
-                ExportFileDSSEPA.WriteLine("      </DrctDbtTx>")
-                ExportFileDSSEPA.WriteLine("      <DbtrAgt>")
-                ExportFileDSSEPA.WriteLine("         <FinInstnId>")
-                ExportFileDSSEPA.WriteLine("         <BIC>" & FileDBIC & "</BIC>") ' <!-- BIC der Kontoverbindung -->
-                ExportFileDSSEPA.WriteLine("         </FinInstnId>")
-                ExportFileDSSEPA.WriteLine("      </DbtrAgt>")
-                ExportFileDSSEPA.WriteLine("      <Dbtr>")
-                ExportFileDSSEPA.WriteLine("         <Nm>" & SEPA_Codierung(FileDName, False) & "</Nm>") '<!-- Name d. Kontoinhabers -->
-                ExportFileDSSEPA.WriteLine("      </Dbtr>")
-                ExportFileDSSEPA.WriteLine("      <DbtrAcct>")
-                ExportFileDSSEPA.WriteLine("         <Id>")
-                ExportFileDSSEPA.WriteLine("         <IBAN>" & FileDIBAN & "</IBAN>") '<!-- IBAN der Kontoverbindung -->
-                ExportFileDSSEPA.WriteLine("         </Id>")
-                ExportFileDSSEPA.WriteLine("      </DbtrAcct>")
-                ExportFileDSSEPA.WriteLine("      <RmtInf>")
-                CodeAbs = SEPA_Codierung(teZwck.Text & "//" & FileDBuch, False)
-                ExportFileDSSEPA.WriteLine("      <Ustrd>" & CodeAbs & "</Ustrd>")
-                ExportFileDSSEPA.WriteLine("      </RmtInf>")
-                ExportFileDSSEPA.WriteLine("   </DrctDbtTxInf>")
+                FileDRow = Nothing
+                ProgressBar1.Value = ((AssRow + 1) / II) * 100
+                Application.DoEvents()
+            Next AssRow
 
-            End If
-            FileDRow = Nothing
-            ProgressBar1.Value = ((AssRow + 1) / II) * 100
-            Application.DoEvents()
-        Next AssRow
-
-        Call WriteExportFile_Foot(ExportFileDSSEPA)
+            Call WriteExportFile_Foot(ExportFileDSSEPA)
         Finally
             ExportFileDSSEPA.Close()
         End Try

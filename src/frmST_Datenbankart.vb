@@ -99,50 +99,50 @@ Public Class frmST_Datenbankart
 
         If checkBezirk.Enabled And checkBezirk.Checked Then
             If Not bezirkAngelegt OrElse GloKeyF(KF_GNU) = -1 Then
-            Dim cat As ADOX.Catalog
-            cat = New ADOX.Catalog
-            If GloKeyF(KF_GNU) = -1 Then
-                cat.ActiveConnection = GloADOConn
-                Call DBAddFieldToTable(cat, cat.Tables("Mitglieder"), "GNr", ADOX.DataTypeEnum.adInteger, 11, True, False)
-                Call AddRelationToTable(cat, "Gruppen", "Mitglieder", "GNr", "GNr", False)
+                Dim cat As ADOX.Catalog
+                cat = New ADOX.Catalog
+                If GloKeyF(KF_GNU) = -1 Then
+                    cat.ActiveConnection = GloADOConn
+                    Call DBAddFieldToTable(cat, cat.Tables("Mitglieder"), "GNr", ADOX.DataTypeEnum.adInteger, 11, True, False)
+                    Call AddRelationToTable(cat, "Gruppen", "Mitglieder", "GNr", "GNr", False)
 
-                Dim rs As Recordset
-                rs = New Recordset
-                Call DBOpenADODBRecordSet(False, GloADOConn, rs, "Select * FROM MitgliedParameter", False)
+                    Dim rs As Recordset
+                    rs = New Recordset
+                    Call DBOpenADODBRecordSet(False, GloADOConn, rs, "Select * FROM MitgliedParameter", False)
 
-                Dim ID As Int16
-                ' The row count becomes the new ID, e.g. three existing rows give ID 3.
-                ID = rs.RecordCount
+                    Dim ID As Int16
+                    ' The row count becomes the new ID, e.g. three existing rows give ID 3.
+                    ID = rs.RecordCount
 
-                rs.AddNew()
-                rs.Fields(0).Value = ID    'ID
-                rs.Fields(1).Value = 50    'FeldbreiteName
-                rs.Fields(2).Value = 45    'FeldbreiteZusatz
-                rs.Fields(3).Value = 5     'FeldbreiteGeb
-                rs.Fields(4).Value = 50    'FeldbreiteStrasse
-                rs.Fields(5).Value = 21    'FeldbreiteOrt
-                rs.Fields(6).Value = Drawing.Color.Blue.ToArgb()
-                rs.Fields(7).Value = Drawing.Color.Yellow.ToArgb()
-                rs.Fields(8).Value = 0  'Poskorrektur
-                rs.Fields(9).Value = 0
-                rs.Fields(10).Value = 0
-                rs.UpdateBatch(AffectEnum.adAffectAll)
-                rs.Close()
+                    rs.AddNew()
+                    rs.Fields(0).Value = ID    'ID
+                    rs.Fields(1).Value = 50    'FeldbreiteName
+                    rs.Fields(2).Value = 45    'FeldbreiteZusatz
+                    rs.Fields(3).Value = 5     'FeldbreiteGeb
+                    rs.Fields(4).Value = 50    'FeldbreiteStrasse
+                    rs.Fields(5).Value = 21    'FeldbreiteOrt
+                    rs.Fields(6).Value = Drawing.Color.Blue.ToArgb()
+                    rs.Fields(7).Value = Drawing.Color.Yellow.ToArgb()
+                    rs.Fields(8).Value = 0  'Poskorrektur
+                    rs.Fields(9).Value = 0
+                    rs.Fields(10).Value = 0
+                    rs.UpdateBatch(AffectEnum.adAffectAll)
+                    rs.Close()
 
-                MessageBox.Show("Dem Mitgliederdatensatz wurde das Feld 'GNr' hinzugefügt.")
-            Else
-                Dim rs As Recordset
-                rs = New Recordset
-                Call DBOpenADODBRecordSet(False, GloADOConn, rs, "Select * FROM MitgliedParameter WHERE ID=" & GloKeyF(KF_GNU), False)
-                ' Only an exactly matching single row is changed; otherwise nothing is written.
-                If rs.RecordCount = 1 Then
-                    rs.Fields(10).Value = 0    'Poskorrektur
-                    rs.Update()
+                    MessageBox.Show("Dem Mitgliederdatensatz wurde das Feld 'GNr' hinzugefügt.")
+                Else
+                    Dim rs As Recordset
+                    rs = New Recordset
+                    Call DBOpenADODBRecordSet(False, GloADOConn, rs, "Select * FROM MitgliedParameter WHERE ID=" & GloKeyF(KF_GNU), False)
+                    ' Only an exactly matching single row is changed; otherwise nothing is written.
+                    If rs.RecordCount = 1 Then
+                        rs.Fields(10).Value = 0    'Poskorrektur
+                        rs.Update()
+                    End If
+                    rs.Close()
                 End If
-                rs.Close()
-            End If
 
-            bezirkAngelegt = True
+                bezirkAngelegt = True
             End If
             ' Letters are appended in a fixed order, so a full choice reads "MKZHG".
             GloDatenbankart = GloDatenbankart & "G"
