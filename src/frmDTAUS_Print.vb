@@ -328,28 +328,28 @@ Public Class frmDTAUS_Print
         PrintFile = New StreamWriter(FileName, False)
         Try
 
-        DTAUS_GetInfo(Info)
-        If Info.ESuDS = 0 Then Exit Sub
+            DTAUS_GetInfo(Info)
+            If Info.ESuDS = 0 Then Exit Sub
 
-        If radInhalt.Checked Then
-            LineX = 1
-            LineCount = Info.ESuDS
+            If radInhalt.Checked Then
+                LineX = 1
+                LineCount = Info.ESuDS
 
-            PrintFile.WriteLine("Datenträgeraustauschdatei vom " & Info.ADate)
-            Zusammenfassung_File()
-            DTAUS_GetRec("OPEN", Record)
-            PrintInit = False
+                PrintFile.WriteLine("Datenträgeraustauschdatei vom " & Info.ADate)
+                Zusammenfassung_File()
+                DTAUS_GetRec("OPEN", Record)
+                PrintInit = False
 
-            ' Reads exactly ESuDS records, as counted in the E record.
-            For LineX = 1 To LineCount
-                EinzugsZeile_File()
-            Next LineX
+                ' Reads exactly ESuDS records, as counted in the E record.
+                For LineX = 1 To LineCount
+                    EinzugsZeile_File()
+                Next LineX
 
-            PrintFile.Close()
-            DTAUS_GetRec("CLOSE", Record)
-        Else
-            Begleitzettel_File()
-        End If
+                PrintFile.Close()
+                DTAUS_GetRec("CLOSE", Record)
+            Else
+                Begleitzettel_File()
+            End If
         Finally
             PrintFile.Close()
         End Try

@@ -622,72 +622,72 @@ L0:
             ' When appending is chosen, records are added to the end of the existing file.
             Dim objWriter As New System.IO.StreamWriter(StrAlles, Not radNew.Checked, GloEncoding)
             Try
-            Call OpenRecSetOrg()
-            RecSetOrg.MoveLast()
-            RecSetOrg.MoveFirst()
-            RSAnz = RecSetOrg.RecordCount
+                Call OpenRecSetOrg()
+                RecSetOrg.MoveLast()
+                RecSetOrg.MoveFirst()
+                RSAnz = RecSetOrg.RecordCount
 
-            ' Each record becomes one block of :20:, :25:, :61: and :86: lines.
-            For k = 1 To RSAnz
-                'StarterFeld
+                ' Each record becomes one block of :20:, :25:, :61: and :86: lines.
+                For k = 1 To RSAnz
+                    'StarterFeld
 
-                StrTxt = vbCrLf & ":20:" & "CyviVan"
+                    StrTxt = vbCrLf & ":20:" & "CyviVan"
 
-                Dim TestGegKontoRec As New ADODB.Recordset
+                    Dim TestGegKontoRec As New ADODB.Recordset
 
-                ' Single quotes in the account name are doubled to keep the SQL string literal
-                ' intact.
-                Call DBOpenADODBRecordSet(True, GloADOConn, TestGegKontoRec, "SELECT * FROM Konto WHERE NameI='" & Replace("" & RecSetOrg.Fields("Konto").Value, "'", "''") & "'", False)
+                    ' Single quotes in the account name are doubled to keep the SQL string literal
+                    ' intact.
+                    Call DBOpenADODBRecordSet(True, GloADOConn, TestGegKontoRec, "SELECT * FROM Konto WHERE NameI='" & Replace("" & RecSetOrg.Fields("Konto").Value, "'", "''") & "'", False)
 
-                StrTxt = StrTxt & vbCrLf & ":25:"
+                    StrTxt = StrTxt & vbCrLf & ":25:"
 
-                If (TestGegKontoRec.Fields(2).Value Is DBNull.Value) Or (TestGegKontoRec.Fields(3).Value Is DBNull.Value) Then
+                    If (TestGegKontoRec.Fields(2).Value Is DBNull.Value) Or (TestGegKontoRec.Fields(3).Value Is DBNull.Value) Then
 
-                    ' OK and Cancel both end the export. The entry being built for this record is
-                    ' not written.
-                    If MessageBox.Show("Es fehlen Kontonummer und Bankleitzahl", "Konto: " & RecSetOrg.Fields("Konto").Value, MessageBoxButtons.OKCancel, MessageBoxIcon.Error) = Windows.Forms.DialogResult.Cancel Then Exit For
-                    StrTxt = StrTxt & "unbekannt"
+                        ' OK and Cancel both end the export. The entry being built for this record is
+                        ' not written.
+                        If MessageBox.Show("Es fehlen Kontonummer und Bankleitzahl", "Konto: " & RecSetOrg.Fields("Konto").Value, MessageBoxButtons.OKCancel, MessageBoxIcon.Error) = Windows.Forms.DialogResult.Cancel Then Exit For
+                        StrTxt = StrTxt & "unbekannt"
+                        TestGegKontoRec.Close()
+                        Exit For
+                    End If
+
+                    StrTxt = StrTxt & TestGegKontoRec.Fields(2).Value & "/" & TestGegKontoRec.Fields(3).Value
+
+
                     TestGegKontoRec.Close()
-                    Exit For
-                End If
 
-                StrTxt = StrTxt & TestGegKontoRec.Fields(2).Value & "/" & TestGegKontoRec.Fields(3).Value
+                    SText = RecSetOrg.Fields("Datum").Value
+                    ' Str puts a leading space before the year, so Right(...,2) keeps its last two
+                    ' digits. The result is YYMMDD.
+                    StrTxt = StrTxt & vbCrLf & ":61:" & Strings.Right(Str(Year(SText)), 2) & Format(Month(SText), "0#") & Format(Microsoft.VisualBasic.Day(SText), "0#")
 
+                    val = CDec(RecSetOrg.Fields("Betrag").Value)
 
-                TestGegKontoRec.Close()
+                    If (val < 0) Then
+                        StrTxt = StrTxt & "D" 'bereits Ausgabe
+                    Else
+                        StrTxt = StrTxt & "C" 'bereits Einnahme
+                    End If
 
-                SText = RecSetOrg.Fields("Datum").Value
-                ' Str puts a leading space before the year, so Right(...,2) keeps its last two
-                ' digits. The result is YYMMDD.
-                StrTxt = StrTxt & vbCrLf & ":61:" & Strings.Right(Str(Year(SText)), 2) & Format(Month(SText), "0#") & Format(Microsoft.VisualBasic.Day(SText), "0#")
+                    ' The amount is written without a sign, with a comma as decimal separator. For
+                    ' example, -12.5 gives "D" followed by "R12,50N".
+                    SText = Format(Math.Abs(val), "#0.00")
+                    SText = SText.Replace(".", ",")
 
-                val = CDec(RecSetOrg.Fields("Betrag").Value)
+                    StrTxt = StrTxt & "R" & SText & "N"
 
-                If (val < 0) Then
-                    StrTxt = StrTxt & "D" 'bereits Ausgabe
-                Else
-                    StrTxt = StrTxt & "C" 'bereits Einnahme
-                End If
+                    StrTxt = StrTxt & vbCrLf & ":86:999?" & RecSetOrg.Fields("Position").Value & "?" & RecSetOrg.Fields("Verwendungszweck").Value & vbCrLf
 
-                ' The amount is written without a sign, with a comma as decimal separator. For
-                ' example, -12.5 gives "D" followed by "R12,50N".
-                SText = Format(Math.Abs(val), "#0.00")
-                SText = SText.Replace(".", ",")
+                    objWriter.Write(StrTxt)
 
-                StrTxt = StrTxt & "R" & SText & "N"
+                    RecSetOrg.MoveNext()
+                    ProgressBar1.Value = k / RSAnz * 100
+                Next
 
-                StrTxt = StrTxt & vbCrLf & ":86:999?" & RecSetOrg.Fields("Position").Value & "?" & RecSetOrg.Fields("Verwendungszweck").Value & vbCrLf
+                GegKontoRec.Close()
 
-                objWriter.Write(StrTxt)
-
-                RecSetOrg.MoveNext()
-                ProgressBar1.Value = k / RSAnz * 100
-            Next
-
-            GegKontoRec.Close()
-
-            RecSetOrg.Close()
-            ProgressBar1.Value = 0
+                RecSetOrg.Close()
+                ProgressBar1.Value = 0
 
             Finally
                 objWriter.Close()

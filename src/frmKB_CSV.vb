@@ -27,27 +27,27 @@ Public Class frmKB_CSV
             Me.Text = Datei
 
             Using sR As New StreamReader(Datei, Enc)
-            Zeile = sR.ReadLine()
-
-            Dim A() As String
-            Dim B As Short
-
-            Do While Zeile IsNot Nothing
-                ' Lines of ten characters or fewer, such as blank lines, are skipped.
-                If Len(Zeile) > 10 Then
-                    A = Split(Zeile, ";")
-
-                    For B = 0 To UBound(A)
-                        A(B) = Replace(A(B), Chr(34), "")
-                    Next
-                    ' Fields beyond the six grid columns are dropped.
-                    If UBound(A) >= dgridMT940.Columns.Count Then ReDim Preserve A(dgridMT940.Columns.Count - 1)
-                    dgridMT940.Rows.Add(A)
-                End If
-
-
                 Zeile = sR.ReadLine()
-            Loop
+
+                Dim A() As String
+                Dim B As Short
+
+                Do While Zeile IsNot Nothing
+                    ' Lines of ten characters or fewer, such as blank lines, are skipped.
+                    If Len(Zeile) > 10 Then
+                        A = Split(Zeile, ";")
+
+                        For B = 0 To UBound(A)
+                            A(B) = Replace(A(B), Chr(34), "")
+                        Next
+                        ' Fields beyond the six grid columns are dropped.
+                        If UBound(A) >= dgridMT940.Columns.Count Then ReDim Preserve A(dgridMT940.Columns.Count - 1)
+                        dgridMT940.Rows.Add(A)
+                    End If
+
+
+                    Zeile = sR.ReadLine()
+                Loop
 
             End Using
 

@@ -47,110 +47,110 @@ Public Class frmKB_MT940
             objFS = New System.IO.StreamReader(FILE_NAME, prefType) 'File lesen in Stream
             Try
 
-            user_inp = objFS.ReadLine() '1.Zeile einlesen in String
-            Do While Not user_inp Is Nothing
-                If Strings.Left(user_inp, 4) = ":25:" Then 'Neuer Kontoauszug
-                    ' A ":25:" line without "/" is skipped together with all of its bookings.
-                    myTrenn = InStr(user_inp, "/")
-                    If myTrenn > 0 Then
-                        myBC = KontoFormat(Mid(user_inp, 5, myTrenn - 5), True, "")
-                        myKontoNr = KontoFormat(Mid(user_inp, myTrenn + 1), False, "")
+                user_inp = objFS.ReadLine() '1.Zeile einlesen in String
+                Do While Not user_inp Is Nothing
+                    If Strings.Left(user_inp, 4) = ":25:" Then 'Neuer Kontoauszug
+                        ' A ":25:" line without "/" is skipped together with all of its bookings.
+                        myTrenn = InStr(user_inp, "/")
+                        If myTrenn > 0 Then
+                            myBC = KontoFormat(Mid(user_inp, 5, myTrenn - 5), True, "")
+                            myKontoNr = KontoFormat(Mid(user_inp, myTrenn + 1), False, "")
 
-                        Dim adoRC As New Recordset
+                            Dim adoRC As New Recordset
 
-                        'DB-Indizierung nach Bankleitzahl und Kontonummer
-                        DBOpenADODBRecordSet(True, GloADOConn, adoRC, Sql & Replace(myBC, "'", "''") & "' AND Kontonummer='" & Replace(myKontoNr, "'", "''") & "'", False)
+                            'DB-Indizierung nach Bankleitzahl und Kontonummer
+                            DBOpenADODBRecordSet(True, GloADOConn, adoRC, Sql & Replace(myBC, "'", "''") & "' AND Kontonummer='" & Replace(myKontoNr, "'", "''") & "'", False)
 
-                        'Konto auswerten, ob Eintrag vorhanden
-                        If adoRC.RecordCount = 1 Then
-                            ' A name is used only when exactly one account matches. Zero or
-                            ' several matches give "UNBEKANNT".
-                            myBN = adoRC.Fields(1).Value
-                        Else
-                            myBN = "UNBEKANNT"
-                        End If
-                        adoRC.Close()
-
-                        user_inp = objFS.ReadLine() 'nächste Zeile
-                        Do While Not user_inp Is Nothing
-                            If Strings.Left(user_inp, 4) = ":61:" Then 'Pos gefunden
-                                ' The date comes from positions 5 to 10 (YYMMDD) and is rebuilt as
-                                ' DD.MM.YY. For example, "240315" becomes "15.03.24".
-                                myDatum = CDate(Mid(user_inp, 9, 2) & "." & Mid(user_inp, 7, 2) & "." & Mid(user_inp, 5, 2))
-                                angPos = 1 'Vorzeichen für Soll/Haben
-                                ' Only the first of "C" or "D" in the line counts. "D" gives a
-                                ' negative amount, and the zeroed one lets mySoHa hold the mark's
-                                ' position.
-                                myE1 = InStr(user_inp, "C")
-                                myE2 = InStr(user_inp, "D")
-                                If myE2 > 0 And myE1 > 0 Then
-                                    If myE2 < myE1 Then myE1 = 0 Else myE2 = 0
-                                End If
-                                If myE2 > 0 Then angPos = -1    'Im Haben
-                                mySoHa = myE1 + myE2
-                                myE2 = InStr(user_inp, "N")
-                                If myE2 = 0 Then myE2 = Len(user_inp) + 1
-                                If mySoHa > 0 Then 'Posbetrag kann ermittelt werden
-                                    myrepZeichen = Mid(user_inp, mySoHa + 1, 1)
-                                    ' An "R" after the mark is skipped. Any other non-digit leaves
-                                    ' the inner loop, so the outer loop then ignores the lines up
-                                    ' to the next ":25:".
-                                    If Not IsNumeric(myrepZeichen) Then
-                                        If myrepZeichen = "R" Then
-                                            mySoHa = mySoHa + 1
-                                        Else
-                                            Exit Do
-                                        End If
-                                    End If
-                                    ' The amount runs from after the C/D mark (or "R") up to
-                                    ' before the first "N". Example: ":61:2403150315D12,50NTRF"
-                                    ' has D at 15 and N at 21, so "12,50" becomes -12.50. CDec
-                                    ' uses the current culture, so the comma is the decimal sign
-                                    ' only under such a culture.
-                                    mySoll = CDec(Mid(user_inp, mySoHa + 1, myE2 - mySoHa - 1)) * angPos
-
-                                    'Ergänzende Angaben bei Folgestring :86
-                                    user_inp = objFS.ReadLine()
-                                    ' Text and code are reset, so a booking without ":86:"
-                                    ' gets no code.
-                                    myGVC = 0
-                                    myPN = ""
-                                    If Not user_inp Is Nothing Then
-                                        If Strings.Left(user_inp, 4) = ":86:" Then
-                                            myGVC = CInt(Mid(user_inp, 5, 3))
-                                            ' Position 8 is taken as the field separator, and
-                                            ' every occurrence of it in the rest becomes a space.
-                                            myDatei = Mid(user_inp, 8, 1)
-                                            myPN = Replace(Mid(user_inp, 9), myDatei, " ")
-                                        Else
-                                            zeileVorhanden = True 'Zeile im nächsten Durchlauf auswerten
-                                        End If
-                                    End If
-
-                                    'Position ins Grid übertragen
-                                    Me.dgridMT940.Rows.Add(myBC, myKontoNr, myBN, myDatum, mySoll, myGVC, myPN)
-
-                                End If
-                            End If
-
-                            If zeileVorhanden Then
-                                zeileVorhanden = False
+                            'Konto auswerten, ob Eintrag vorhanden
+                            If adoRC.RecordCount = 1 Then
+                                ' A name is used only when exactly one account matches. Zero or
+                                ' several matches give "UNBEKANNT".
+                                myBN = adoRC.Fields(1).Value
                             Else
-                                user_inp = objFS.ReadLine() 'nächste Zeile
+                                myBN = "UNBEKANNT"
                             End If
-                            ' When the inner loop stops on a new ":25:" line, the flag keeps the
-                            ' outer loop from reading past it, so that line is evaluated as the
-                            ' next statement header.
-                            If Not user_inp Is Nothing Then If Strings.Left(user_inp, 4) = ":25:" Then neuerAuszug = True : Exit Do 'neuer Kontoauszug
-                        Loop
+                            adoRC.Close()
+
+                            user_inp = objFS.ReadLine() 'nächste Zeile
+                            Do While Not user_inp Is Nothing
+                                If Strings.Left(user_inp, 4) = ":61:" Then 'Pos gefunden
+                                    ' The date comes from positions 5 to 10 (YYMMDD) and is rebuilt as
+                                    ' DD.MM.YY. For example, "240315" becomes "15.03.24".
+                                    myDatum = CDate(Mid(user_inp, 9, 2) & "." & Mid(user_inp, 7, 2) & "." & Mid(user_inp, 5, 2))
+                                    angPos = 1 'Vorzeichen für Soll/Haben
+                                    ' Only the first of "C" or "D" in the line counts. "D" gives a
+                                    ' negative amount, and the zeroed one lets mySoHa hold the mark's
+                                    ' position.
+                                    myE1 = InStr(user_inp, "C")
+                                    myE2 = InStr(user_inp, "D")
+                                    If myE2 > 0 And myE1 > 0 Then
+                                        If myE2 < myE1 Then myE1 = 0 Else myE2 = 0
+                                    End If
+                                    If myE2 > 0 Then angPos = -1    'Im Haben
+                                    mySoHa = myE1 + myE2
+                                    myE2 = InStr(user_inp, "N")
+                                    If myE2 = 0 Then myE2 = Len(user_inp) + 1
+                                    If mySoHa > 0 Then 'Posbetrag kann ermittelt werden
+                                        myrepZeichen = Mid(user_inp, mySoHa + 1, 1)
+                                        ' An "R" after the mark is skipped. Any other non-digit leaves
+                                        ' the inner loop, so the outer loop then ignores the lines up
+                                        ' to the next ":25:".
+                                        If Not IsNumeric(myrepZeichen) Then
+                                            If myrepZeichen = "R" Then
+                                                mySoHa = mySoHa + 1
+                                            Else
+                                                Exit Do
+                                            End If
+                                        End If
+                                        ' The amount runs from after the C/D mark (or "R") up to
+                                        ' before the first "N". Example: ":61:2403150315D12,50NTRF"
+                                        ' has D at 15 and N at 21, so "12,50" becomes -12.50. CDec
+                                        ' uses the current culture, so the comma is the decimal sign
+                                        ' only under such a culture.
+                                        mySoll = CDec(Mid(user_inp, mySoHa + 1, myE2 - mySoHa - 1)) * angPos
+
+                                        'Ergänzende Angaben bei Folgestring :86
+                                        user_inp = objFS.ReadLine()
+                                        ' Text and code are reset, so a booking without ":86:"
+                                        ' gets no code.
+                                        myGVC = 0
+                                        myPN = ""
+                                        If Not user_inp Is Nothing Then
+                                            If Strings.Left(user_inp, 4) = ":86:" Then
+                                                myGVC = CInt(Mid(user_inp, 5, 3))
+                                                ' Position 8 is taken as the field separator, and
+                                                ' every occurrence of it in the rest becomes a space.
+                                                myDatei = Mid(user_inp, 8, 1)
+                                                myPN = Replace(Mid(user_inp, 9), myDatei, " ")
+                                            Else
+                                                zeileVorhanden = True 'Zeile im nächsten Durchlauf auswerten
+                                            End If
+                                        End If
+
+                                        'Position ins Grid übertragen
+                                        Me.dgridMT940.Rows.Add(myBC, myKontoNr, myBN, myDatum, mySoll, myGVC, myPN)
+
+                                    End If
+                                End If
+
+                                If zeileVorhanden Then
+                                    zeileVorhanden = False
+                                Else
+                                    user_inp = objFS.ReadLine() 'nächste Zeile
+                                End If
+                                ' When the inner loop stops on a new ":25:" line, the flag keeps the
+                                ' outer loop from reading past it, so that line is evaluated as the
+                                ' next statement header.
+                                If Not user_inp Is Nothing Then If Strings.Left(user_inp, 4) = ":25:" Then neuerAuszug = True : Exit Do 'neuer Kontoauszug
+                            Loop
+                        End If
                     End If
-                End If
-                If neuerAuszug Then
-                    neuerAuszug = False 'Zeile ":25:" im nächsten Durchlauf auswerten
-                Else
-                    user_inp = objFS.ReadLine() 'nächste Zeile
-                End If
-            Loop
+                    If neuerAuszug Then
+                        neuerAuszug = False 'Zeile ":25:" im nächsten Durchlauf auswerten
+                    Else
+                        user_inp = objFS.ReadLine() 'nächste Zeile
+                    End If
+                Loop
 
             Finally
                 objFS.Close()

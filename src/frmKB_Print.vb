@@ -71,16 +71,16 @@ Public Class frmKB_Print
             ' Every record is read once to see whether any booking has a member or group number.
             ' This decides whether that column is printed.
             If adoRSetKB.EOF = False Then
-            Do
-                If adoRSetKB.Fields("MNr").Value IsNot DBNull.Value Then MitglFound = True
-                If adoRSetKB.Fields("GNr").Value IsNot DBNull.Value Then GruppFound = True
-                adoRSetKB.MoveNext()
-            Loop While adoRSetKB.EOF = False
-            ' The field at index 2 of the last record becomes the default "up to booking" number
-            ' for the totals reports.
-            adoRSetKB.MoveLast()
-            LastFolgeNummer = adoRSetKB.Fields(2).Value
-            adoRSetKB.MoveFirst()
+                Do
+                    If adoRSetKB.Fields("MNr").Value IsNot DBNull.Value Then MitglFound = True
+                    If adoRSetKB.Fields("GNr").Value IsNot DBNull.Value Then GruppFound = True
+                    adoRSetKB.MoveNext()
+                Loop While adoRSetKB.EOF = False
+                ' The field at index 2 of the last record becomes the default "up to booking" number
+                ' for the totals reports.
+                adoRSetKB.MoveLast()
+                LastFolgeNummer = adoRSetKB.Fields(2).Value
+                adoRSetKB.MoveFirst()
             End If
         End If
     End Sub
