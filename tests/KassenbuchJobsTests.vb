@@ -69,6 +69,26 @@ Public Class KassenbuchJobsTests
         Return Application.OpenForms.OfType(Of T)().Last()
     End Function
 
+    ''' <summary>Kontoauszug MT940 from the cash-book mask of a new file database, with the file read.</summary>
+    Private Shared Function ReadMT940(file As String) As frmKB_MT940
+        Start(False)
+        Dialogs(Sub() myfrmMain_Start.KBMaske())
+        myfrmKB_Maske.btnMT940.PerformClick()
+        Dim f = Application.OpenForms.OfType(Of frmKB_MT940)().Single()
+        Dialogs(Sub() f.btnDatRead.PerformClick(), file:=file)
+        Return f
+    End Function
+
+    ''' <summary>Kontoauszug CSV from the cash-book mask of a new file database, with the file read.</summary>
+    Private Shared Function ReadCSV(file As String) As frmKB_CSV
+        Start(False)
+        Dialogs(Sub() myfrmMain_Start.KBMaske())
+        myfrmKB_Maske.btnCSV.PerformClick()
+        Dim f = Application.OpenForms.OfType(Of frmKB_CSV)().Single()
+        Dialogs(Sub() f.btnRead.PerformClick(), file:=file)
+        Return f
+    End Function
+
     ''' <summary>Kassenbuch > buchen: fills the mask and presses Buchen; returns the messages shown.</summary>
     Private Shared Function Book(position As String, zweck As String, betrag As String, Optional mitglied As Integer = 0) As List(Of String)
         Dim shown = Dialogs(Sub() myfrmMain_Start.KBMaske())
@@ -439,12 +459,8 @@ Public Class KassenbuchJobsTests
 
     Public Sub TestMT940StatementLineBookedWithNewAccount()
         InMain(Sub()
-                   Start(False)
-                   Dialogs(Sub() myfrmMain_Start.KBMaske())
-                   myfrmKB_Maske.btnMT940.PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmKB_MT940)().Single()
                    Dim file = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "kontoauszug.sta")
-                   Dialogs(Sub() f.btnDatRead.PerformClick(), file:=file)
+                   Dim f = ReadMT940(file)
                    Check.AreEqual("12030000|1234567890|UNBEKANNT|15.03.2026|-12,50|20|00UEBERWEISUNG 20Porto Briefmarken;12030000|1234567890|UNBEKANNT|16.03.2026|150,00|51|00GUTSCHRIFT 20Spende Max Muster",
                                   Shown(f.dgridMT940, 0, 1, 2, 3, 4, 5, 6).Replace(" €", ""), "statement lines")
                    f.dgridMT940.ClearSelection()
@@ -462,17 +478,13 @@ Public Class KassenbuchJobsTests
     ''' code, and the booking line that follows it is read too.</summary>
     Public Sub TestMT940BookingWithoutDetailsLine()
         InMain(Sub()
-                   Start(False)
-                   Dialogs(Sub() myfrmMain_Start.KBMaske())
-                   myfrmKB_Maske.btnMT940.PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmKB_MT940)().Single()
                    Dim file = Path.Combine(TempDir(), "ohne86.sta")
                    IO.File.WriteAllLines(file, {":20:STARTUMSE", ":25:12030000/1234567890", ":60F:C260314EUR1000,00",
                                                 ":61:2603150315D12,50NTRFNONREF", ":86:020?00UEBERWEISUNG?20Porto",
                                                 ":61:2603160316D7,00NTRFNONREF",
                                                 ":61:2603170317C150,00NTRFNONREF", ":86:051?00GUTSCHRIFT?20Spende",
                                                 ":62F:C260317EUR1131,00", "-"})
-                   Dialogs(Sub() f.btnDatRead.PerformClick(), file:=file)
+                   Dim f = ReadMT940(file)
                    Check.AreEqual("15.03.2026|-12,50|20;16.03.2026|-7,00|0;17.03.2026|150,00|51",
                                   Shown(f.dgridMT940, 3, 4, 5).Replace(" €", ""), "statement lines")
                    f.Close()
@@ -481,12 +493,8 @@ Public Class KassenbuchJobsTests
 
     Public Sub TestCSVLineFillsMaskAndIsBooked()
         InMain(Sub()
-                   Start(False)
-                   Dialogs(Sub() myfrmMain_Start.KBMaske())
-                   myfrmKB_Maske.btnCSV.PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmKB_CSV)().Single()
                    Dim file = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "kontoauszug.csv")
-                   Dialogs(Sub() f.btnRead.PerformClick(), file:=file)
+                   Dim f = ReadCSV(file)
                    Check.AreEqual(3, f.dgridMT940.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow), "lines read")
                    ' The user drags the columns into the order date, purpose, amount.
                    f.dgridMT940.Columns(1).DisplayIndex = 0
@@ -534,11 +542,7 @@ Public Class KassenbuchJobsTests
     ''' mask in the file's own order.</summary>
     Public Sub TestCSVLineInFileOrderWithoutSavedOrder()
         InMain(Sub()
-                   Start(False)
-                   Dialogs(Sub() myfrmMain_Start.KBMaske())
-                   myfrmKB_Maske.btnCSV.PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmKB_CSV)().Single()
-                   Dialogs(Sub() f.btnRead.PerformClick(), file:=Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "kontoauszug.csv"))
+                   Dim f = ReadCSV(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "kontoauszug.csv"))
                    f.dgridMT940.Rows(2).Selected = True
                    Check.AreEqual("02.03.2026|Mitgliedsbeitrag Muster|60,00 €", myfrmKB_Maske.dtpDatum.Value.ToShortDateString() & "|" & myfrmKB_Maske.MyTexZweck.MyText & "|" & myfrmKB_Maske.MyTexBetrag.MyText, "mask")
                    f.Close()
@@ -548,13 +552,9 @@ Public Class KassenbuchJobsTests
     ''' <summary>CSV import: a line whose amount is below one is copied to the mask.</summary>
     Public Sub TestCSVLineWithAmountBelowOne()
         InMain(Sub()
-                   Start(False)
-                   Dialogs(Sub() myfrmMain_Start.KBMaske())
-                   myfrmKB_Maske.btnCSV.PerformClick()
-                   Dim f = Application.OpenForms.OfType(Of frmKB_CSV)().Single()
                    Dim file = Path.Combine(TempDir(), "zinsen.csv")
                    IO.File.WriteAllLines(file, {"Buchungstag;Verwendungszweck;Betrag", "03.03.2026;""Zinsen Maerz"";0,50"})
-                   Dialogs(Sub() f.btnRead.PerformClick(), file:=file)
+                   Dim f = ReadCSV(file)
                    f.dgridMT940.Rows(1).Selected = True
                    Check.AreEqual("Zinsen Maerz|0,50 €", myfrmKB_Maske.MyTexZweck.MyText & "|" & myfrmKB_Maske.MyTexBetrag.MyText, "mask")
                    f.Close()

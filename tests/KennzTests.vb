@@ -50,37 +50,9 @@ Public Class KennzTests
                End Sub)
     End Sub
 
+    ''' <summary>A bank code typed for a member fills bank name and BIC; without an account number the
+    ''' IBAN stays empty.</summary>
     Public Sub TestMemberBankNameAndBicFilledFromBankCode()
-        InMain(Sub()
-                   UseKennzFile()
-                   Dim db = Path.Combine(TempDir(), "Verein.accdb")
-                   Dim cat As New ADOX.Catalog
-                   cat.Create(DBGetConnectionString(db))
-                   Dim conn As New ADODB.Connection
-                   DBOpenMyADODBConn(conn, db)
-                   conn.Execute("CREATE TABLE Mitglieder (ID INTEGER PRIMARY KEY, Bankleitzahl VARCHAR(8), Bankname VARCHAR(50), BIC VARCHAR(11), LKZ VARCHAR(2))")
-                   conn.Execute("INSERT INTO Mitglieder (LKZ) VALUES ('AT')")
-                   Dim rs As New ADODB.Recordset
-                   DBOpenADODBRecordSet(False, conn, rs, "SELECT * FROM Mitglieder")
-                   Dim keep = CType(GloKeyF.Clone(), Short())
-                   Try
-                       For i = 0 To UBound(GloKeyF) : GloKeyF(i) = -1 : Next
-                       GloKeyF(KF_BLZ) = 1 : GloKeyF(KF_BAN) = 2 : GloKeyF(KF_BIC) = 3 : GloKeyF(KF_LCD) = 4
-                       ' As the member mask stores a typed bank code: padded for the member's country.
-                       DBSetFieldValue_TypeChecked("Mitglieder", rs, 1, "1000")
-                   Finally
-                       Array.Copy(keep, GloKeyF, keep.Length)
-                   End Try
-                   Check.AreEqual("01000", rs.Fields("Bankleitzahl").Value, "Bankleitzahl")
-                   Check.AreEqual("Oesterreichische Nationalbank", rs.Fields("Bankname").Value, "Bankname")
-                   Check.AreEqual("NABAATWWXXX", rs.Fields("BIC").Value, "BIC")
-                   rs.Close()
-                   conn.Close()
-               End Sub)
-    End Sub
-
-    ''' <summary>A bank code typed for a member without account number leaves the IBAN empty.</summary>
-    Public Sub TestBankCodeWithoutAccountLeavesIbanEmpty()
         InMain(Sub()
                    UseKennzFile()
                    Dim db = Path.Combine(TempDir(), "Verein.accdb")
@@ -96,10 +68,13 @@ Public Class KennzTests
                    Try
                        For i = 0 To UBound(GloKeyF) : GloKeyF(i) = -1 : Next
                        GloKeyF(KF_BLZ) = 1 : GloKeyF(KF_BAN) = 2 : GloKeyF(KF_BIC) = 3 : GloKeyF(KF_LCD) = 4 : GloKeyF(KF_KON) = 5 : GloKeyF(KF_IBA) = 6
+                       ' As the member mask stores a typed bank code: padded for the member's country.
                        DBSetFieldValue_TypeChecked("Mitglieder", rs, 1, "1000")
                    Finally
                        Array.Copy(keep, GloKeyF, keep.Length)
                    End Try
+                   Check.AreEqual("01000", rs.Fields("Bankleitzahl").Value, "Bankleitzahl")
+                   Check.AreEqual("Oesterreichische Nationalbank", rs.Fields("Bankname").Value, "Bankname")
                    Check.AreEqual("NABAATWWXXX", rs.Fields("BIC").Value, "BIC")
                    Check.IsTrue(IsDBNull(rs.Fields("IBAN").Value), "IBAN: " & rs.Fields("IBAN").Value.ToString())
                    rs.Close()

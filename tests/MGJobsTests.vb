@@ -194,9 +194,10 @@ Public Class MGJobsTests
                End Sub)
     End Sub
 
-    ''' <summary>Auswählen: a condition built from field, operator and value counts its members; OK
-    ''' makes it the members' selection, which the mask then shows.</summary>
-    Private Shared Sub QueryChoosesMembers()
+    ''' <summary>Auswählen on the members Beispiel (Köln) and Zander (Bonn): the condition "Ort op
+    ''' value" is counted, then the dialog is closed with OK or Abbrechen; returns its title with the
+    ''' count.</summary>
+    Private Shared Function QueryOrt(op As String, value As String, ok As Boolean) As String
         AsAfterOpen(externalTables:=False)
         AddMember("Beispiel", "Berta", "Ort", "Köln")
         AddMember("Zander", "Karl", "Ort", "Bonn")
@@ -204,13 +205,19 @@ Public Class MGJobsTests
         WithDialog(Of frmMG_Query)(Sub() myfrmMain_Start.DBQueryMenu.PerformClick(),
                                    Sub(d)
                                        d.coxField.SelectedItem = "Ort"
-                                       d.coxOperator.SelectedItem = "="
-                                       d.texOperand.Text = "Köln"
+                                       d.coxOperator.SelectedItem = op
+                                       d.texOperand.Text = value
                                        d.radNew.PerformClick()
                                        title = d.Text
-                                       d.myOK.Button1.PerformClick()
+                                       If ok Then d.myOK.Button1.PerformClick() Else d.myCancel.Button1.PerformClick()
                                    End Sub)
-        Check.AreEqual("Anzahl der ausgewählten Mitglieder: 1", title, "count shown")
+        Return title
+    End Function
+
+    ''' <summary>Auswählen: a condition built from field, operator and value counts its members; OK
+    ''' makes it the members' selection, which the mask then shows.</summary>
+    Private Shared Sub QueryChoosesMembers()
+        Check.AreEqual("Anzahl der ausgewählten Mitglieder: 1", QueryOrt("=", "Köln", True), "count shown")
         Check.IsTrue(GloMiQuery.Contains("[Ort] = 'Köln'"), GloMiQuery)
         DBMaskeStart(False, 4, False, 0)
         Dim f = Application.OpenForms.OfType(Of frmMG_Maske)().Single()
@@ -237,20 +244,7 @@ Public Class MGJobsTests
     Public Sub TestQueryLikeWithAsterisk()
         InMain(Sub()
                    NewFileDatabase()
-                   AsAfterOpen(externalTables:=False)
-                   AddMember("Beispiel", "Berta", "Ort", "Köln")
-                   AddMember("Zander", "Karl", "Ort", "Bonn")
-                   Dim title = ""
-                   WithDialog(Of frmMG_Query)(Sub() myfrmMain_Start.DBQueryMenu.PerformClick(),
-                                              Sub(d)
-                                                  d.coxField.SelectedItem = "Ort"
-                                                  d.coxOperator.SelectedItem = "LIKE"
-                                                  d.texOperand.Text = "Kö*"
-                                                  d.radNew.PerformClick()
-                                                  title = d.Text
-                                                  d.myCancel.Button1.PerformClick()
-                                              End Sub)
-                   Check.AreEqual("Anzahl der ausgewählten Mitglieder: 1", title, "count shown")
+                   Check.AreEqual("Anzahl der ausgewählten Mitglieder: 1", QueryOrt("LIKE", "Kö*", False), "count shown")
                End Sub)
     End Sub
 
