@@ -208,7 +208,7 @@ Partial Module Module1
 
 
                 ''Formatieren der verschiedenen Spaltentypen  (Die letzte Spalte hat immer Edit = false als Platzhalter)
-                If DGridView.Columns(CountCols).ValueType Is System.Type.GetType("System.Boolean") Then           'Bool Format
+                If DGridView.Columns(CountCols).ValueType Is System.Type.GetType("System.Boolean") And StrValue <> "" Then           'Bool Format
                     If DGridView(CountCols, CountRows).Value Then 'Wert
                         StrValue = "ja"
                     Else

@@ -81,7 +81,7 @@ Partial Module Module1
                     B = Microsoft.VisualBasic.Left(RsKontoplan.Fields(I).Value, 80)
                 End If
                 If InValue(B) < 0 Then WS.Cells(Y + RowGap, I + 1).Font.ColorIndex = 3
-                If RsKontoplan.Fields(I).Type = ADODB.DataTypeEnum.adBoolean Then
+                If RsKontoplan.Fields(I).Type = ADODB.DataTypeEnum.adBoolean And B <> "" Then
                     If RsKontoplan.Fields(I).Value Then
                         B = "ja"
                     Else
@@ -126,7 +126,7 @@ Partial Module Module1
                         End If
                         RowOffset = RowOffset + 1
                         FirstGapRow = FirstGapRow - 1
-                    Loop Until FirstGapRow = 0
+                    Loop Until FirstGapRow <= 0
                     If Y + RowGap - EmptyCount < 1 Then EmptyCount = Y + RowGap - 1
                     For GapCount = ColStart - 1 To ColCount
                         WS.Cells(Y + RowGap, GapCount).Formula = "=SUBTOTAL(9,R[-" & Trim(EmptyCount) & "]C:R[-1]C)"

@@ -120,7 +120,6 @@ Partial Module Module1
             End If
             If cn.Fields(l).Type = ADODB.DataTypeEnum.adDecimal Then
                 StrArr(l, 2) = cn.Fields(l).DefinedSize
-                Stop
             End If
             StrArr(l, 3) = 1
             StrArr(l, 4) = 0

@@ -233,9 +233,9 @@ Public Class MyQuerySelection
                 ra1.BackColor = SystemColors.Control
         End Select
     End Sub
+    ' One ToolTip serves every call of SetToolTips; each call sets its texts again.
+    Private ReadOnly mToolTip As New ToolTip()
     Private Sub SetToolTips()
-        ' Each call creates a new ToolTip instance.
-        Dim mToolTip As New ToolTip()
         Dim Txt() As String = If(TableName = "Kassenbuch", TexteKB, TexteDB)
         mToolTip.SetToolTip(ra2, Txt(2))
         mToolTip.SetToolTip(ra3, Txt(3))

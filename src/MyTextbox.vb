@@ -480,7 +480,7 @@ Public Class MyTextbox
                         MyRecordset = New ADODB.Recordset
                         ' ORDER BY ID DESC makes the newest stored match the one suggested.
                         Criteria = "SELECT * FROM AutoComplete WHERE " & _
-                         "TBoxName='" & Me.Name & "' AND " & _
+                         "TBoxName='" & Microsoft.VisualBasic.Left(Me.Name, 12) & "' AND " & _
                          "TBoxText LIKE """ & DoubleQuote(TextBox1.Text) & "%"" " & _
                          "ORDER BY ID DESC"
                         DBOpenADODBRecordSet(True, GloADOConn, MyRecordset, Criteria, False)
@@ -602,8 +602,8 @@ Public Class MyTextbox
             If Len(TextBox1.Text) > 3 Then
                 MyRecordset = New ADODB.Recordset
                 ' Only this box's entries are loaded, so Find only looks for duplicates within
-                ' this box.
-                DBOpenADODBRecordSet(False, GloADOConn, MyRecordset, "SELECT * FROM AutoComplete WHERE TBoxName='" & Me.Name & "'", False) 'Read columnname
+                ' this box. The name is stored cut to the 12 characters of TBoxName.
+                DBOpenADODBRecordSet(False, GloADOConn, MyRecordset, "SELECT * FROM AutoComplete WHERE TBoxName='" & Microsoft.VisualBasic.Left(Me.Name, 12) & "'", False) 'Read columnname
 
                 Criteria = "TBoxText = '" & DoubleQuote(Microsoft.VisualBasic.Left(TextBox1.Text, 30)) & "'" 'Suche nach MyKey
                 MyRecordset.Find(Criteria)

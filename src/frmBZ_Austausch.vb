@@ -301,9 +301,10 @@ Public Class frmBZ_Austausch
                     End If
 
                     TestMessageCount += 1
-                    ' The counter stays positive until a test message is answered No. TestMessage
-                    ' then subtracts 10000, which suppresses further messages for this run.
-                    If TestMessageCount > 0 Then
+                    ' Test messages show only in test mode. The counter stays positive until a
+                    ' test message is answered No. TestMessage then subtracts 10000, which
+                    ' suppresses further messages for this run.
+                    If Not Edit And TestMessageCount > 0 Then
                         TestString = "Datensatz: " & i & " von " & AntSatz & vbCrLf & vbCrLf
                         TestString &= "Gruppe=" & adoRSetGruppen.Fields(0).Value & "  " & adoRSetGruppen.Fields("Gruppe").Value & vbCrLf & vbCrLf
                         TestString &= "Verknüpfung: " & coxFld_Bez_Ref.Text & " Inhalt: " & adoRSetGruppen.Fields(coxFld_Bez_Ref.Text).Value & vbCrLf
@@ -374,7 +375,7 @@ Public Class frmBZ_Austausch
                         End If
 
                         TestMessageCount += 1
-                        If TestMessageCount > 0 Then
+                        If Not Edit And TestMessageCount > 0 Then
                             TestString = "Datensatz: " & i & " von " & AntSatz & vbCrLf & vbCrLf
                             TestString &= "Gruppe=" & adoRSetGruppen.Fields(0).Value & "  " & adoRSetGruppen.Fields("Gruppe").Value & vbCrLf
                             TestString &= "Verknüpfung: " & coxFld_Bez_Ref.Text & " Inhalt: " & adoRSetGruppen.Fields(coxFld_Bez_Ref.Text).Value & vbCrLf

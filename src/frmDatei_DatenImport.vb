@@ -302,10 +302,13 @@ Public Class frmDatei_DatenImport
                 rstMitglieder.Find("MNr = " & OutMGNr & "")
 				' A source number that already exists is replaced by the next free number. For
 				' example, with next free number 120, source numbers 5 (taken) and 7 (free) become
-				' 120 and 7.
+				' 120 and 7. A free source number at or above the next free number moves that
+				' number past it.
 				If Not (rstMitglieder.EOF) Then
 					OutMGNr = MGNr
 					MGNr = MGNr + 1
+				ElseIf OutMGNr >= MGNr Then
+					MGNr = OutMGNr + 1
 				End If
 			Else
 				OutMGNr = MGNr
@@ -359,7 +362,7 @@ Public Class frmDatei_DatenImport
         Dim rstAbschn As New Recordset, rstPos As New Recordset, rstKto As New Recordset
 
         DBOpenMyADODBConn(cnImportDB, ImportFile)
-        DBOpenADODBRecordSet(True, cnImportDB, rstData, "SELECT * FROM Kassenbuch", False)
+        DBOpenADODBRecordSet(True, cnImportDB, rstData, "SELECT * FROM [" & listAuswahl.Text & "]", False)
         DBOpenADODBRecordSet(True, cnImportDB, rstAbschn, "SELECT * FROM Abschnitt", False)
         DBOpenADODBRecordSet(True, cnImportDB, rstPos, "SELECT * FROM [Position]", False)
         DBOpenADODBRecordSet(True, cnImportDB, rstKto, "SELECT * FROM Konto", False)
@@ -536,7 +539,7 @@ Public Class frmDatei_DatenImport
                     If MNr = 0 Then
                         Vorname = astrSplit(1)
                     End If
-                Case 2
+                Case Is >= 2
                     Nachname = astrSplit(0)
                     Vorname = astrSplit(1)
                     MNr = CInt(Val(astrSplit(2)))

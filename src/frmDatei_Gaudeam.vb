@@ -79,6 +79,15 @@ Public Class frmDatei_Gaudeam
 			oXL = New Microsoft.Office.Interop.Excel.Application
 			oWb = oXL.Workbooks.Open(ExcelFileName)
 
+			' Drops the previous import before the sheet check, so a rejected file also leaves
+			' GAUDEAM empty.
+			GAUDEAM_Delete()
+
+			If Not IsSheetOK("Persönliche Daten", oWb.Sheets(1)) Then
+				oXL.Quit()
+				Exit Sub
+			End If
+
 			oSheet = oWb.Sheets("Bundesdaten")
 
 
@@ -104,16 +113,7 @@ Public Class frmDatei_Gaudeam
 			End If
 			Me.LabPhilisterverein.Visible = True
 
-
-			' Drops the previous import before the sheet check below, so a rejected file also
-			' leaves GAUDEAM empty.
-			GAUDEAM_Delete()
-
 			oSheet = oWb.Sheets(1)
-			If Not IsSheetOK("Persönliche Daten", oSheet) Then
-				oXL.Quit()
-				Exit Sub
-			End If
 
 			myfrmProgress = My.Forms.frm_Progress
 			myfrmProgress.Show()
@@ -304,20 +304,21 @@ Public Class frmDatei_Gaudeam
 			DBOpenADODBRecordSet(False, GloADOConn, myDBTable, "SELECT * FROM GAUDEAM", False)
 
 			Dim FieldCnt As Short = myDBTable.Fields.Count
-			myDBTable.Close()
+			Dim rstFilled As New ADODB.Recordset
 			Dim delCol(FieldCnt) As String
 			' A column left NULL for every row is dropped from GAUDEAM. btnCopy then does not see
 			' it, and the values of that column in Mitglieder stay as they are.
 			For IndexOfField As Integer = 0 To FieldCnt - 3 'ID und DEL nicht prüfen.
-				DBOpenADODBRecordSet(False, GloADOConn, myDBTable, "SELECT * FROM GAUDEAM WHERE [" & myDBTable.Fields(IndexOfField).Name & "] IS NOT NULL", False)
-				If myDBTable.RecordCount = 0 Then
+				DBOpenADODBRecordSet(False, GloADOConn, rstFilled, "SELECT * FROM GAUDEAM WHERE [" & myDBTable.Fields(IndexOfField).Name & "] IS NOT NULL", False)
+				If rstFilled.RecordCount = 0 Then
 					delCol(IndexOfField) = myDBTable.Fields(IndexOfField).Name
 				End If
-				myDBTable.Close()
+				rstFilled.Close()
 			Next
+			myDBTable.Close()
 			For IndexOfField As Integer = 0 To FieldCnt
 				If delCol(IndexOfField) <> "" Then
-					dbCatalog.Tables("GAUDEAM").Columns.Delete(myDBTable.Fields(IndexOfField).Name)
+					dbCatalog.Tables("GAUDEAM").Columns.Delete(delCol(IndexOfField))
 				End If
 			Next
 
@@ -564,10 +565,10 @@ Public Class frmDatei_Gaudeam
 							myCell = myCell.Replace("+49 ", "0")
 						End If
 
-						' Applies to every field. "Xstadt an der Y" is stored as "Xstadt " with
+						' Applies to the city field. "Xstadt an der Y" is stored as "Xstadt " with
 						' the trailing space.
 						Dim Pos As Short = InStr(myCell, "an der")
-						If Pos > 0 Then
+						If Pos > 0 And adoCol = GloKeyF(KF_ORT) Then
 							myCell = Microsoft.VisualBasic.Left(myCell, Pos - 1)
 						End If
 
@@ -587,7 +588,7 @@ Public Class frmDatei_Gaudeam
 								' stored. The log shows them, then "#" and characters 26 to 30,
 								' then "<#>" and characters 31 to 40.
 								If (Mid(myCell, FieldLen + 1, 1)) <> " " And (Mid(myCell, FieldLen, 1)) <> " " Then
-									If Zu_Lang > 20 Then
+									If FieldLen > 20 Then
 										blCheckLeerzeichen = Len(myData)
 										Do
                                             blCheckLeerzeichen = blCheckLeerzeichen - 1

@@ -136,8 +136,8 @@ Public Class frmKB_KontPos
         If datgridKoPo.SelectedRows.Count = 0 Then Exit Sub
         SourceRow = datgridKoPo.SelectedRows.Item(0).Cells(0).RowIndex
         ' Row 0 is never moved, and the last row (the total) never moves or receives a row. With
-        ' 10 rows (0 to 9), up works from rows 1 to 8 and down from rows 1 to 7.
-        If direction < 0 And (SourceRow < 1 Or SourceRow > datgridKoPo.RowCount - 2) Then Exit Sub
+        ' 10 rows (0 to 9), up works from rows 2 to 8 and down from rows 1 to 7.
+        If direction < 0 And (SourceRow < 2 Or SourceRow > datgridKoPo.RowCount - 2) Then Exit Sub
         If direction > 0 And (SourceRow < 1 Or SourceRow > datgridKoPo.RowCount - 3) Then Exit Sub
         DataGridView_UpDown(datgridKoPo, direction)
         ' The moved row now sits at SourceRow+direction, so its styling is applied there.
@@ -484,14 +484,15 @@ ErrHand:
     ''' </summary>
     Private Sub datgridKoPo_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles datgridKoPo.CellEndEdit
         Dim Name As String
+        Dim ChangesPending As Boolean = btnGridToRSet.Enabled
         btnGridToRSet.Enabled = True
         If e.ColumnIndex = 1 Then
             'mögliche Namensänderung
             Name = datgridKoPo.Item(e.ColumnIndex, e.RowIndex).Value
-            ' OldName is set in CellEnter, so an unchanged name leaves nothing to save.
+            ' OldName is set in CellEnter, so an unchanged name adds nothing to save.
             If Name = OldName Then
                 'kein Eintrag oder unverändert
-                btnGridToRSet.Enabled = False
+                btnGridToRSet.Enabled = ChangesPending
                 Exit Sub
             End If
             adoNameID.MoveFirst()

@@ -157,6 +157,8 @@ Public Class frmMG_NoteFields
         Dim mFields(,) As String, nFields(,) As String
 
 
+        ' The member fields are read from the stored choice, so the choice shown is stored first.
+        frmDB_NoteFields_Closing(Me, Nothing)
         mFields = GetNotizenMitglFields(True)
         nFields = GetTableFields("Notizen")
 
@@ -184,10 +186,10 @@ Public Class frmMG_NoteFields
         ' An existing file is overwritten.
         PrintFile = New System.IO.StreamWriter(texFName.Text, False, GloEncoding)
 
-        If UBound(mFields) > 0 Then
-            tStr1 = mFields(1, 1)
-            For i = 2 To UBound(mFields)
-                tStr1 = tStr1 & ";" & mFields(i, 1)
+        If UBound(mFields) >= 0 Then
+            tStr1 = mFields(0, 0)
+            For i = 1 To UBound(mFields)
+                tStr1 = tStr1 & ";" & mFields(i, 0)
             Next i
         End If
         For i = 1 To MaxCount
@@ -205,15 +207,16 @@ Public Class frmMG_NoteFields
             NotizenCount = MyADONotizenSet.RecordCount
             fCount = MyADONotizenSet.Fields.Count
             If NotizenCount > 0 Then
-                tStr1 = MyADOMGSet.Fields(mFields(1, 1)).Value
-                For i = 2 To UBound(mFields)
-                    tStr1 = tStr1 & ";" & MyADOMGSet.Fields(mFields(i, 1)).Value
+                tStr1 = MyADOMGSet.Fields(mFields(0, 0)).Value
+                For i = 1 To UBound(mFields)
+                    tStr1 = tStr1 & ";" & MyADOMGSet.Fields(mFields(i, 0)).Value
                 Next i
                 While MyADONotizenSet.EOF = False
                     ' The first two Notizen columns are not exported, so each note adds fCount - 2
-                    ' values.
+                    ' values. Each is quoted, inner quotes doubled and line breaks made spaces, so
+                    ' that a ";" or a line break stays inside its column.
                     For i = 2 To fCount - 1
-                        tStr1 = tStr1 & ";" & MyADONotizenSet.Fields(i).Value
+                        tStr1 = tStr1 & ";""" & Replace(StripCrLf("" & MyADONotizenSet.Fields(i).Value), """", """""") & """"
                     Next i
                     MyADONotizenSet.MoveNext()
                 End While

@@ -441,7 +441,7 @@ Public Class frmMG_Serienbrief
                     For subPos = 1 To MAnzahlMax
                         For Vorwahl = 1 To mLen
                             If anzahl(Vorwahl) >= subPos Then
-                                SerienbriefDaten &= Daten(Vorwahl, subPos)
+                                SerienbriefDaten &= StripCrLf(Daten(Vorwahl, subPos))
                                 If subPos < MAnzahlMax Or Vorwahl < mLen Then
                                     SerienbriefDaten &= GloCSVChar
                                 End If

@@ -569,6 +569,7 @@ fehler1:	  'Sprungziel, wenn bereits angelegt'
         ' Only the choice-list column (4) opens the choice editor. Its text cycles through "",
         ' "neu", "speichern" and "anzeigen".
         If e.ColumnIndex < 4 Then groupAuswahl.Enabled = False : Exit Sub
+        If e.RowIndex < 0 Then Exit Sub
         If dgridFields.Item(0, e.RowIndex).Value = "" Then MessageBox.Show("Datenfeld existiert noch nicht.", "Auswahlfeld anlegen") : Exit Sub
         Dim rsz As New ADODB.Recordset
         Dim FLen As Short = dgridFields.Item(3, e.RowIndex).Value

@@ -130,6 +130,9 @@ Public Class CoreTests
                    conn.Open(DBGetConnectionString(source))
                    conn.Execute("CREATE TABLE Altdaten (Nachname VARCHAR(40), Ort INTEGER, Hobby VARCHAR(10))")
                    conn.Execute("INSERT INTO Altdaten VALUES ('Langnamigeborene-Meier', 5, 'Schach')")
+                   conn.Execute("CREATE TABLE Altnummern (MNr INTEGER, Nachname VARCHAR(40))")
+                   conn.Execute("INSERT INTO Altnummern VALUES (3, 'Neumann')")
+                   conn.Execute("INSERT INTO Altnummern VALUES (1, 'Doppelmann')")
                    conn.Close()
 
                    CallMain("ImportDBase")
@@ -154,6 +157,11 @@ Public Class CoreTests
                    Check.IsTrue(IsDBNull(rs.Fields("Ort").Value), "a field of other type is left out")
                    Check.AreEqual(Today, CDate(rs.Fields("Eintritt").Value), "entry date defaults to today")
                    rs.Close()
+                   ' Own numbers: a free one is kept, a taken one gets a number after it.
+                   f.listAuswahl.SelectedItem = "Altnummern"
+                   GetType(frmDatei_DatenImport).GetMethod("listAuswahlClick", flags).Invoke(f, Nothing)
+                   Answering(Sub() f.btnOK.Button1.PerformClick())
+                   Check.AreEqual("3|Neumann;4|Doppelmann", TestEnv.Rows("SELECT MNr, Nachname FROM Mitglieder WHERE MNr > 2 ORDER BY MNr"), "numbers")
                End Sub)
     End Sub
 

@@ -528,7 +528,8 @@ Public Class DateiJobsTests
 
     ''' <summary>Datei > Daten importieren, Kassenbuch from another database file: the bookings
     ''' keep their section, position and account by name, and their VAT rate and statement number;
-    ''' the sample booking without these two is imported too.</summary>
+    ''' the sample booking without these two is imported too. The table chosen in the list is read;
+    ''' a member text of four words is looked up and reported as not found.</summary>
     Public Sub TestImportKassenbuchFromDatabaseFile()
         InMain(Sub()
                    Dim db = NewFileDatabase()
@@ -538,17 +539,24 @@ Public Class DateiJobsTests
                    Dim conn As New ADODB.Connection
                    DBOpenMyADODBConn(conn, source)
                    conn.Execute("UPDATE Abschnitt SET NameI = 'Alt'")
-                   conn.Execute("INSERT INTO Kassenbuch (Abschnitt, Folge, Datum, [Position], Verwendungszweck, Steuersatz, Betrag, Konto, Auszugsnummer) VALUES (1, 2, #03/01/2026#, 3, 'Spende Müller', 19, 25, 2, 7)")
+                   conn.Execute("SELECT * INTO KassenbuchAlt FROM Kassenbuch")
+                   conn.Execute("INSERT INTO KassenbuchAlt (Abschnitt, Folge, Datum, [Position], Verwendungszweck, Steuersatz, Betrag, Konto, Auszugsnummer) VALUES (1, 2, #03/01/2026#, 3, 'Spende Müller', 19, 25, 2, 7)")
                    conn.Close()
                    myfrmMain_Start.ImportMenu.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmDatei_DatenImport)().Single()
                    f.radAccess.Checked = True
                    f.radKB.Checked = True
                    Dialogs(Sub() f.btnOK.Button1.PerformClick(), source, fileDialog:=f.OpenFileDialog1)
+                   f.listAuswahl.SelectedItem = "KassenbuchAlt"
+                   CallForm(f, "listAuswahl_Click", f.listAuswahl, EventArgs.Empty)
                    Dim shown = Dialogs(Sub() f.btnOK.Button1.PerformClick())
                    Check.AreEqual("Datenimport|FERTIG!", String.Join(vbLf, shown), "messages")
                    Check.AreEqual("Alt|Anfangskassenstand|Girokonto|0|0|Übertrag vom Vorjahr;Alt|Spenden|Sparkasse|19|7|Spende Müller",
                                   Rows("SELECT Abschnitt.NameI, [Position].NameI, Konto.NameI, Kassenbuch.Steuersatz, Kassenbuch.Auszugsnummer, Kassenbuch.Verwendungszweck FROM ((Kassenbuch INNER JOIN Abschnitt ON Kassenbuch.Abschnitt = Abschnitt.ID) INNER JOIN [Position] ON Kassenbuch.[Position] = [Position].ID) INNER JOIN Konto ON Kassenbuch.Konto = Konto.ID WHERE Abschnitt.NameI = 'Alt' ORDER BY Kassenbuch.Folge"), "imported")
+                   Dim records(1) As KBRecord
+                   records(1) = New KBRecord With {.Abschnitt = "Alt", .Datum = Today, .Position = "Spenden", .Konto = "Sparkasse", .Betrag = 5D, .Mitglied = "von Muster Max Otto"}
+                   shown = Dialogs(Sub() f.ReadKBRecords(records))
+                   Check.IsTrue(shown.Count = 2 AndAlso shown(0).EndsWith("Nicht gefunden.") AndAlso shown(1) = "Datenimport|FERTIG!", String.Join(vbLf, shown))
                    f.Close()
                End Sub)
     End Sub
@@ -575,12 +583,14 @@ Public Class DateiJobsTests
     ''' <summary>Datei > Exceldatei von GAUDEAM importieren, for the club kind that the registration
     ''' line names (Start_Load sets GloDravidor and GloWingolf from it after its check): a new
     ''' database gets the member table the form needs, file A is read and "kopieren" adds its
-    ''' members.</summary>
+    ''' members. A file B read after it empties no filled column; a wrong file as A is refused.</summary>
     Public Sub TestGaudeamCopyAddsMembers()
         Dim xlsx = Path.Combine(TempDir(), "Alles.xlsx")
+        Dim fileB = Path.Combine(TempDir(), "Postadressen.xlsx")
         Using book As New ClosedXML.Excel.XLWorkbook()
             Dim sheets = {book.Worksheets.Add("Persönliche Daten"), book.Worksheets.Add("Bundesdaten"), book.Worksheets.Add("Adressen")}
-            For Each cell In {"A1=ID", "B1=MNr", "C1=Nachname", "D1=Vorname", "E1=Verstorben?", "A2=101", "B2=5", "C2=Müller", "D2=Hans"}
+            For Each cell In {"A1=ID", "B1=MNr", "C1=Nachname", "D1=Vorname", "E1=Verstorben?", "F1=Straße", "G1=Ort", "A2=101", "B2=5", "C2=Müller", "D2=Hans",
+                              "A3=102", "B3=6", "C3=Schmidt", "D3=Maximilian-Alexander-Friedrich", "F3=Weg an der Kirche 3", "G3=Frankfurt an der Oder"}
                 sheets(0).Cell(Split(cell, "=")(0)).SetValue(Split(cell, "=")(1))
             Next
             For Each cell In {"A1=ID", "F1=Status", "L1=Mitglied seit", "A2=101", "B2=Bonn", "F2=Philister"}
@@ -588,6 +598,13 @@ Public Class DateiJobsTests
             Next
             sheets(2).Cell("A1").SetValue("ID")
             book.SaveAs(xlsx)
+        End Using
+        Using book As New ClosedXML.Excel.XLWorkbook()
+            Dim sheet = book.Worksheets.Add("Postadressen")
+            For Each cell In {"A1=ID", "B1=Leibbursch", "A2=101", "B2=Meier"}
+                sheet.Cell(Split(cell, "=")(0)).SetValue(Split(cell, "=")(1))
+            Next
+            book.SaveAs(fileB)
         End Using
         Try
             InMain(Sub()
@@ -599,9 +616,11 @@ Public Class DateiJobsTests
                        Dim f = Application.OpenForms.OfType(Of frmDatei_Gaudeam)().Single()
                        Check.IsTrue(Not f.laNoWingolf.Visible, "member table fits")
                        f.CheckPhilisterverein.Checked = False
+                       Check.AreEqual("Falsche Exceltabelle|Bitte die Exceldatei 'Alles' auswählen.", String.Join(vbLf, Dialogs(Sub() f.btnReadFileA.PerformClick(), fileB, fileDialog:=f.OpenFileDialogExcel)), "file B as A")
                        Dialogs(Sub() f.btnReadFileA.PerformClick(), xlsx, fileDialog:=f.OpenFileDialogExcel)
+                       Dialogs(Sub() f.btnReadFileB.PerformClick(), fileB, fileDialog:=f.OpenFileDialogExcel)
                        Dialogs(Sub() f.btnCopy.PerformClick())
-                       Check.AreEqual("5|Müller|Hans", Rows("SELECT MNr, Nachname, Vorname FROM Mitglieder"), "member copied")
+                       Check.AreEqual("5|Müller|Hans||;6|Schmidt|Maximilian-Alexander|Weg an der Kirche 3|Frankfurt ", Rows("SELECT MNr, Nachname, Vorname, Straße, Ort FROM Mitglieder ORDER BY MNr"), "members copied")
                        f.Close()
                    End Sub)
         Finally

@@ -39,6 +39,27 @@ Public Class ExcelTests
                End Sub)
     End Sub
 
+    ''' <summary>Datei > Daten exportieren, Haushaltsplan to Excel: a sum row "#" without a number of
+    ''' rows gets its subtotal and the sheet is written.</summary>
+    Public Sub TestHaushaltsplanExportWithPlainSumRow()
+        InMain(Sub()
+                   NewFileDatabase()
+                   AsAfterOpen()
+                   GloADOConn.Execute("UPDATE [Position] SET NameI = '#Summe' WHERE NameI = 'Rundschreiben'")
+                   Dim Folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "CyviVan")
+                   Dim Before = If(Directory.Exists(Folder), Directory.GetFiles(Folder, "*.xlsx"), {})
+                   myfrmMain_Start.ExportMenu.PerformClick()
+                   Dim Frm = Application.OpenForms.OfType(Of frmDatei_DatenExport)().Single()
+                   Frm.radHP.Checked = True
+                   Frm.radDFormXLS.Checked = True
+                   Dim Shown = Answering(Sub() Frm.btnOK.Button1.PerformClick())
+                   Check.AreEqual("", String.Join(vbLf, Shown), "messages")
+                   Dim Sheet = WaitForSheet(Folder, Before, "Haushaltsplan")
+                   Check.IsTrue(Sheet.CellsUsed().Any(Function(C) C.GetString() = "#Summe" AndAlso C.CellRight(2).HasFormula), "sum row with its subtotal")
+                   Frm.Close()
+               End Sub)
+    End Sub
+
     Public Sub TestGaudeamImportReadsWorkbookIntoGaudeam()
         Dim Dir = TempDir()
         Dim File = Path.Combine(Dir, "Alles.xlsx")

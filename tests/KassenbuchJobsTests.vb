@@ -275,6 +275,17 @@ Public Class KassenbuchJobsTests
                    Dim rowsShown = Shown(pos.datgridKoPo, 1, 2, 3).Split(";"c)
                    Check.IsTrue(rowsShown.Contains("Spenden|1|50,00 €"), String.Join(";", rowsShown))
                    Check.IsTrue(rowsShown.Contains("Porto|1|-12,40 €"), String.Join(";", rowsShown))
+                   Dim g = pos.datgridKoPo
+                   Dim first = CStr(g.Item(1, 0).Value)
+                   g.ClearSelection()
+                   g.Rows(1).Selected = True
+                   pos.btnUp.PerformClick()
+                   Check.AreEqual(first, CStr(g.Item(1, 0).Value), "the first position stays first")
+                   pos.btnDown.PerformClick()
+                   g.CurrentCell = g.Item(1, 2)
+                   g.BeginEdit(False)
+                   g.EndEdit()
+                   Check.IsTrue(pos.btnGridToRSet.Enabled, "the move can still be saved after an unchanged name")
                End Sub)
     End Sub
 

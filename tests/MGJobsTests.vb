@@ -531,8 +531,11 @@ Public Class MGJobsTests
                    f.coxFld_Bez_Inh.SelectedItem = "BeitragBTG"
                    f.coxFld_Mit_Inh.SelectedItem = "BeitragBTG"
                    f.radSUM.Checked = True
+                   shown = WithDialog(Of frmMG_Maske)(Sub() f.btnTest.PerformClick(), Nothing)
+                   Check.AreEqual(3, shown.Count, "a test report per group, the sample group too")
+                   Check.AreEqual("", Rows("SELECT BeitragBTG FROM Gruppen WHERE GNr=11"), "the test writes nothing")
                    shown = WithDialog(Of frmMG_Maske)(Sub() f.btnStart.PerformClick(), Nothing)
-                   Check.AreEqual(3, shown.Count, "a report per group, the sample group too")
+                   Check.AreEqual("", String.Join(";", shown), "no test report when writing")
                    Check.AreEqual(100D, CDec(Scalar("SELECT BeitragBTG FROM Gruppen WHERE GNr=11")), "sum of group 11")
                    Check.AreEqual(30D, CDec(Scalar("SELECT BeitragBTG FROM Gruppen WHERE GNr=12")), "sum of group 12")
                    Check.IsTrue(f.laSumMit.Text.EndsWith("130,00 €"), f.laSumMit.Text)
@@ -603,6 +606,19 @@ Public Class MGJobsTests
                    g.EditingControl.Text = "Rückruf am Montag"
                    g.EndEdit()
                    Check.AreEqual("Rückruf am Montag", Scalar("SELECT Notiz FROM Notizen WHERE MNr=1"), "note saved")
+                   ' Mitglieder-Felder, into a file: a note with ";" and a line break stays in its column.
+                   AddRow("Notizen", "MNr", 1, "Datum", New Date(2026, 3, 2), "Notiz", "Brief; dann" & vbCrLf & "Anruf")
+                   f.MyGridRecord.btnMitglFields.PerformClick()
+                   Dim n = Application.OpenForms.OfType(Of frmMG_NoteFields)().Single()
+                   n.radDatei.Checked = True
+                   n.radDatei.PerformClick()
+                   n.liDBFields.SelectedItem = "Nachname"
+                   n.btnLeft.PerformClick()
+                   n.texFName.Text = Path.Combine(TempDir(), "Notizen.txt")
+                   Answering(Sub() n.btnOK.PerformClick())
+                   Dim lines = File.ReadAllLines(n.texFName.Text, GloEncoding)
+                   Check.IsTrue(lines.Length = 2 AndAlso lines(1).EndsWith(";""Brief; dann  Anruf"""), String.Join(vbLf, lines))
+                   n.Close()
                    f.Close()
                    myfrmMain_Start.DBAnlagenMenu.PerformClick()
                    f = Application.OpenForms.OfType(Of frm_RecordsGrid)().Single()
@@ -762,6 +778,7 @@ Public Class MGJobsTests
                    Dim db = NewFileDatabase()
                    AsAfterOpen(externalTables:=False)
                    GloCSVChar = vbTab
+                   AddMember("Beispiel", "Berta", "Zusatzadresse", "c/o Meier" & vbCrLf & "Hinterhaus")
                    myfrmMain_Start.SerienbriefMenu.PerformClick()
                    Dim f = Application.OpenForms.OfType(Of frmMG_Serienbrief)().Single()
                    f.btnBeispiele.PerformClick()
@@ -778,6 +795,7 @@ Public Class MGJobsTests
                        Dim lines = seen.Split({vbCrLf}, StringSplitOptions.None)
                        Check.AreEqual("MNr.MNr|MNr.Anrede|MNr.Titel|MNr.Vorname|MNr.Nachname|MNr.Straße|MNr.Postleitzahl|MNr.Ort|MNr.Zusatzadresse", lines(0).Replace(vbTab, "|"), "header, reverse " & reverse)
                        Check.AreEqual(9, lines(1).Split(vbTab).Length, "data line, reverse " & reverse)
+                       Check.AreEqual(3, lines.Length, "a line per member, reverse " & reverse)
                    Next
                    f.Close()
                End Sub)

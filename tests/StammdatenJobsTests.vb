@@ -389,7 +389,8 @@ Public Class StammdatenJobsTests
                End Sub)
     End Sub
 
-    ''' <summary>Datenfelder: a field inserted under a name that exists is told and numbered.</summary>
+    ''' <summary>Datenfelder: a field inserted under a name that exists is told and numbered; a click
+    ''' on a column header is no click on a row.</summary>
     Public Sub TestDatenfelderNumbersADuplicateName()
         InMain(Sub()
                    Open(False)
@@ -405,6 +406,8 @@ Public Class StammdatenJobsTests
                            f.dgridFields.EditingControl.Text = "Ort"
                            f.dgridFields.EndEdit()
                            name = CStr(f.dgridFields(1, last).Value)
+                           ' A click on the header of the choice-list column (row -1, as Windows sends it; Mono sends none).
+                           GetType(frmST_DBFields).GetMethod("dgridFields_CellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {f.dgridFields, New DataGridViewCellEventArgs(4, -1)})
                        End Sub)
                    Check.AreEqual("Feld einfügen|Ort ist bereits vorhanden", msgs.FirstOrDefault(), "told")
                    Check.AreEqual("Ort 2", name, "numbered")
