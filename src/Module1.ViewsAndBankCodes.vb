@@ -241,9 +241,16 @@ Partial Module Module1
         QText = QText.Replace(vbCrLf, " ")
         If GloServerSelected = True Then
             Try
-                MySQLViewCreate(QName, QText)
+                MySQLViewCreate(QName, QText, True)
             Catch ex As Exception
-                If QuerySaveSecond(QName, QText, ex.ToString) Then MySQLViewCreate(QName, QText)
+                ' The server's error arrives without its own number, so a name among the stored
+                ' views stands for the "query exists" error of the file branch.
+                Dim StoredViews(,) As String = ViewsAndQueries()
+                Dim ExHR As Integer = ex.HResult
+                For ZZ As Short = 0 To UBound(StoredViews, 2)
+                    If StoredViews(0, ZZ) = QName Then ExHR = -2147217816
+                Next
+                If QuerySaveSecond(QName, ExHR, ex.ToString) Then MySQLViewCreate(QName, QText)
             End Try
 
         Else

@@ -224,6 +224,18 @@ Public Class MGJobsTests
         Check.AreEqual("Beispiel", Box(f, GloKeyF(KF_NAC)).MyText, "mask shows the chosen")
         Check.IsTrue(f.Text.StartsWith("Anzahl der angezeigten Mitglieder: 1"), f.Text)
         Answering(Sub() f.btnCancel.Button1.PerformClick(), accept:=False)
+        ' Saved twice under one name: the second time asks to overwrite.
+        Dim shown As New List(Of String)
+        WithDialog(Of frmMG_Query)(Sub() myfrmMain_Start.DBQueryMenu.PerformClick(),
+                                   Sub(d)
+                                       For Each save In {1, 2}
+                                           d.texStoredQName.Text = "Koeln"
+                                           Ticking(Sub() Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Visible AndAlso m.DialogResult = DialogResult.None).ToList().ForEach(Sub(m) AnswerBox(m, shown)),
+                                                   Sub() d.btnQuerySave.PerformClick())
+                                       Next
+                                       d.myCancel.Button1.PerformClick()
+                                   End Sub)
+        Check.AreEqual("Abfrage vorhanden", Captions(shown), String.Join(vbLf, shown))
     End Sub
 
     Public Sub TestQueryChoosesMembersOnFile()
