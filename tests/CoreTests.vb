@@ -143,7 +143,7 @@ Public Class CoreTests
                    GetType(frmDatei_DatenImport).GetMethod("listAuswahlFill", flags).Invoke(f, Nothing)
                    Check.AreEqual("MNr|i.O.|i.O.|i.O.", String.Join("|", Enumerable.Range(0, 4).Select(Function(c) Cell(f.dgridFields, c, 0))), "Mitglieder is chosen first")
                    f.listAuswahl.SelectedItem = "Altdaten"
-                   GetType(frmDatei_DatenImport).GetMethod("listAuswahlClick", flags).Invoke(f, Nothing)
+                   CallForm(f, "listAuswahlClick")
                    Dim rows = Enumerable.Range(0, f.dgridFields.Rows.Count).Select(Function(r) String.Join("|", Enumerable.Range(0, 4).Select(Function(c) Cell(f.dgridFields, c, r)))).ToList()
                    Check.AreEqual("Nachname|i.O.|i.O.|wird gekürzt;Ort|i.O.|falsch|i.O.;Hobby|fehlt!||", String.Join(";", rows), "field check")
 
@@ -159,7 +159,7 @@ Public Class CoreTests
                    rs.Close()
                    ' Own numbers: a free one is kept, a taken one gets a number after it.
                    f.listAuswahl.SelectedItem = "Altnummern"
-                   GetType(frmDatei_DatenImport).GetMethod("listAuswahlClick", flags).Invoke(f, Nothing)
+                   CallForm(f, "listAuswahlClick")
                    Answering(Sub() f.btnOK.Button1.PerformClick())
                    Check.AreEqual("3|Neumann;4|Doppelmann", TestEnv.Rows("SELECT MNr, Nachname FROM Mitglieder WHERE MNr > 2 ORDER BY MNr"), "numbers")
                End Sub)

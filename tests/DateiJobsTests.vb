@@ -313,11 +313,6 @@ Public Class DateiJobsTests
                End Sub)
     End Sub
 
-    ''' <summary>Calls a private routine of a form, as its event handler does.</summary>
-    Private Shared Sub CallForm(f As Form, name As String, ParamArray args() As Object)
-        f.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, args)
-    End Sub
-
     ''' <summary>Datei > Daten importieren, text file of members: the file with the given lines is
     ''' chosen, split at its separator, its header names link the fields, and Start adds the
     ''' members with no message (or with message boxes of the given captions). Returns the import

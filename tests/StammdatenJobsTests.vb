@@ -407,7 +407,7 @@ Public Class StammdatenJobsTests
                            f.dgridFields.EndEdit()
                            name = CStr(f.dgridFields(1, last).Value)
                            ' A click on the header of the choice-list column (row -1, as Windows sends it; Mono sends none).
-                           GetType(frmST_DBFields).GetMethod("dgridFields_CellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {f.dgridFields, New DataGridViewCellEventArgs(4, -1)})
+                           CallForm(f, "dgridFields_CellClick", f.dgridFields, New DataGridViewCellEventArgs(4, -1))
                        End Sub)
                    Check.AreEqual("Feld einfügen|Ort ist bereits vorhanden", msgs.FirstOrDefault(), "told")
                    Check.AreEqual("Ort 2", name, "numbered")

@@ -230,6 +230,11 @@ Public Module TestEnv
         Return host & "/" & port & "/" & database & "/cyvivan/" & password
     End Function
 
+    ''' <summary>Calls a private routine of a form, as its event handler does.</summary>
+    Public Sub CallForm(f As Form, name As String, ParamArray args() As Object)
+        f.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, args)
+    End Sub
+
     ''' <summary>Calls a private routine of the main window (what a menu item calls).</summary>
     Public Sub CallMain(name As String, ParamArray args() As Object)
         Dim m = GetType(Programm_Start).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
